@@ -1,0 +1,36 @@
+Imports System.Reflection
+Imports System
+
+Imports System.ComponentModel
+
+''' <summary>
+''' Changes ReadOnly or Browsable at run time by writing the private field of the attribute instance
+''' attached to the property.
+''' </summary>
+Public Class ReadOnlyPropertyGridProperties
+    Public Sub SetPropertyReadOnly(ByVal obj As Object, ByVal propertyName As String, ByVal [readOnly] As Boolean)
+        Dim attributeType As Type = GetType(ReadOnlyAttribute)
+        Dim props As PropertyDescriptorCollection = _
+            TypeDescriptor.GetProperties(obj)
+        ' propertyName must name a property that exists on obj.
+        Dim attrs As AttributeCollection = props(propertyName).Attributes
+        Dim fld As FieldInfo = attributeType.GetField("isReadOnly", _
+            (System.Reflection.BindingFlags.NonPublic Or _
+            (System.Reflection.BindingFlags.Instance Or System.Reflection.BindingFlags.CreateInstance)))
+        ' The property should declare its own ReadOnlyAttribute. Without one, the indexer returns
+        ' the shared default instance, and writing it affects every property using that default.
+        fld.SetValue(attrs(attributeType), [readOnly])
+    End Sub
+    Public Sub SetPropertyVisibility(ByVal obj As Object, ByVal propertyName As String, ByVal visible As Boolean)
+        Dim attributeType As Type = GetType(BrowsableAttribute)
+        Dim props As PropertyDescriptorCollection = _
+            TypeDescriptor.GetProperties(obj)
+        Dim attrs As AttributeCollection = props(propertyName).Attributes
+        Dim fld As FieldInfo = attributeType.GetField("browsable", _
+        System.Reflection.BindingFlags.Instance Or System.Reflection.BindingFlags.NonPublic)
+        ' The same rule applies here: declare Browsable on the property so the shared default
+        ' instance is not changed.
+        fld.SetValue(attrs(attributeType), visible)
+    End Sub
+
+End Class

@@ -1,0 +1,57 @@
+Partial Class frmmain
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents Button64 As System.Windows.Forms.Button
+    Friend WithEvents DataGridView6 As System.Windows.Forms.DataGridView
+    Friend WithEvents ComboBox35 As System.Windows.Forms.ComboBox
+    Friend WithEvents Label127 As System.Windows.Forms.Label
+    Friend WithEvents TabPage标准库导入导出 As System.Windows.Forms.TabPage
+    Friend WithEvents GroupBox30 As System.Windows.Forms.GroupBox
+    Friend WithEvents Button66 As System.Windows.Forms.Button
+    Friend WithEvents Label129 As System.Windows.Forms.Label
+    Friend WithEvents Button67 As System.Windows.Forms.Button
+    Friend WithEvents TextBox74 As System.Windows.Forms.TextBox
+    Friend WithEvents Button68 As System.Windows.Forms.Button
+    Friend WithEvents Label130 As System.Windows.Forms.Label
+    Friend WithEvents ComboBox37 As System.Windows.Forms.ComboBox
+    Friend WithEvents Label12 As System.Windows.Forms.Label
+    Friend WithEvents CMenu钻取字段 As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents ToolStrip1 As System.Windows.Forms.ToolStrip
+    Friend WithEvents ToolStripButton1 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripButton2 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripButton3 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripButton5 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripButton6 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripButton7 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripButton8 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripComboBox1 As System.Windows.Forms.ToolStripComboBox
+    Friend WithEvents ComboBox29 As System.Windows.Forms.ComboBox
+    Friend WithEvents PropertyGrid5 As System.Windows.Forms.PropertyGrid
+    Friend WithEvents SplitContainer1 As System.Windows.Forms.SplitContainer
+    Friend WithEvents PropertyGrid6 As System.Windows.Forms.PropertyGrid
+    Friend WithEvents TabControl2 As System.Windows.Forms.TabControl
+    Friend WithEvents TabPage5 As System.Windows.Forms.TabPage
+    Friend WithEvents TabPage6 As System.Windows.Forms.TabPage
+    Friend WithEvents PropertyGrid7 As System.Windows.Forms.PropertyGrid
+    Friend WithEvents PropertyGrid8 As System.Windows.Forms.PropertyGrid
+    Friend WithEvents Panel_DBView As System.Windows.Forms.Panel
+    Friend WithEvents txt_ConditionsValue As System.Windows.Forms.TextBox
+    Friend WithEvents TabControl4 As System.Windows.Forms.TabControl
+    Friend WithEvents TabPage7 As System.Windows.Forms.TabPage
+    Friend WithEvents TabPage8 As System.Windows.Forms.TabPage
+    Friend WithEvents TabPage9 As System.Windows.Forms.TabPage
+    Friend WithEvents TabPage10 As System.Windows.Forms.TabPage
+    Friend WithEvents PropertyGrid9 As System.Windows.Forms.PropertyGrid
+    Friend WithEvents PropertyGrid10 As System.Windows.Forms.PropertyGrid
+    Friend WithEvents PropertyGrid11 As System.Windows.Forms.PropertyGrid
+    Friend WithEvents PropertyGrid12 As System.Windows.Forms.PropertyGrid
+    Friend WithEvents Label72 As System.Windows.Forms.Label
+    Friend WithEvents Label71 As System.Windows.Forms.Label
+    Friend WithEvents ComboBox26 As System.Windows.Forms.ComboBox
+    Friend WithEvents Label73 As System.Windows.Forms.Label
+    Friend WithEvents Label74 As System.Windows.Forms.Label
+    Friend WithEvents ComboBox28 As System.Windows.Forms.ComboBox
+    Friend WithEvents ComboBox25 As System.Windows.Forms.ComboBox
+    Friend WithEvents ComboBox27 As System.Windows.Forms.ComboBox
+    Friend WithEvents TabPage解决方案设计 As System.Windows.Forms.TabPage
+End Class

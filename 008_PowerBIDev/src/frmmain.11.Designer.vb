@@ -1,0 +1,55 @@
+Partial Class frmmain
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents ComboBox4 As System.Windows.Forms.ComboBox
+    Friend WithEvents Label9 As System.Windows.Forms.Label
+    Friend WithEvents PropertyGrid13 As System.Windows.Forms.PropertyGrid
+    Friend WithEvents ToolStrip2 As System.Windows.Forms.ToolStrip
+    Friend WithEvents ToolBarTableField_Save As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolBarTableField_Cancle As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolBarTableField_CreateObj As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolBarTableField_ReadObj As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolBarTableField_SaveLibrary As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolBarTableField_ObjUpgrade As System.Windows.Forms.ToolStripButton
+    Friend WithEvents PropertyGrid14 As System.Windows.Forms.PropertyGrid
+    Friend WithEvents Panel_Script As System.Windows.Forms.Panel
+    Friend WithEvents txt_Script As System.Windows.Forms.TextBox
+    Friend WithEvents PropertyGrid15 As System.Windows.Forms.PropertyGrid
+    Friend WithEvents PropertyGrid16 As System.Windows.Forms.PropertyGrid
+    Friend WithEvents PropertyGrid17 As System.Windows.Forms.PropertyGrid
+    Friend WithEvents ToolStrip3 As System.Windows.Forms.ToolStrip
+    Friend WithEvents ToolBar_GenerationObj As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolBar_Exit As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStrip4 As System.Windows.Forms.ToolStrip
+    Friend WithEvents ToolStripButton4 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripButton9 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents PropertyGrid18 As System.Windows.Forms.PropertyGrid
+    Friend WithEvents ToolStrip5 As System.Windows.Forms.ToolStrip
+    Friend WithEvents ToolStripButton10 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolBar_ReadDTSXobj As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStrip6 As System.Windows.Forms.ToolStrip
+    Friend WithEvents ToolStripButton11 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolBar_ReadPhysicsTable As System.Windows.Forms.ToolStripButton
+    Friend WithEvents PropertyGrid19 As System.Windows.Forms.PropertyGrid
+    Friend WithEvents ComboBox36 As System.Windows.Forms.ComboBox
+    Friend WithEvents ToolStrip7 As System.Windows.Forms.ToolStrip
+    Friend WithEvents ToolStripButton12 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolBar_OutExcel As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolBar_InExcel As System.Windows.Forms.ToolStripButton
+    Friend WithEvents PropertyGrid20 As System.Windows.Forms.PropertyGrid
+    Friend WithEvents ToolStrip8 As System.Windows.Forms.ToolStrip
+    Friend WithEvents ToolStripButton13 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStrip9 As System.Windows.Forms.ToolStrip
+    Friend WithEvents ToolStripButton14 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStrip10 As System.Windows.Forms.ToolStrip
+    Friend WithEvents ToolStripButton15 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStrip11 As System.Windows.Forms.ToolStrip
+    Friend WithEvents ToolStripButton16 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolBar_DataSourceDesign As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolBar_ConnTest As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStrip12 As System.Windows.Forms.ToolStrip
+    Friend WithEvents ToolStripButton17 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStrip13 As System.Windows.Forms.ToolStrip
+    Friend WithEvents ToolStripButton18 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents PropertyGrid21 As System.Windows.Forms.PropertyGrid
+End Class

@@ -1,0 +1,5 @@
+''' <summary>
+''' Declares no members and no base type, so it adds nothing.
+''' </summary>
+Public Class GroupInformationFilterEditor
+End Class
