@@ -53,6 +53,9 @@ namespace EasyIDE.Controls
 
         public void _combo_selectindexchanged(object sender, EventArgs e)
         {
+            // Picking a component in the combo selects it on the design surface.
+            if (_combo.SelectedItem != null && (_selectionSvc.SelectionCount > 1 || _combo.SelectedItem != _selectionSvc.PrimarySelection))
+                _selectionSvc.SetSelectedComponents(new object[] { _combo.SelectedItem }, SelectionTypes.Replace);
         }
 
         public void _selectionSvc_SelectionChanged(object sender, EventArgs e)
