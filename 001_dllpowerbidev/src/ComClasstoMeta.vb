@@ -5,9 +5,7 @@ Imports Microsoft.SqlServer.Dts.Runtime
 Imports Microsoft.SqlServer.Dts.Pipeline.Wrapper
 Imports Microsoft.SqlServer.Dts.Pipeline
 Imports System.Runtime.InteropServices
-<Global.System.Runtime.InteropServices.Guid("9AF11114-AEDD-4c43-AB88-5A6AC7D50046"), _
- Global.System.Runtime.InteropServices.ClassInterface(Global.System.Runtime.InteropServices.ClassInterfaceType.None), _
- Global.Microsoft.VisualBasic.ComClass("9AF11114-AEDD-4c43-AB88-5A6AC7D50046", "B7614AA1-7DFC-4609-A13E-D0C6425A1308", "4D7131A2-C39B-4a71-BF86-18E2F62A024F")> _
+<Global.Microsoft.VisualBasic.ComClass("9AF11114-AEDD-4c43-AB88-5A6AC7D50046", "B7614AA1-7DFC-4609-A13E-D0C6425A1308", "4D7131A2-C39B-4a71-BF86-18E2F62A024F")> _
 Public Class ComClasstoMeta
 
 #Region "COM GUIDs"

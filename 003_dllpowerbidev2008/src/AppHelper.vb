@@ -81,7 +81,7 @@ Public Class AppHelper
     End Function
 
 
-    Public Shared Function sqlcode(ByVal strsql As String, ByVal code As String) As String
+    Public Shared Function sqlcode(ByVal strsql As String, Optional ByVal code As String = ChrW(3)) As String
         strsql = Replace(strsql, "'", "''")
         strsql = Replace(strsql, vbLf, code)
         If strsql Is Nothing Then strsql = ""
@@ -93,7 +93,7 @@ Public Class AppHelper
         sqldecode1 = strsql
     End Function
 
-    Public Shared Function sqldecode(ByVal strsql As String, ByVal code As String) As String
+    Public Shared Function sqldecode(ByVal strsql As String, Optional ByVal code As String = ChrW(3)) As String
         Dim mysql() As String, comment As Integer
         sqldecode = ""
         comment = 0 '0-false,1-true
@@ -427,9 +427,10 @@ ContinueLoop0:
                 Adapter.SelectCommand = Command
                 Adapter.Fill(dtResult)
             Else
-                Dim Conn As New OleDb.OleDbConnection(strConn)
-                Dim Command As New OleDb.OleDbCommand(Str, Conn)
-                Dim Adapter As New OleDb.OleDbDataAdapter
+                Dim factory = System.Data.Common.DbProviderFactories.GetFactory("System.Data.OleDb")
+                Dim Conn = factory.CreateConnection() : Conn.ConnectionString = strConn
+                Dim Command = Conn.CreateCommand() : Command.CommandText = Str
+                Dim Adapter = factory.CreateDataAdapter()
                 Adapter.SelectCommand = Command
                 Adapter.Fill(dtResult)
             End If

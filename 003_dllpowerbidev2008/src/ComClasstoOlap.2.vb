@@ -253,7 +253,7 @@ Partial Public Class ComClasstoOlap
                 dsv.Schema = New System.Data.DataSet
                 dsv.Schema.Locale = System.Globalization.CultureInfo.CurrentCulture
                 ' Connect to the data source to be used for the DSV.
-                Dim connection = New OleDbConnection(dsv.DataSource.ConnectionString)
+                Dim connection = System.Data.Common.DbProviderFactories.GetFactory("System.Data.OleDb").CreateConnection() : connection.ConnectionString = dsv.DataSource.ConnectionString
                 connection.Open()
 
                 ' Populating the DSV with tables requires each 
@@ -468,10 +468,10 @@ Partial Public Class ComClasstoOlap
 #End Region
 
 #Region "处理dsv的操作，添加table和relation和compupercolumn"
-    Public Sub AddTable(ByVal dsv As DataSourceView, ByVal connection As OleDbConnection, ByVal tableName As String)
+    Public Sub AddTable(ByVal dsv As DataSourceView, ByVal connection As System.Data.Common.DbConnection, ByVal tableName As String)
         Try
             Dim sql As String = "SELECT * FROM dbo." + tableName + " WHERE 1=0"
-            Dim adapter As New OleDbDataAdapter(sql, connection)
+            Dim adapter = System.Data.Common.DbProviderFactories.GetFactory("System.Data.OleDb").CreateDataAdapter() : adapter.SelectCommand = connection.CreateCommand() : adapter.SelectCommand.CommandText = sql
             Dim retrievedTables() As DataTable = adapter.FillSchema(dsv.Schema, SchemaType.Mapped, tableName)
 
             ' Get the retrieved table.
@@ -493,14 +493,14 @@ Partial Public Class ComClasstoOlap
         End Try
     End Sub
 
-    Public Sub AddComputedColumn(ByVal dsv As DataSourceView, ByVal connection As OleDbConnection, ByVal tableName As String, ByVal computedColumnName As String, ByVal expression As String)
+    Public Sub AddComputedColumn(ByVal dsv As DataSourceView, ByVal connection As System.Data.Common.DbConnection, ByVal tableName As String, ByVal computedColumnName As String, ByVal expression As String)
 
         Try
             Dim schemaTemp As DataSet = New DataSet
             schemaTemp.Locale = System.Globalization.CultureInfo.CurrentCulture
 
             Dim sql As String = "SELECT " + expression + " AS " + computedColumnName + " FROM dbo." + tableName + " WHERE 1=0"
-            Dim adapter As New OleDbDataAdapter(sql, connection)
+            Dim adapter = System.Data.Common.DbProviderFactories.GetFactory("System.Data.OleDb").CreateDataAdapter() : adapter.SelectCommand = connection.CreateCommand() : adapter.SelectCommand.CommandText = sql
             Dim retrievedTables() As DataTable = adapter.FillSchema(schemaTemp, SchemaType.Mapped, tableName)
 
             ' Get the retrieved table.

@@ -12,10 +12,10 @@ Imports Microsoft.DataTransformationServices
 Public Class sqlexec
 
     Public Shared Function executeSQLbyTran(ByVal strSQL As String, ByVal connsource As String) As String
-        Dim conn As New OleDbConnection(connsource)
-        Dim mcommand As New OleDbCommand
+        Dim conn = System.Data.Common.DbProviderFactories.GetFactory("System.Data.OleDb").CreateConnection() : conn.ConnectionString = connsource
+        Dim mcommand = conn.CreateCommand()
         conn.Open()
-        Dim blast As OleDbTransaction
+        Dim blast As System.Data.Common.DbTransaction
         blast = conn.BeginTransaction
         Try
             mcommand.CommandText = strSQL

@@ -144,7 +144,7 @@ Partial Class express
         Me.PerformLayout()
 
     End Sub
-    Friend WithEvents TextBox1 As System.Windows.Forms.TextBox
+    Public WithEvents TextBox1 As System.Windows.Forms.TextBox
     Friend WithEvents tvtype As System.Windows.Forms.TreeView
     Friend WithEvents tvitem As System.Windows.Forms.TreeView
     Friend WithEvents tvdetail As System.Windows.Forms.TreeView

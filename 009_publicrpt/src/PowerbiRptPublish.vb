@@ -314,7 +314,7 @@ Public Class PowerbiRptPublish
         Try
             ' This assumes a dot after the last backslash. Paths from FindFile always end in .rdl
             ' or .smdl.
-            Dim reportname As String = path.Substring(path.LastIndexOf("\") + 1, path.LastIndexOf(".") - path.LastIndexOf("\") - 1)
+            Dim reportname As String = System.IO.Path.GetFileNameWithoutExtension(path)
             If IsModel = False Then
                 warnings = rs.CreateReport(reportname, ReportFileItem, IsCover, definition, Nothing)
             Else

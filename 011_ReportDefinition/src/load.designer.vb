@@ -112,7 +112,7 @@ Partial Class load
         Me.tbport.Name = "tbport"
         Me.tbport.Size = New System.Drawing.Size(139, 21)
         Me.tbport.TabIndex = 22
-        Me.tbport.Text = "80"
+        Me.tbport.Text = "8085"
         '
         'Label1
         '

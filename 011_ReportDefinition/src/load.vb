@@ -83,9 +83,9 @@ Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.Event
     ''' Replaces the designer default "localhost" with this machine's name.
     ''' </summary>
     Private Sub load_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        rpservername.Text = System.Windows.Forms.SystemInformation.ComputerName.ToString
+        rpservername.Text = "127.0.0.1"
 
-        dwservername.Text = System.Windows.Forms.SystemInformation.ComputerName.ToString
+        dwservername.Text = "127.0.0.1"
 
     End Sub
     ''' <summary>

@@ -73,6 +73,18 @@ Public Class ListenerWorkerRequest
         End Using
     End Sub
 
+    Public Overrides Function GetUriPath() As String
+        Return ctx.Request.Url.AbsolutePath
+    End Function
+
+    Public Overrides Function GetFilePath() As String
+        Return ctx.Request.Url.AbsolutePath
+    End Function
+
+    Public Overrides Function GetPathInfo() As String
+        Return ""
+    End Function
+
     Public Overrides Function GetHttpVerbName() As String
         Return ctx.Request.HttpMethod
     End Function

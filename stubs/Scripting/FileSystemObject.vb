@@ -1,0 +1,130 @@
+' Stand-in for the Windows Scripting Runtime's FileSystemObject (COM "Scripting.FileSystemObject"),
+' created by name with CreateObject. Only the members the programs call, over System.IO.
+Imports System.IO
+
+Namespace Scripting
+
+    Public Class FileSystemObject
+        Public Function FileExists(path As String) As Boolean
+            Return IO.File.Exists(path)
+        End Function
+
+        Public Function FolderExists(path As String) As Boolean
+            Return Directory.Exists(path)
+        End Function
+
+        Public Function CreateFolder(path As String) As Folder
+            If Directory.Exists(path) Then Throw New IOException("File already exists: " & path)
+            Return New Folder(Directory.CreateDirectory(path))
+        End Function
+
+        Public Function GetFolder(path As String) As Folder
+            If Not Directory.Exists(path) Then Throw New DirectoryNotFoundException("Path not found: " & path)
+            Return New Folder(New DirectoryInfo(path))
+        End Function
+
+        Public Function CreateTextFile(path As String, Optional overwrite As Boolean = True) As TextStream
+            If Not overwrite AndAlso IO.File.Exists(path) Then Throw New IOException("File already exists: " & path)
+            Return New TextStream(New StreamWriter(path, False))
+        End Function
+
+        ' iomode 1 reads, 2 writes over the file, 8 appends; create makes a missing file.
+        Public Function OpenTextFile(path As String, Optional iomode As Integer = 1, Optional create As Boolean = False) As TextStream
+            If iomode = 1 Then Return New TextStream(New StreamReader(path))
+            If Not create AndAlso Not IO.File.Exists(path) Then Throw New FileNotFoundException("File not found", path)
+            Return New TextStream(New StreamWriter(path, iomode = 8))
+        End Function
+    End Class
+
+    Public Class Folder
+        Private ReadOnly info As DirectoryInfo
+
+        Friend Sub New(d As DirectoryInfo)
+            info = d
+        End Sub
+
+        Public ReadOnly Property Name As String
+            Get
+                Return info.Name
+            End Get
+        End Property
+
+        Public ReadOnly Property Path As String
+            Get
+                Return info.FullName
+            End Get
+        End Property
+
+        Public ReadOnly Property SubFolders As List(Of Folder)
+            Get
+                Return info.GetDirectories().Select(Function(d) New Folder(d)).ToList()
+            End Get
+        End Property
+
+        Public ReadOnly Property Files As List(Of File)
+            Get
+                Return info.GetFiles().Select(Function(f) New File(f)).ToList()
+            End Get
+        End Property
+    End Class
+
+    Public Class File
+        Private ReadOnly info As FileInfo
+
+        Friend Sub New(f As FileInfo)
+            info = f
+        End Sub
+
+        Public ReadOnly Property Name As String
+            Get
+                Return info.Name
+            End Get
+        End Property
+
+        Public ReadOnly Property Path As String
+            Get
+                Return info.FullName
+            End Get
+        End Property
+    End Class
+
+    Public Class TextStream
+        Private ReadOnly reader As StreamReader
+        Private ReadOnly writer As StreamWriter
+
+        Friend Sub New(r As StreamReader)
+            reader = r
+        End Sub
+
+        Friend Sub New(w As StreamWriter)
+            writer = w
+        End Sub
+
+        Public ReadOnly Property AtEndOfStream As Boolean
+            Get
+                Return reader.EndOfStream
+            End Get
+        End Property
+
+        Public Function ReadLine() As String
+            Return reader.ReadLine()
+        End Function
+
+        Public Function ReadAll() As String
+            Return reader.ReadToEnd()
+        End Function
+
+        Public Sub Write(text As String)
+            writer.Write(text)
+        End Sub
+
+        Public Sub WriteLine(Optional text As String = "")
+            writer.Write(text & vbCrLf)
+        End Sub
+
+        Public Sub Close()
+            If reader IsNot Nothing Then reader.Close()
+            If writer IsNot Nothing Then writer.Close()
+        End Sub
+    End Class
+End Namespace
