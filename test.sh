@@ -25,4 +25,15 @@ for _ in $(seq 1 50); do
 done
 sleep 1
 PACKAGES=$(dotnet nuget locals global-packages --list | sed 's/^global-packages: //')
-mono "$PACKAGES/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe" bin/Tests.dll -parallel none -noshadow
+set +e
+mono "$PACKAGES/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe" bin/Tests.dll -parallel none -noshadow 2>&1 | tee "$RUN/xunit.log"
+set -e
+# Mono may time out finalizing the test domain after the summary; the summary decides then.
+summary=$(grep -E "Total: [0-9]+, Errors: [0-9]+, Failed: [0-9]+, Skipped: [0-9]+" "$RUN/xunit.log" | tail -1 || true)
+[ -n "$summary" ] || { echo "no test summary"; exit 1; }
+total=$(sed -E 's/.*Total: ([0-9]+).*/\1/' <<<"$summary")
+errors=$(sed -E 's/.*Errors: ([0-9]+).*/\1/' <<<"$summary")
+failed=$(sed -E 's/.*Failed: ([0-9]+).*/\1/' <<<"$summary")
+skipped=$(sed -E 's/.*Skipped: ([0-9]+).*/\1/' <<<"$summary")
+echo "$((total - errors - failed - skipped)) passed, $((errors + failed)) failed"
+[ "$((errors + failed))" -eq 0 ] && [ "$total" -gt 0 ] || exit 1

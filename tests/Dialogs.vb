@@ -3,6 +3,8 @@
 Imports System.Reflection
 Imports System.Windows.Forms
 
+<Assembly: UnansweredDialogs>
+
 Public Class Dialogs
     Implements IDisposable
 
@@ -35,5 +37,39 @@ Public Class Dialogs
     Public Sub Dispose() Implements IDisposable.Dispose
         timer.Stop()
         timer.Dispose()
+    End Sub
+End Class
+
+' A dialog that no test answers would stop the whole run: every test starts a watch that cancels a
+' modal dialog left open for 20 seconds (the test then fails on what it expected instead of hanging).
+<AttributeUsage(AttributeTargets.Assembly)>
+Public Class UnansweredDialogsAttribute
+    Inherits Xunit.Sdk.BeforeAfterTestAttribute
+
+    Private Shared watcher As Threading.Thread
+    Private Shared ReadOnly openSince As New Dictionary(Of Form, Date)
+
+    Public Overrides Sub Before(methodUnderTest As MethodInfo)
+        If watcher IsNot Nothing Then Return
+        watcher = New Threading.Thread(AddressOf Watch) With {.IsBackground = True}
+        watcher.Start()
+    End Sub
+
+    Private Shared Sub Watch()
+        Do
+            Threading.Thread.Sleep(1000)
+            Try
+                For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
+                    If Not f.Modal Then Continue For
+                    If Not openSince.ContainsKey(f) Then openSince(f) = Now
+                    If (Now - openSince(f)).TotalSeconds > 20 Then
+                        Console.Error.WriteLine("unanswered dialog cancelled: " & f.Text)
+                        openSince.Remove(f)
+                        f.BeginInvoke(Sub() f.DialogResult = DialogResult.Cancel)
+                    End If
+                Next
+            Catch ex As Exception
+            End Try
+        Loop
     End Sub
 End Class

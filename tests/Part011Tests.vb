@@ -189,15 +189,19 @@ Public Class Part011Tests
         Dim saved = IO.Path.Combine(IO.Path.GetTempPath(), "t011_" & Guid.NewGuid().ToString("N") & ".rdl")
         Using d As New Modals(Function(m)
                                   Dim dlg = CType(GetType(reportdesign).GetField("_saveReportDialog", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(c), SaveFileDialog)
-                                  If m.Text.Contains("成功下载") OrElse dlg Is Nothing OrElse dlg.FileName = saved Then Return False
-                                  dlg.FileName = saved
-                                  Return False
+                                  If dlg Is Nothing OrElse m.Text.Contains("温馨提示") Then Return False
+                                  ' Mono's file dialog: type the name and press its Save button.
+                                  Dim field = Function(n As String) GetType(FileDialog).GetField(n, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(dlg)
+                                  CType(field("fileNameComboBox"), ComboBox).Text = saved
+                                  CType(field("openSaveButton"), Button).PerformClick()
+                                  Return True
                               End Function)
             Run(c, "下载ToolStripMenuItem_Click")
             Assert.Contains("成功下载", d.All)
         End Using
         Assert.Equal(PowerbiRptModify.LoadReportDefinition(PowerbiRptModify.public_rs2010, Nothing, folder & "/r1")(0), IO.File.ReadAllText(saved))
         Assert.Contains("<Report", IO.File.ReadAllText(saved))
+        IO.File.Delete(saved)
         ' 查看属性: a tab listing the item's properties.
         Run(c, "查看属性ToolStripMenuItem_Click")
         Dim page = TabControl(c).SelectedTab
@@ -365,6 +369,7 @@ Public Class Part011Tests
         Assert.Contains("up1", Names(folder))
         Assert.Contains("up2", Names(folder))
         Assert.Equal(1, Node(c, folder & "/up2").ImageIndex)
+        IO.Directory.Delete(local, True)
         c.Dispose()
     End Sub
 
@@ -375,16 +380,12 @@ Public Class Part011Tests
         Dim folder = Seed("view")
         Run(c, "刷新ToolStripMenuItem_Click")
         SelectNode(c, folder & "/r1")
-        ' The browser control has no engine on Mono and the stand-in renders nothing: the page's
+        ' The console opens a browser window on the report server's page of the report. Mono's
+        ' browser control has no engine here and the stand-in renders no reports: the page's
         ' address is what the console decides.
         Dim before = Application.OpenForms.OfType(Of browseIE)().ToList()
-        Try
-            Run(c, "browse_Click")
-        Catch ex As Exception
-        End Try
-        Dim b = Application.OpenForms.OfType(Of browseIE)().Except(before).FirstOrDefault()
-        Dim expected = "http://127.0.0.1:8085/ReportServer?" & Web.HttpUtility.UrlEncode(folder & "/r1").Replace("_", "%5f")
-        If b Is Nothing Then b = New browseIE(Url.Substring(0, Url.Length - 1), folder & "/r1")
+        Run(c, "browse_Click")
+        Dim b = Application.OpenForms.OfType(Of browseIE)().Except(before).Single()
         Assert.Equal("http://127.0.0.1:8085/ReportServer?%2f" & folder.Substring(1) & "%2fr1", b.url)
         b.Dispose()
         c.Dispose()

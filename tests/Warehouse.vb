@@ -20,11 +20,13 @@ Public Class Warehouse
     End Function
 
     ' A new empty database; with schema, the warehouse tables and the rows init.sql ships.
-    Public Sub New(prefix As String, Optional schema As Boolean = True)
-        Name = prefix & "_" & Guid.NewGuid().ToString("N").Substring(0, 8)
-        Dim err = sqlexec.executeSQLbyTran2("create database [" & Name & "]", OleDb("master"))
-        If err <> "" Then Throw New Exception(err)
+    ' With fixed, the database is named prefix (a name the programs use) and kept if it exists.
+    Public Sub New(prefix As String, Optional schema As Boolean = True, Optional fixed As Boolean = False)
+        Name = If(fixed, prefix, prefix & "_" & Guid.NewGuid().ToString("N").Substring(0, 8))
         Conn = OleDb(Name)
+        Dim err = sqlexec.executeSQLbyTran2("create database [" & Name & "]", OleDb("master"))
+        If fixed AndAlso err.Contains("already exists") Then Return
+        If err <> "" Then Throw New Exception(err)
         If schema Then
             For Each script In {"initdw.sql", "init.sql"}
                 err = sqlexec.executeSQLbyTran2(IO.File.ReadAllText(SourceFile("008_PowerBIDev/src/" & script)), Conn)

@@ -295,7 +295,7 @@ Public Class ComClasstoMeta
                     sql = sql & " numeric_scale as fscale,case when INSTR(extra,'auto_increment')>0 then 1 else 0 end as fisidentity,"
                     sql = sql & " case when INSTR(extra,'auto_increment')>0 then 1 else 0 end as fseedvalue,"
                     sql = sql & " case when INSTR(extra,'auto_increment')>0 then 1 else 0 end as fincrevalue"
-                    sql = sql & " from information_schema.columns where table_name='" & rs("fname").Value & "'"
+                    sql = sql & " from information_schema.columns where table_name='" & rs("fname").Value & "' and table_schema='" & databasename & "'"
                     dt = pub.GetTable(connstr, sql, ftype)
                     sql = "delete from t_fields where ftableid =" & rs("fid").Value
                     sql = sql + ""
@@ -522,7 +522,7 @@ Public Class ComClasstoMeta
                     sql = "select * from information_schema.tables where table_type='BASE TABLE' and table_schema='" & databasename & "' and table_name = '" & tablename & "'"
                     If sqlexec.hasrecord(sql, conndest, sourcetype) = 1 Then
                         IsCreateTable = False
-                        sql = "select column_name as fname from information_schema.columns where table_name='" & tablename & "'"
+                        sql = "select column_name as fname from information_schema.columns where table_name='" & tablename & "' and table_schema='" & databasename & "'"
                         Dim dt As DataTable = pub.GetTable(conndest, sql, sourcetype)
                         Dim ignores As String = ""
                         For i As Integer = 0 To dt.Rows.Count - 1
@@ -603,7 +603,7 @@ Public Class ComClasstoMeta
                             rs1.MoveNext()
                         End While
                         ignores = ignores.Trim(",")
-                        sql = "select column_name as fname from information_schema.columns where table_name='" & tablename & "'"
+                        sql = "select column_name as fname from information_schema.columns where table_name='" & tablename & "' and table_schema='" & databasename & "'"
                         sql = sql & " and column_name not in (" & ignores & ")"
                         Dim dt1 As DataTable = pub.GetTable(conndest, sql, sourcetype)
                         sql1 = "ALTER TABLE " & tablename & vbCrLf & " drop column "
@@ -659,7 +659,7 @@ Public Class ComClasstoMeta
                     End If
                 Else
                     sql = "drop view if exists " & rs("fname").Value
-                    sql = sql + ""
+                    sql = sql + vbCrLf + "go" + vbCrLf
                     sql = sql & pub.sqldecode(rs("fscript").Value)
                     Me.errcode = sqlexec.executeSQLbyTranmysql(sql, conndest, sourcetype)
                     If Me.errcode <> "" Then
@@ -1030,7 +1030,7 @@ Public Class ComClasstoMeta
                 Else
                     sql = "IF  EXISTS (SELECT * FROM dbo.sysobjects WHERE id = OBJECT_ID(N'[dbo].[" & rs("fname").Value & "]') AND OBJECTPROPERTY(id, N'IsView') = 1)"
                     sql = sql & " DROP VIEW [dbo].[" & rs("fname").Value & "] "
-                    sql = sql + ""
+                    sql = sql + vbCrLf + "go" + vbCrLf
                     sql = sql & pub.sqldecode(rs("fscript").Value)
                     Me.errcode = sqlexec.executeSQLbyTran1(sql, conndest)
                     If Me.errcode <> "" Then

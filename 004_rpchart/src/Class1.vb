@@ -412,7 +412,7 @@ End Class
 ''' Project-wide shared state. Every instance of the control sees the same values, so writes from
 ''' one chart affect all others.
 ''' </summary>
-Module Module1
+Public Module Module1
     Public connsource As String
     Public dwname As String
     Public tablename As String

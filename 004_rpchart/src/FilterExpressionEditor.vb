@@ -11,6 +11,12 @@ Public Class FilterExpressionEditor
     Inherits Drawing.Design.UITypeEditor
     Public Shared treenode As New TreeNode
     Public Shared datasetname As String
+    ' Callers that hold the report editor (014) hand it over; its report tree is the one to browse.
+    Public Shared WriteOnly Property modify_object As Object
+        Set(value As Object)
+            If value IsNot Nothing Then treenode = value.reportnode
+        End Set
+    End Property
     ''' <summary>
     ''' The text left in the box after showvalue returns becomes the new value. An unchanged box
     ''' returns the old value.

@@ -202,4 +202,10 @@ Public Class PowerbiPublicForm
         ' none gives {""}. A name that contains a comma is split into pieces.
         Return Split(filename, ",")
     End Function
+    ' The region a tablix_detail edits (013): value cells, value headers, row headers.
+    Public Enum modifytype
+        数值
+        数值标题
+        行标题
+    End Enum
 End Class

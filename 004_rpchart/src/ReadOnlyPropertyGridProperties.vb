@@ -17,6 +17,7 @@ Public Class ReadOnlyPropertyGridProperties
         Dim fld As FieldInfo = attributeType.GetField("isReadOnly", _
             (System.Reflection.BindingFlags.NonPublic Or _
             (System.Reflection.BindingFlags.Instance Or System.Reflection.BindingFlags.CreateInstance)))
+        If fld Is Nothing Then fld = attributeType.GetField("<IsReadOnly>k__BackingField", BindingFlags.Instance Or BindingFlags.NonPublic) ' Mono's name
         ' The property should declare its own ReadOnlyAttribute. Without one, the indexer returns
         ' the shared default instance, and writing it affects every property using that default.
         fld.SetValue(attrs(attributeType), [readOnly])
@@ -28,6 +29,7 @@ Public Class ReadOnlyPropertyGridProperties
         Dim attrs As AttributeCollection = props(propertyName).Attributes
         Dim fld As FieldInfo = attributeType.GetField("browsable", _
         System.Reflection.BindingFlags.Instance Or System.Reflection.BindingFlags.NonPublic)
+        If fld Is Nothing Then fld = attributeType.GetField("<Browsable>k__BackingField", BindingFlags.Instance Or BindingFlags.NonPublic) ' Mono's name
         ' The same rule applies here: declare Browsable on the property so the shared default
         ' instance is not changed.
         fld.SetValue(attrs(attributeType), visible)

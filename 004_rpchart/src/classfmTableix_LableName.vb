@@ -61,4 +61,8 @@ Public Class classfmTableix_LableName
             _编辑值 = value
         End Set
     End Property
+    ' 013's label dialog names each row by 标签 where this one uses 参数名.
+    <Category("B定义标签")>
+    <Browsable(True)>
+    Public Property 标签 As String
 End Class

@@ -328,9 +328,9 @@ Module Module1
                     errcode = ""
 
                     errcode = dl.createdtsx(conndest, path, fnam, fproid, fautogen, True, "", True)
-                    ' Only text containing this marker counts as failure. Any other returned text
-                    ' is discarded.
-                    If errcode.IndexOf("运行发生如下错误") < 0 Then
+                    ' Only text reporting a package error counts as failure. Any other returned
+                    ' text is discarded.
+                    If errcode.IndexOf("发生错误") < 0 Then
                         errcode = ""
                     End If
                     errcode1 = errcode1 & "  错误信息:" & errcode & vbCrLf

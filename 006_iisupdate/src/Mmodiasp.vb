@@ -10,14 +10,14 @@ Module Mmodiasp
         Dim root = fs.GetFolder(destdir)
         Dim subf = root.SubFolders
         Dim allf = root.Files
-        SetAttr(destdir, vbNormal)
+        SetAttr(root.Path, vbNormal)
         Dim f1, allfiles, linedata, textfile
         Dim html, html1, str
         For Each allfiles In allf
             ' Clearing the attributes removes read-only so that the write opens below succeed.
             ' Every file in the folder is reset, whether or not it is edited.
             SetAttr(root.Path, vbNormal)
-            SetAttr(root.Path & "\" & allfiles.name, vbNormal)
+            SetAttr(allfiles.Path, vbNormal)
             ' connvb.asp is excluded because its own block rewrites it whole. connasp.asp is not
             ' excluded, so it is edited here and then overwritten below, and only the later
             ' content survives.
@@ -135,7 +135,7 @@ Module Mmodiasp
             root = fs.GetFolder(f1.path)
             allf = root.Files
             For Each allfiles In allf
-                SetAttr(f1.path & "\" & allfiles.name, vbNormal)
+                SetAttr(allfiles.Path, vbNormal)
                 If (Right(allfiles.name, 4) = ".asp" Or Right(allfiles.name, 5) = ".aspx") And allfiles.name <> "connvb.asp" And allfiles.name <> "index.asp" Then
                     '把连接字符串替换掉。
                     linedata = f1.path & "\" & allfiles.name

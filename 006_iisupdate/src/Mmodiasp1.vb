@@ -8,9 +8,9 @@ Module Mmodiasp1
         Dim SourceFiles
         SourceFiles = d.Files
 
-        SetAttr(destdir, vbNormal)
+        SetAttr(d.Path, vbNormal)
         For Each f In SourceFiles
-            SetAttr(d.Path & "\" & f.Name, vbNormal)
+            SetAttr(f.Path, vbNormal)
             If f.Name = "default.inc" Then
                 flogfile = d.Path & "\" & f.Name
 

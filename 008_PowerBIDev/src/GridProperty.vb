@@ -127,9 +127,9 @@ Public Class ReadOnlyPropertyGridProperties
         ' NullReferenceException.
         Dim pdc As PropertyDescriptorCollection = TypeDescriptor.GetProperties(obj)
         Dim a As AttributeCollection = pdc(propertyName).Attributes
-        ' The private field name "isReadOnly" must match the framework's own. If it does not,
-        ' GetField returns Nothing and SetValue throws.
+        ' The private field is "isReadOnly" on .NET and "<IsReadOnly>k__BackingField" on Mono.
         Dim fld As Reflection.FieldInfo = t.GetField("isReadOnly", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.CreateInstance)
+        If fld Is Nothing Then fld = t.GetField("<IsReadOnly>k__BackingField", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
         ' The change is made on the attribute object the collection holds, so it affects every
         ' descriptor that shares that instance. It does not affect obj alone. The grid must be
         ' refreshed to show it.
@@ -142,8 +142,9 @@ Public Class ReadOnlyPropertyGridProperties
         Dim t As Type = GetType(BrowsableAttribute)
         Dim pdc As PropertyDescriptorCollection = System.ComponentModel.TypeDescriptor.GetProperties(obj)
         Dim a As AttributeCollection = pdc(propertyName).Attributes
-        ' If the field name differs, GetField returns Nothing and the SetValue call below fails.
+        ' The private field is "browsable" on .NET and "<Browsable>k__BackingField" on Mono.
         Dim fld As Reflection.FieldInfo = t.GetField("browsable", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
+        If fld Is Nothing Then fld = t.GetField("<Browsable>k__BackingField", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
         fld.SetValue(a(t), visible)
     End Sub
 End Class

@@ -524,7 +524,7 @@ Partial Public Class frmmain
                 aNode = desknode.Nodes.Add("生成报告", "生成报告")
                 aNode.ImageKey = "olap.ico"
             End If
-            If node.Text = "桌面展示元数据" Then
+            If node.Text = "OLAP桌面展示元数据" Then
                 node.Nodes.Clear()
                 node.Expand()
                 tvwmenu_insertdesk(conndw, node, projid)

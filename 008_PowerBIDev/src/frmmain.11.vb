@@ -107,7 +107,7 @@ Partial Public Class frmmain
          End If
 
          ' The SQL task branch only checks that the statement runs and shows no rows.
-         errcode = executeSQLtest(sqltext, conndw)
+         errcode = executeSQLtest(sqltext, connstr)
 
          If errcode <> "" Then
             TipMsg(errcode, Tips.错误)
@@ -421,7 +421,7 @@ Partial Public Class frmmain
       End If
       Dim fserver As String
       Dim fdb As String
-      fserver = fserver
+      fserver = paramtable("select fserver from t_olap where fid=@p1", olapid).Rows(0)(0).ToString()
       strsql = "select fname from t_olap where fid=" & olapid
       fdb = getsqlvalue(strsql, conndw, "string")
 

@@ -28,7 +28,7 @@ Partial Public Class frmmain
     Private Sub PopulateNode(ByVal node As TreeNode)
         iscontinue = True
         ' The first child must be the placeholder. A node without children makes this throw.
-        tvwcube.Nodes.Remove(node.Nodes(0))
+        node.Nodes(0).Remove()
 
         Dim oTreeNode As Object =
          oGetAssociatedObject(node)

@@ -24,7 +24,7 @@ Partial Public Class frmmain
         Dim curconn As New ADODB.Connection
         curconn.Open(conndw)
         Call SelectTabPages(Me.TabPage角色授权)
-        角色_成员类型 = Split("选择成员,取消选择成员", ",")
+        __角色_成员类型 = Split("选择成员,取消选择成员", ",")
 
         Dim rs As ADODB.Recordset
         Dim rs1 As ADODB.Recordset

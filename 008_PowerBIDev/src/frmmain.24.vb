@@ -171,6 +171,7 @@ Partial Public Class frmmain
 
         strsql = "select fname from t_olap where fid=" & olapid
         fname = getsqlvalue(strsql, conndw, "string")
+        fdesc = paramtable("select fserver from t_olap where fid=@p1", olapid).Rows(0)(0).ToString()
         Me.Cursor = Cursors.WaitCursor
         ' oldrolename is passed so the OLAP side can locate the role under its previous name.
         errcode = powerbi.updaterole(fname, fdesc, olapid, conndw, 1, oldrolename, roleid)

@@ -39,7 +39,7 @@ Partial Public Class frmmain
             Else
                 If errcode = "0" Then
                     strsql = "create database [" & Replace(DataBaseName, "]", "]]") & "]"
-                    errcode = executeSQLbyTran1(strsql, conndw)
+                    errcode = executeSQLbyTran2(strsql, conndw)
                     If errcode <> "" Then
                         TipMsg(errcode, Tips.错误)
                         Exit Sub

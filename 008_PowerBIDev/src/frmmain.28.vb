@@ -166,12 +166,12 @@ Partial Public Class frmmain
                 If errcode <> "" Then
                     TipMsg(errcode, pub.Tips.错误)
                 Else
-                    strsql = String.Format("update t_dimhierlevel set fname_e='{0}' where fid={1}", Replace(my层次结构信息.英文名称, "'", "''"), dimhierlevelid)
+                    strsql = String.Format("update t_dimhier set fname_e='{0}' where fid={1}", Replace(my层次结构信息.英文名称, "'", "''"), dimhierid)
                     errcode = executeSQLbyTran1(strsql, conndw)
                     If errcode <> "" Then
                         TipMsg(errcode, pub.Tips.错误)
                     Else
-                        strsql = String.Format("update t_dimhierlevel set fdesc='{0}' where fid={1}", Replace(my层次结构信息.说明, "'", "''"), dimhierlevelid)
+                        strsql = String.Format("update t_dimhier set fdesc='{0}' where fid={1}", Replace(my层次结构信息.说明, "'", "''"), dimhierid)
                         errcode = executeSQLbyTran1(strsql, conndw)
                         If errcode <> "" Then
                             TipMsg(errcode, pub.Tips.错误)

@@ -39,6 +39,8 @@ Partial Public Class frmmain
         icoFolderClosed = 22
         icoFolderOpened = 23
         icoExample = 24
+        icoHierarchyCube = 25
+        icoMember1 = 26
     End Enum
 
 

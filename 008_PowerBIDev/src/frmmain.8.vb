@@ -172,7 +172,7 @@ Partial Public Class frmmain
         End If
         Me.Cursor = Cursors.WaitCursor
         ' The package is identified by theme name and project, not by themeid.
-        errcode = dll2meta.createdtsx(conndw, dirname, dtsxname, projid, ftype, pwd)
+        errcode = dll2meta.createdtsx(conndw, dirname, dtsxname, projid, ftype, False, pwd)
         Me.Cursor = Cursors.Default
         If errcode <> "" Then
             TipMsg(errcode, Tips.错误)

@@ -8,7 +8,6 @@ Class frmrpt_format
     Dim v_username(1000) As String
     Dim v_Tdestdataname(1000) As String
     Dim changed As Boolean
-    Dim reportconnstr As String
 #End Region
 
     Public pixX As Integer

@@ -210,7 +210,7 @@ Public Class frmrpt_right
 
     End Sub
 
-    Private Sub btnSave_Click()
+    Private Sub btnSave_Click() Handles btnSave.Click
         Dim sqlprojrole As String
         Dim connection As Connection
         Dim rs As Recordset

@@ -47,7 +47,7 @@ Partial Public Class PowerbiRptModify
         Dim radialgauge As RadialGauge
         Dim linearagagugauges As LinearGauge
         Dim report As Report
-        report = LoadReportDefinition(path & "\sample.rdl")
+        report = LoadReportDefinition(IO.Path.Combine(path, "sample.rdl"))
         For i As Integer = 0 To report.Body.ReportItems.Count - 1
             Dim textboxname As New List(Of Object)
             Dim chartname As New List(Of Object)

@@ -312,8 +312,8 @@ Public Class PowerbiRptPublish
             Console.WriteLine(e.Message)
         End Try
         Try
-            ' This assumes a dot after the last backslash. Paths from FindFile always end in .rdl
-            ' or .smdl.
+            ' The item name is the file name without its extension ("Sales" for a path ending in
+            ' Sales.rdl). Paths from FindFile always end in .rdl or .smdl.
             Dim reportname As String = System.IO.Path.GetFileNameWithoutExtension(path)
             If IsModel = False Then
                 warnings = rs.CreateReport(reportname, ReportFileItem, IsCover, definition, Nothing)

@@ -15,9 +15,9 @@ Public Class DatasetFilterEditor
         Dim fm As fmTableix_filter
 
         ' ob1 needs at least three elements. ob1(0) is late-bound, and when it has entries its
-        ' items 1 and 2 are passed on.
+        ' item 1, the dataset name, is passed on as the dataset.
         If ob1(0).count > 0 Then
-            fm = New fmTableix_filter(modify_object1, Me1, ob1(2), ob1(0).item(1), ob1(0).item(2))
+            fm = New fmTableix_filter(modify_object1, Me1, ob1(2), Nothing, ob1(0).item(1))
         Else
             fm = New fmTableix_filter(modify_object1, Me1, ob1(2), Nothing, Nothing)
         End If

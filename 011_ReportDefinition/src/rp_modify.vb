@@ -232,6 +232,25 @@ Public Class rp_modify
                             selectnode.Tag = variablelist
                         End If
                     End If
+                ElseIf selectnode.Parent.Text = "主体" Then
+                    ' Body items open in their editors, joined as the editors above are.
+                    Dim rpbody As Object = Nothing
+                    If selectnode.Tag.item(0).item(0) = "Chart" Then
+                        rpbody = New rp_modify_chart(Me, selectnode.Tag, TreeView1.SelectedNode, reportNode)
+                    ElseIf selectnode.Tag.item(0).item(0) = "Tablix" Then
+                        rpbody = New rp_modify_tablix(public_rs2005, public_rs2010, Me, selectnode.Tag, TreeView1.SelectedNode, reportNode)
+                    ElseIf selectnode.Tag.item(0).item(0) = "GaugePanel" Then
+                        rpbody = New rp_modify_gaugepanel(Me, selectnode.Tag, TreeView1.SelectedNode, reportNode)
+                    Else
+                        Exit Sub
+                    End If
+                    For Each eachobject As TabPage In tabcontrol.TabPages
+                        If eachobject.Tag Is selectnode.Tag Then
+                            tabcontrol.SelectedTab = eachobject
+                            Exit Sub
+                        End If
+                    Next
+                    birptweb.loadobject(tabcontrol, rpbody, selectnode.Text, selectnode.Tag)
                 Else
                     Exit Sub
                 End If

@@ -239,6 +239,7 @@ Public Class rp_modify_datasets
                 public_rpt.PowerbiRptModify.PublishReportDefinition(object1.rs, report, object1.reportpath)
                 '重新加载dataset
                 object1.report = report
+                object1.datasetsList = public_rpt.PowerbiRptModify.readDataSets(report)
                 Dim datasets11 As List(Of Object)
                 datasets11 = public_rpt.PowerbiRptModify.readDataSets(report)
                 Dim datasetsnode As New List(Of Object)

@@ -98,13 +98,13 @@ Public Class tablix_detail
         If listobject Is Nothing Then
             listobject = getlist()
         End If
-        Dim texbox As detail_textbox = New detail_textbox(modify_object, node, reportnode, listobject, fvalue, dataset)
+        Dim texbox As detail_textbox = New detail_textbox(modify_object, tablixname, listobject, fvalue, dataset)
         Me.GlacialList1.Items(Me.GlacialList1.Items.Count - 1).SubItems(columnsnum).Control = texbox
     End Sub
     Public Function getlist() As List(Of Object)
         Dim list_all As New List(Of Object)
         ' With As New, each name gets its own list. The returned list is objectlist, an empty
-        ' list, then exprlist, whose item(0).item(0).item(0) is the empty text slot.
+        ' list, exprlist, whose item(0).item(0).item(0) is the empty text slot, then the cell style.
         Dim objectlist, objectlistlist, exprlist, stylelist1, stylelist2 As New List(Of Object)
         Dim tablixlist, tablixrowlist As New Style
         objectlist.Add("Textbox")
@@ -121,6 +121,7 @@ Public Class tablix_detail
         list_all.Add(objectlist)
         list_all.Add(objectlistlist)
         list_all.Add(exprlist)
+        list_all.Add(tablixlist) ' the cell style, which modifybody_tablix_detail reads as item 3
         Return list_all
     End Function
     Public Sub adddetailsrows(ByVal node As TreeNode, ByVal repotnode As TreeNode, ByVal fvalue As String)
@@ -131,7 +132,7 @@ Public Class tablix_detail
         Me.GlacialList1.Items.Add(Me.GlacialList1.Items.Count.ToString)
         For i As Integer = 1 To Me.GlacialList1.Columns.Count - 1 Step 1
             Dim listobject = getlist()
-            Dim texbox As detail_textbox = New detail_textbox(modify_object, node, repotnode, listobject, Nothing, dataset)
+            Dim texbox As detail_textbox = New detail_textbox(modify_object, tablixname, listobject, Nothing, dataset)
             Me.GlacialList1.Items(Me.GlacialList1.Items.Count - 1).SubItems(i).Control = texbox
         Next
 
@@ -156,7 +157,7 @@ Public Class tablix_detail
         For i = 1 To Me.GlacialList1.Items.Count - 1 Step 1
             Dim listobject = getlist()
 
-            Dim texbox As detail_textbox = New detail_textbox(modify_object, node, treenode, listobject, Nothing, dataset)
+            Dim texbox As detail_textbox = New detail_textbox(modify_object, tablixname, listobject, Nothing, dataset)
             Me.GlacialList1.Items(i).SubItems(Me.GlacialList1.Columns.Count - 1).Control = texbox
         Next
 

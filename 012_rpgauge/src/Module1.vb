@@ -2,7 +2,7 @@
 ''' Module members are process-wide, so every form shares one copy of each value, and setting one
 ''' replaces it for all readers.
 ''' </summary>
-Module Module1
+Public Module Module1
     Public connsource As String
     Public dwname As String
     Public tablename As String

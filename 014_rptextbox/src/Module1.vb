@@ -5,7 +5,7 @@ Imports public_rpt.ReportService2005
 ''' Module members are one copy per process, shared by every control and form in the namespace. A
 ''' value set for one report or table stays until something overwrites it.
 ''' </summary>
-Module Module1
+Public Module Module1
 
     Public connsource As String
 

@@ -734,8 +734,8 @@ expand_err:
                     'MDX likes unique names like [Store].[All Stores] with no trailing dots
                     'It's a pain trying to figure out which class has what name, as well
                     With nodChild
-                        .ImageIndex = imgIcons.icoDim
-                        .SelectedImageIndex = imgIcons.icoDim
+                        .ImageIndex = imgIcons.icoDimension
+                        .SelectedImageIndex = imgIcons.icoDimension
                         .Tag = oDimension.UniqueName
                         'Place a dummy child below this node, so that it'll get expandable
                         AddDummyChild(nodChild)
@@ -752,8 +752,8 @@ expand_err:
                     'MDX likes unique names like [Store].[All Stores] with no trailing dots
                     'It's a pain trying to figure out which class has what name, as well
                     With nodChild
-                        .ImageIndex = imgIcons.icoHier
-                        .SelectedImageIndex = imgIcons.icoHier
+                        .ImageIndex = imgIcons.icoHierarchy
+                        .SelectedImageIndex = imgIcons.icoHierarchy
                         .Tag = oHier.UniqueName
                         'Place a dummy child below this node, so that it'll get expandable
                         AddDummyChild(nodChild)

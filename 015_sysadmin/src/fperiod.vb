@@ -59,7 +59,7 @@ Public Class fperiod
 
         ' Maps a period code to its radio index: 6 goes to option 4, 12 to option 5, -1 to option
         ' 6, -2 to option 7. A code outside this list leaves the previous option checked.
-        Select Case M_admin.period
+        Select Case Val(M_admin.period)
             Case 0
                 Option1(0).Checked = True
             Case 1
@@ -218,7 +218,7 @@ Public Class fperiod
                 Tpassword.Text = Trim(RST.Fields(4).Value.ToString)
                 M_admin.period = Trim(RST.Fields(5).Value.ToString)
 
-                Select Case M_admin.period
+                Select Case Val(M_admin.period)
                     Case 0
                         Option1(0).Checked = True
                     Case 1

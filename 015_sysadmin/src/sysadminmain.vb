@@ -69,7 +69,7 @@ Friend Class sysadminmain
 				i = CShort(i)
 				' The module stays enabled while fewer than i days have passed since jsts. With i
 				' = 90 it is enabled at 89 days and disabled at 90.
-				If (i - DateDiff("day", jsts, tian)) > 0 Then
+				If (i - DateDiff("d", jsts, tian)) > 0 Then
 					m_budget.Enabled = True
 				Else
 					m_budget.Enabled = False
@@ -86,7 +86,7 @@ Friend Class sysadminmain
 
                 i = Mid(kb, InStr(kb, "MC") + 3, InStr(InStr(kb, "MC"), kb, "-") - InStr(kb, "MC") - 3)
                 i = CShort(i)
-                If (i - DateDiff("day", jsts, tian)) > 0 Then
+                If (i - DateDiff("d", jsts, tian)) > 0 Then
                     mcxo.Enabled = True
                 Else
                     mcxo.Enabled = False
@@ -99,7 +99,7 @@ Friend Class sysadminmain
 
                 i = Mid(kb, InStr(kb, "RT") + 3, InStr(InStr(kb, "RT"), kb, "-") - InStr(kb, "RT") - 3)
                 i = CShort(i)
-                If (i - DateDiff("day", jsts, tian)) > 0 Then
+                If (i - DateDiff("d", jsts, tian)) > 0 Then
                     report.Enabled = True
 				Else
                     report.Enabled = False

@@ -76,7 +76,7 @@ Public Class AdomdConnection
         _cubes = Nothing
     End Sub
 
-    ''' <summary>The cubes; a database dimension is also found by name as the cube "$name".</summary>
+    ''' <summary>The cubes, then the database dimensions as the cubes "$name".</summary>
     Public ReadOnly Property Cubes As CubeCollection
         Get
             If _db Is Nothing Then Throw New InvalidOperationException("The connection is not open.")
@@ -147,8 +147,9 @@ End Class
 Public Class CubeCollection
     Inherits AdomdList(Of CubeDef)
     Private ReadOnly _dimensionCubes As List(Of CubeDef)
+    ''' <summary>Enumerates the cubes, then the dimension cubes ("$name").</summary>
     Friend Sub New(ByVal items As List(Of CubeDef), ByVal dimensionCubes As List(Of CubeDef))
-        MyBase.New(items)
+        MyBase.New(New List(Of CubeDef)(items.Concat(dimensionCubes)))
         _dimensionCubes = dimensionCubes
     End Sub
     Default Public Overloads ReadOnly Property Item(ByVal name As String) As CubeDef

@@ -164,7 +164,10 @@ Namespace Global.Microsoft.SqlServer.Dts.Runtime
 
         ' ---- load ----
         Function Load(fileName As String, password As String) As Package
-            Dim root = XDocument.Load(fileName).Root
+            Dim root As XElement
+            Using f = IO.File.OpenRead(fileName) ' a path, not a URI (a "\" in the name stays part of it, as SaveToXml wrote it)
+                root = XDocument.Load(f).Root
+            End Using
             If root Is Nothing OrElse root.Name.LocalName <> "Package" Then Throw New FormatException("""" & fileName & """ is not a package file of this stand-in.")
             Dim pkg As New Package()
             pkg.ID = A(root, "ID", pkg.ID)

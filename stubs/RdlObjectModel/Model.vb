@@ -246,7 +246,16 @@ Namespace Microsoft.ReportingServices.RdlObjectModel
         Public Property BackgroundGradientType As ReportExpression(Of BackgroundGradients)
         Public Property FontStyle As ReportExpression(Of FontStyles)
         Public Property FontFamily As ReportExpression
+        ' Left out, FontSize is RDL's default 10pt (a font of size 0 cannot be made).
         Public Property FontSize As ReportExpression(Of ReportSize)
+            Get
+                Return If(m_fontSize.IsSet, m_fontSize, ReportExpression(Of ReportSize).Unset(New ReportSize(10, SizeTypes.Point)))
+            End Get
+            Set(v As ReportExpression(Of ReportSize))
+                m_fontSize = v
+            End Set
+        End Property
+        Private m_fontSize As ReportExpression(Of ReportSize)
         Public Property FontWeight As ReportExpression(Of FontWeights)
         Public Property TextDecoration As ReportExpression(Of TextDecorations)
         Public Property Color As ReportExpression(Of ReportColor)

@@ -425,6 +425,13 @@ Namespace Microsoft.ReportingServices.RdlObjectModel
             End Get
         End Property
 
+        ' The value RDL gives an element left out: read back, never written.
+        Friend Shared Function Unset(value As T) As ReportExpression(Of T)
+            Dim r As New ReportExpression(Of T)
+            r.m_value = value
+            Return r
+        End Function
+
         Public Overrides Function ToString() As String
             If m_expression IsNot Nothing Then Return m_expression
             Return RdlText.Format(m_value)

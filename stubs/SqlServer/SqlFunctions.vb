@@ -32,7 +32,7 @@ Public Module SqlFunctions
         For Each c In name.ToLowerInvariant()
             h = (h Xor CUInt(AscW(c))) * 16777619UL And &HFFFFFFFFUL
         Next
-        Return CLng(h And &HFFFFFFFUI) * 4 + If(type = "view", 2, 1)
+        Return CLng(h And &HFFFFFFFUI) * 4 + If(type = "view", 2, If(type = "procedure", 3, 1))
     End Function
 
     Public Function ToNumber(v As Object, ByRef result As Object) As Boolean
@@ -130,7 +130,9 @@ Public Module SqlFunctions
                     d = Math.Round(d, sc, MidpointRounding.AwayFromZero)
                 End If
                 Return d
-            Case "datetime", "smalldatetime", "date", "datetime2", "time"
+            Case "datetime", "smalldatetime"
+                Return DateTimeText(v, baseType = "smalldatetime")
+            Case "date", "datetime2", "time"
                 Dim d As Date
                 If Not ToDate(v, d) Then Throw New SqlErr(241, "Conversion failed when converting date and/or time from character string.")
                 If baseType = "date" Then Return d.ToString("yyyy-MM-dd", Inv)
@@ -225,6 +227,29 @@ Public Module SqlFunctions
             Case 2 : Return New Date(d.Year, d.Month, d.Day, d.Hour, d.Minute, 0)
             Case Else : Return New Date(d.Year, d.Month, d.Day, d.Hour, 0, 0)
         End Select
+    End Function
+
+    ' A value converted to datetime (or smalldatetime) as SQL Server converts it, in the form the
+    ' stand-in stores datetime values in. '' is 1900-01-01; an eight-digit number is the yyyymmdd
+    ' text that SQLite's numeric column affinity turned into a number.
+    Public Function DateTimeText(v As Object, Optional small As Boolean = False) As String
+        Dim d As Date
+        Dim ok As Boolean
+        Try
+            If TypeOf v Is String AndAlso CStr(v).Trim() = "" Then
+                d = New Date(1900, 1, 1) : ok = True
+            ElseIf TypeOf v Is Long AndAlso CLng(v) >= 17530101 AndAlso CLng(v) <= 99991231 Then
+                ok = Date.TryParseExact(CLng(v).ToString(Inv), "yyyyMMdd", Inv, DateTimeStyles.None, d)
+            Else
+                ok = ToDate(v, d)
+            End If
+        Catch ex As ArgumentException
+            ok = False
+        End Try
+        If Not ok Then Throw New SqlErr(241, "Conversion failed when converting date and/or time from character string.")
+        If d.Year < 1753 OrElse (small AndAlso (d.Year < 1900 OrElse d.Year > 2079)) Then Throw New SqlErr(242, "The conversion of a varchar data type to a datetime data type resulted in an out-of-range value.")
+        If small Then d = New Date(d.Year, d.Month, d.Day, d.Hour, d.Minute, 0).AddMinutes(If(d.Second * 1000 + d.Millisecond >= 29999, 1, 0))
+        Return DateText(d)
     End Function
 
     Public Function NeedDate(v As Object) As Date
@@ -502,7 +527,8 @@ Public Class FnObjProp
         Select Case AsText(args(1)).ToLowerInvariant()
             Case "isusertable", "istable" : Return If(kind = 1, 1L, 0L)
             Case "isview" : Return If(kind = 2, 1L, 0L)
-            Case "isprocedure", "istrigger", "isscalarfunction", "istablefunction", "issystemtable" : Return 0L
+            Case "isprocedure" : Return If(kind = 3, 1L, 0L)
+            Case "istrigger", "isscalarfunction", "istablefunction", "issystemtable" : Return 0L
         End Select
         Return DBNull.Value
     End Function
@@ -623,5 +649,42 @@ Public Class CollationSsci
     Inherits SqliteFunction
     Public Overrides Function Compare(a As String, b As String) As Integer
         Return String.Compare(If(a, "").TrimEnd(" "c), If(b, "").TrimEnd(" "c), StringComparison.OrdinalIgnoreCase)
+    End Function
+End Class
+
+' Value of a datetime column as stored: __dt(value, 'datetime' or 'smalldatetime') is the stored
+' text, or NULL (error kept for the trigger's RAISE) when the value is no date.
+<SqliteFunction(Name:="__dt", Arguments:=2, FuncType:=FunctionType.Scalar)>
+Public Class FnDt
+    Inherits SqliteFunction
+    Public Overrides Function Invoke(args() As Object) As Object
+        If IsNull(args(0)) Then Return DBNull.Value
+        Try
+            Return DateTimeText(args(0), AsText(args(1)) = "smalldatetime")
+        Catch ex As Exception
+            If FnBase.PendingError Is Nothing Then FnBase.PendingError = ex
+            Return DBNull.Value
+        End Try
+    End Function
+End Class
+
+' Comparison of datetime columns as SQL Server does it: the text on the other side is converted
+' to datetime, so '01/31/2024' meets the stored 2024-01-31 00:00:00.000. Text that is no date
+' fails the statement with error 241.
+<SqliteFunction(Name:="SSDT", FuncType:=FunctionType.Collation)>
+Public Class CollationSsdt
+    Inherits SqliteFunction
+    Public Overrides Function Compare(a As String, b As String) As Integer
+        If IsStored(a) AndAlso IsStored(b) Then Return String.CompareOrdinal(a, b)
+        Try
+            Return String.CompareOrdinal(DateTimeText(a), DateTimeText(b))
+        Catch ex As Exception
+            If FnBase.PendingError Is Nothing Then FnBase.PendingError = ex
+            Return String.CompareOrdinal(a, b)
+        End Try
+    End Function
+
+    Private Shared Function IsStored(s As String) As Boolean
+        Return s IsNot Nothing AndAlso s.Length = 23 AndAlso s(4) = "-"c AndAlso s(10) = " "c
     End Function
 End Class

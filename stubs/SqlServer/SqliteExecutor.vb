@@ -17,6 +17,8 @@ Public Class SqlSession
     Private vars As New Dictionary(Of String, Object)(StringComparer.OrdinalIgnoreCase)
     Private varTypes As New Dictionary(Of String, String)(StringComparer.OrdinalIgnoreCase)
     Private ReadOnly attached As New HashSet(Of String)(StringComparer.OrdinalIgnoreCase)
+    Private batchText As String
+    Private procDepth As Integer
 
     Private Class ReturnSignal
         Inherits Exception
@@ -36,10 +38,13 @@ Public Class SqlSession
             RawExec(c, "PRAGMA busy_timeout=30000")
             RawExec(c, "PRAGMA legacy_alter_table=ON")
             RawExec(c, "create table if not exists __identity(tbl text primary key collate nocase, col text, seed integer, incr integer, typ text)")
+            RawExec(c, "create table if not exists __viewtext(name text primary key collate nocase, text text)")
+            RawExec(c, "create table if not exists __proctext(name text primary key collate nocase, text text)")
             RawExec(c, "create temp view sysobjects as select name collate SSCI as name, __objid(name, type) as id, case type when 'table' then 'U' else 'V' end as xtype, " &
                     "case type when 'table' then 'U' else 'V' end as type, 1 as uid, 0 as parent_obj, 0 as status, 0 as category, '2000-01-01 00:00:00.000' as crdate " &
-                    "from main.sqlite_master where type in ('table','view') and name not like 'sqlite%' and substr(name,1,2) <> '__'")
-            RawExec(c, "create temp view sys_objects as select name, id as object_id, id, xtype as type, case xtype when 'U' then 'USER_TABLE' else 'VIEW' end as type_desc, 1 as schema_id, 0 as parent_object_id, 0 as is_ms_shipped from sysobjects")
+                    "from main.sqlite_master where type in ('table','view') and name not like 'sqlite%' and substr(name,1,2) <> '__' " &
+                    "union all select name collate SSCI, __objid(name, 'procedure'), 'P', 'P', 1, 0, 0, 0, '2000-01-01 00:00:00.000' from main.__proctext")
+            RawExec(c, "create temp view sys_objects as select name, id as object_id, id, xtype as type, case xtype when 'U' then 'USER_TABLE' when 'P' then 'SQL_STORED_PROCEDURE' else 'VIEW' end as type_desc, 1 as schema_id, 0 as parent_object_id, 0 as is_ms_shipped from sysobjects")
             RawExec(c, "create temp view syscolumns as select c.name collate SSCI as name, o.id as id, c.cid + 1 as colid, __xtype(coalesce(i.typ, c.type)) as xtype, " &
                     "__xtype(coalesce(i.typ, c.type)) as xusertype, __typelen(coalesce(i.typ, c.type)) as length, __typeprec(coalesce(i.typ, c.type)) as prec, " &
                     "__typescale(coalesce(i.typ, c.type)) as scale, case when c.""notnull"" = 1 or i.col is not null then 0 else 1 end as isnullable, " &
@@ -128,11 +133,49 @@ Public Class SqlSession
         For Each part In Regex.Split(sql, "^[ \t]*go[ \t]*;?[ \t]*\r?$", RegexOptions.Multiline Or RegexOptions.IgnoreCase)
             If part.Trim() = "" Then Continue For
             Dim stmts = ParseBatch(Tokenize(part))
+            ' As on SQL Server: CREATE/ALTER VIEW must start its batch (whose text is kept as the view's
+            ' definition), and a batch may start with a procedure name without EXEC.
+            For k = 0 To stmts.Count - 1
+                If (k > 0 OrElse Not TypeOf stmts(k) Is SimpleStmt) AndAlso DefinesView(stmts(k)) Then Throw New SqlErr(111, "'CREATE VIEW' must be the first statement in a query batch.")
+                If k > 0 AndAlso TypeOf stmts(k) Is SimpleStmt AndAlso DirectCast(stmts(k), SimpleStmt).Tokens.Count > 1 AndAlso DirectCast(stmts(k), SimpleStmt).Tokens(0).IsW("create", "alter") AndAlso DirectCast(stmts(k), SimpleStmt).Tokens(1).IsW("procedure", "proc") Then Throw New SqlErr(111, "'CREATE/ALTER PROCEDURE' must be the first statement in a query batch.")
+            Next
+            If stmts.Count > 0 AndAlso TypeOf stmts(0) Is SimpleStmt Then
+                Dim first = DirectCast(stmts(0), SimpleStmt)
+                If first.First.Kind = TK.Word AndAlso Not IsStartWord(first.First.Text) Then first.Tokens.Insert(0, Tok.W("exec"))
+            End If
+            batchText = part
             Try
                 For Each st In stmts : Exec(st, sink) : Next
             Catch ex As ReturnSignal
             End Try
         Next
+    End Sub
+
+    Private Shared Function DefinesView(st As Stmt) As Boolean
+        If TypeOf st Is SimpleStmt Then
+            Dim t = DirectCast(st, SimpleStmt).Tokens
+            Return t.Count > 1 AndAlso t(0).IsW("create", "alter") AndAlso t(1).IsW("view")
+        ElseIf TypeOf st Is IfStmt Then
+            Dim i = DirectCast(st, IfStmt)
+            Return DefinesView(i.ThenPart) OrElse (i.ElsePart IsNot Nothing AndAlso DefinesView(i.ElsePart))
+        ElseIf TypeOf st Is WhileStmt Then
+            Return DefinesView(DirectCast(st, WhileStmt).Body)
+        ElseIf TypeOf st Is BlockStmt Then
+            Return DirectCast(st, BlockStmt).Items.Any(AddressOf DefinesView)
+        End If
+        Return False
+    End Function
+
+    ' The definition text of a view, as sp_helptext shows it: the batch that created it.
+    Private Sub KeepViewText(t As List(Of Tok))
+        Dim asAt = t.FindIndex(Function(x) x.IsW("as"))
+        If asAt < 3 Then Return
+        Using cmd = conn.CreateCommand()
+            cmd.CommandText = "insert or replace into main.__viewtext(name, text) values(@n, @t)"
+            cmd.Parameters.Add(New SqliteParameter("@n", t(asAt - 1).Text))
+            cmd.Parameters.Add(New SqliteParameter("@t", batchText))
+            cmd.ExecuteNonQuery()
+        End Using
     End Sub
 
     Private Sub Exec(st As Stmt, sink As TdsSession.OutputSink)
@@ -274,6 +317,11 @@ Public Class SqlSession
         Dim m = ex.Message
         Dim nl = m.IndexOf(vbLf)
         If nl >= 0 Then m = m.Substring(nl + 1).Trim()
+        If m.Contains("__dtconv") Then
+            Dim pe = TryCast(FnBase.PendingError, SqlErr)
+            FnBase.PendingError = Nothing
+            Return If(pe, New SqlErr(241, "Conversion failed when converting date and/or time from character string."))
+        End If
         Dim g As Match
         g = Regex.Match(m, "no such table: (?:\w+\.)?(.+)$")
         If g.Success Then Return New SqlErr(208, "Invalid object name '" & g.Groups(1).Value & "'.")
@@ -646,7 +694,164 @@ Public Class SqlSession
             ResetConnection()
             Return
         End If
-        Throw New SqlErr(2812, "Could not find stored procedure '" & name & "'.")
+        If name.ToLowerInvariant() = "sp_helptext" AndAlso j < t.Count Then
+            HelpText(t(t.Count - 1).Text.Split("."c).Last(), sink)
+            Return
+        End If
+        If name.ToLowerInvariant() = "sp_columns" AndAlso j < t.Count Then
+            Columns(t(t.Count - 1).Text.Split("."c).Last(), sink)
+            Return
+        End If
+        Dim text = Scalar("select text from main.__proctext where name = " & QuoteStr(name), Nothing)
+        If IsNull(text) Then Throw New SqlErr(2812, "Could not find stored procedure '" & name & "'.")
+        RunProc(CStr(text), t.Skip(j).ToList(), sink)
+    End Sub
+
+    ' ---------- stored procedures ----------
+    Private Class ProcParam
+        Public Name As String
+        Public TypeToks As List(Of Tok)
+        Public DefaultToks As List(Of Tok)
+    End Class
+
+    Private Class ProcDef
+        Public Name As String
+        Public Params As New List(Of ProcParam)
+        Public Body As List(Of Tok)
+    End Class
+
+    ' CREATE PROCEDURE name [@p [as] type [= default] [output], ...] [with ...] AS body
+    Private Shared Function ReadProc(t As List(Of Tok)) As ProcDef
+        Dim d As New ProcDef
+        Dim j = 2
+        While j + 2 < t.Count AndAlso t(j + 1).IsOp(".")
+            j += 2
+        End While
+        If j >= t.Count OrElse Not t(j).IsName Then Throw New SqlErr(102, "Incorrect syntax near '" & t(1).Text & "'.")
+        d.Name = t(j).Text
+        j += 1
+        Dim asAt = j
+        While asAt < t.Count AndAlso Not (t(asAt).IsW("as") AndAlso t(asAt - 1).Kind <> TK.Var)
+            asAt += 1
+        End While
+        If asAt >= t.Count Then Throw New SqlErr(156, "Incorrect syntax near the keyword 'procedure'.")
+        Dim head = t.GetRange(j, asAt - j)
+        Dim withAt = head.FindIndex(Function(x) x.IsW("with", "for"))
+        If withAt >= 0 Then head = head.Take(withAt).ToList()
+        If head.Count = 1 AndAlso head(0).Kind = TK.Group Then head = head(0).Children
+        If head.Count > 0 Then
+            For Each item In SplitCommas(head)
+                If item.Count < 2 OrElse item(0).Kind <> TK.Var Then Throw New SqlErr(102, "Incorrect syntax near '" & If(item.Count > 0, item(0).Text, ",") & "'.")
+                Dim p As New ProcParam With {.Name = item(0).Text.Substring(1)}
+                Dim k = If(item(1).IsW("as"), 2, 1)
+                Dim eq = item.FindIndex(Function(x) x.IsOp("="))
+                Dim typeEnd = If(eq < 0, item.Count, eq)
+                Dim rest = item.Skip(typeEnd).ToList()
+                p.TypeToks = item.GetRange(k, typeEnd - k).Where(Function(x) Not x.IsW("output", "out", "readonly")).ToList()
+                If eq >= 0 Then p.DefaultToks = item.Skip(eq + 1).Where(Function(x) Not x.IsW("output", "out", "readonly")).ToList()
+                d.Params.Add(p)
+            Next
+        End If
+        d.Body = t.Skip(asAt + 1).ToList()
+        Return d
+    End Function
+
+    Private Sub CreateProc(t As List(Of Tok))
+        Dim d = ReadProc(t)
+        ParseBatch(d.Body)
+        If Not IsNull(Scalar("select 1 from sysobjects where name = " & QuoteStr(d.Name), Nothing)) Then Throw New SqlErr(2714, "There is already an object named '" & d.Name & "' in the database.")
+        Using cmd = conn.CreateCommand()
+            cmd.CommandText = "insert into main.__proctext(name, text) values(@n, @t)"
+            cmd.Parameters.Add(New SqliteParameter("@n", d.Name))
+            cmd.Parameters.Add(New SqliteParameter("@t", batchText))
+            cmd.ExecuteNonQuery()
+        End Using
+    End Sub
+
+    ' EXEC of a stored procedure: the arguments (evaluated in the caller's scope) are bound to the
+    ' declared parameters as variables, and the body runs as a batch with its own variables.
+    Private Sub RunProc(text As String, argToks As List(Of Tok), sink As TdsSession.OutputSink)
+        Dim stmts = ParseBatch(Tokenize(text))
+        Dim d = ReadProc(DirectCast(stmts(0), SimpleStmt).Tokens)
+        Dim given As New Dictionary(Of String, Object)(StringComparer.OrdinalIgnoreCase)
+        Dim pos = 0
+        For Each a In If(argToks.Count = 0, New List(Of List(Of Tok)), SplitCommas(argToks))
+            If a.Count > 0 AndAlso a(a.Count - 1).IsW("output", "out") Then a = a.Take(a.Count - 1).ToList()
+            Dim pname As String
+            If a.Count >= 2 AndAlso a(0).Kind = TK.Var AndAlso a(1).IsOp("=") Then
+                pname = a(0).Text.Substring(1)
+                a = a.Skip(2).ToList()
+                If Not d.Params.Any(Function(p) String.Equals(p.Name, pname, StringComparison.OrdinalIgnoreCase)) Then Throw New SqlErr(8145, "@" & pname & " is not a parameter for procedure " & d.Name & ".")
+            Else
+                If pos >= d.Params.Count Then Throw New SqlErr(8144, "Procedure or function " & d.Name & " has too many arguments specified.")
+                pname = d.Params(pos).Name
+            End If
+            pos += 1
+            If a.Count = 0 Then Throw New SqlErr(102, "Incorrect syntax near ','.")
+            If Not (a.Count = 1 AndAlso a(0).IsW("default")) Then given(pname) = Eval(a)
+        Next
+        Dim savedVars = vars, savedTypes = varTypes
+        If procDepth >= 32 Then Throw New SqlErr(217, "Maximum stored procedure, function, trigger, or view nesting level exceeded (limit 32).")
+        procDepth += 1
+        vars = New Dictionary(Of String, Object)(StringComparer.OrdinalIgnoreCase)
+        varTypes = New Dictionary(Of String, String)(StringComparer.OrdinalIgnoreCase)
+        Try
+            For Each p In d.Params
+                varTypes(p.Name) = New Translator(Me).TypeText(p.TypeToks)
+                vars(p.Name) = DBNull.Value
+                Dim v As Object = Nothing
+                If given.TryGetValue(p.Name, v) Then
+                    Try
+                        SetVar(p.Name, v)
+                    Catch ex As SqlErr When ex.Number = 241 OrElse ex.Number = 242 OrElse ex.Number = 245
+                        Throw New SqlErr(8114, "Error converting data type varchar to " & varTypes(p.Name) & ".")
+                    End Try
+                ElseIf p.DefaultToks IsNot Nothing Then
+                    SetVar(p.Name, Eval(p.DefaultToks))
+                Else
+                    Throw New SqlErr(201, "Procedure or function '" & d.Name & "' expects parameter '@" & p.Name & "', which was not supplied.")
+                End If
+            Next
+            Try
+                For Each st In ParseBatch(d.Body) : Exec(st, sink) : Next
+            Catch ex As ReturnSignal
+            End Try
+        Finally
+            vars = savedVars : varTypes = savedTypes
+            procDepth -= 1
+        End Try
+    End Sub
+
+    ' sp_helptext: the view's definition in rows of at most 255 characters, split after each line end.
+    Private Sub HelpText(name As String, sink As TdsSession.OutputSink)
+        Dim obj = Scalar("select type from main.sqlite_master where name = " & QuoteStr(name) & " collate nocase and type in ('table', 'view')", Nothing)
+        If IsNull(obj) Then Throw New SqlErr(15009, "The object '" & name & "' does not exist in database '" & DatabaseName & "' or is invalid for this operation.")
+        Dim text = Scalar("select text from main.__viewtext where name = " & QuoteStr(name), Nothing)
+        If IsNull(text) Then Throw New SqlErr(15197, "There is no text for object '" & name & "'.")
+        Dim rs As New ResultSet()
+        rs.Columns.Add(New ResultColumn With {.Name = "Text", .Type = WireType.NVarChar})
+        For Each line In Regex.Split(CStr(text), "(?<=\n)")
+            For p = 0 To line.Length - 1 Step 255
+                rs.Rows.Add(New Object() {line.Substring(p, Math.Min(255, line.Length - p))})
+            Next
+        Next
+        lastRowCount = rs.Rows.Count
+        sink.Result(rs)
+    End Sub
+
+    ' sp_columns: one row per column of the table, in table order (the columns a caller reads).
+    Private Sub Columns(name As String, sink As TdsSession.OutputSink)
+        Dim rs As New ResultSet()
+        For Each c In {"TABLE_OWNER", "TABLE_NAME", "COLUMN_NAME"}
+            rs.Columns.Add(New ResultColumn With {.Name = c, .Type = WireType.NVarChar})
+        Next
+        rs.Columns.Add(New ResultColumn With {.Name = "ORDINAL_POSITION", .Type = WireType.Int4})
+        Dim cols = TableColumns(name)
+        For i = 0 To cols.Count - 1
+            rs.Rows.Add(New Object() {"dbo", name, cols(i), i + 1})
+        Next
+        lastRowCount = rs.Rows.Count
+        sink.Result(rs)
     End Sub
 
     ' ---------- identity ----------
@@ -822,9 +1027,11 @@ Public Class SqlSession
                 If tranCount > 0 Then Throw New SqlErr(226, "CREATE DATABASE statement not allowed within multi-statement transaction.")
                 Catalog.Create(t(2).Text)
             Case "table" : CreateTable(t)
+            Case "procedure", "proc" : CreateProc(t)
             Case "view"
                 Dim tr As New Translator(Me)
                 NonQuery(tr.Sql(t), tr)
+                KeepViewText(t)
             Case "unique", "index", "clustered", "nonclustered"
                 Dim q = t.Where(Function(x) Not x.IsW("clustered", "nonclustered")).ToList()
                 Dim grp = q.FindIndex(Function(x) x.Kind = TK.Group)
@@ -909,7 +1116,8 @@ Public Class SqlSession
             Dim x1, l, p, s As Integer
             If d.TypeText <> "" AndAlso Not TypeInfo(d.TypeText, x1, l, p, s) Then Throw New SqlErr(2715, "Column, parameter, or variable #1: Cannot find data type " & d.TypeText & ".")
             Dim isText = x1 = 175 OrElse x1 = 167 OrElse x1 = 239 OrElse x1 = 231 OrElse x1 = 35 OrElse x1 = 99
-            d.Sql = QuoteName(d.Name) & " " & d.TypeText.Replace("(max)", "(-1)") & If(isText, " COLLATE SSCI", "") & If(opts.Count > 0, " " & String.Join(" ", opts), "")
+            Dim coll = If(isText, " COLLATE SSCI", If(x1 = 61 OrElse x1 = 58, " COLLATE SSDT", ""))
+            d.Sql = QuoteName(d.Name) & " " & d.TypeText.Replace("(max)", "(-1)") & coll & If(opts.Count > 0, " " & String.Join(" ", opts), "")
         End If
         Return d
     End Function
@@ -951,6 +1159,7 @@ Public Class SqlSession
             parts.Add(kind & " (" & String.Join(", ", keyCols.Select(Function(k) QuoteName(k))) & ")")
         Next
         NonQuery("CREATE " & If(isTemp, "TEMP ", "") & "TABLE " & tr.Render(nameToks) & " (" & String.Join(", ", parts) & ")", tr)
+        DateTriggers(SchemaOf(nameToks, isTemp), table)
         If ident IsNot Nothing AndAlso Not isTemp Then
             Using cmd = conn.CreateCommand()
                 cmd.CommandText = "insert or replace into main.__identity(tbl, col, seed, incr, typ) values(@t, @c, @s, @i, @y)"
@@ -978,13 +1187,21 @@ Public Class SqlSession
                 Dim ifExists = t.Count > 3 AndAlso t(2).IsW("if") AndAlso t(3).IsW("exists")
                 For Each item In SplitCommas(t.Skip(If(ifExists, 4, 2)).ToList())
                     NonQuery("DROP " & what.ToUpperInvariant() & If(ifExists, " IF EXISTS ", " ") & tr.Sql(item), tr)
-                    If what = "table" Then
+                    If what = "table" OrElse what = "view" Then
                         Using cmd = conn.CreateCommand()
-                            cmd.CommandText = "delete from main.__identity where tbl = @t"
+                            cmd.CommandText = If(what = "table", "delete from main.__identity where tbl = @t", "delete from main.__viewtext where name = @t")
                             cmd.Parameters.Add(New SqliteParameter("@t", item(item.Count - 1).Text))
                             cmd.ExecuteNonQuery()
                         End Using
                     End If
+                Next
+            Case "procedure", "proc"
+                For Each item In SplitCommas(t.Skip(2).ToList())
+                    Using cmd = conn.CreateCommand()
+                        cmd.CommandText = "delete from main.__proctext where name = @n"
+                        cmd.Parameters.Add(New SqliteParameter("@n", item(item.Count - 1).Text))
+                        If cmd.ExecuteNonQuery() = 0 Then Throw New SqlErr(3701, "Cannot drop the procedure '" & item(item.Count - 1).Text & "', because it does not exist or you do not have permission.")
+                    End Using
                 Next
             Case "index"
                 Dim onAt = t.FindIndex(Function(x) x.IsW("on"))
@@ -1005,6 +1222,7 @@ Public Class SqlSession
             Dim q As New List(Of Tok)(t)
             q(0) = Tok.W("create")
             NonQuery(tr.Sql(q), tr)
+            KeepViewText(t)
             Return
         End If
         If Not t(1).IsW("table") Then Throw New SqlErr(40000, "ALTER " & t(1).Text.ToUpperInvariant() & " is not supported by the SQL Server stand-in.")
@@ -1025,6 +1243,7 @@ Public Class SqlSession
                 If d.Identity Then Throw New SqlErr(40000, "Adding an IDENTITY column is not supported by the SQL Server stand-in.")
                 NonQuery("ALTER TABLE " & tableSql & " ADD COLUMN " & d.Sql, tr)
             Next
+            DateTriggers(SchemaOf(tr.Translate(nameToks), table.StartsWith("#")), table)
         ElseIf t(j).IsW("drop") AndAlso rest.Count > 0 AndAlso rest(0).IsW("column") Then
             For Each item In SplitCommas(rest.Skip(1).ToList())
                 NonQuery("ALTER TABLE " & tableSql & " DROP COLUMN " & QuoteName(item(item.Count - 1).Text), tr)
@@ -1061,6 +1280,43 @@ Public Class SqlSession
         NonQuery("INSERT INTO " & tmp & " SELECT * FROM " & tableSql, Nothing)
         NonQuery("DROP TABLE " & tableSql, Nothing)
         NonQuery("ALTER TABLE " & tmp & " RENAME TO " & QuoteName(table), Nothing)
+        DateTriggers("main", table)
+    End Sub
+
+    Private Shared Function SchemaOf(nameToks As List(Of Tok), isTemp As Boolean) As String
+        If isTemp Then Return "temp"
+        If nameToks.Count >= 3 AndAlso nameToks(nameToks.Count - 2).IsOp(".") Then Return nameToks(nameToks.Count - 3).Text
+        Return "main"
+    End Function
+
+    ' datetime columns hold one stored form, as SQL Server holds datetime values rather than the
+    ' text written: triggers convert what an insert or update writes (any date text, parameters,
+    ' insert ... select), and text that is no date fails the statement with error 241. Rows that
+    ' are already there are converted too (after ALTER TABLE).
+    Private Sub DateTriggers(schema As String, table As String)
+        Dim cols As New List(Of String())
+        Using cmd = conn.CreateCommand()
+            cmd.CommandText = "select name, lower(type) from pragma_table_info(@t, @s)"
+            cmd.Parameters.Add(New SqliteParameter("@t", table))
+            cmd.Parameters.Add(New SqliteParameter("@s", schema))
+            Using r = cmd.ExecuteReader()
+                While r.Read()
+                    Dim ty = r.GetString(1).Trim()
+                    If ty = "datetime" OrElse ty = "smalldatetime" Then cols.Add({r.GetString(0), ty})
+                End While
+            End Using
+        End Using
+        Dim trig = Function(suffix As String) QuoteName(schema) & "." & QuoteName("__dt_" & table & suffix)
+        RawExec(conn, "DROP TRIGGER IF EXISTS " & trig("_i"))
+        RawExec(conn, "DROP TRIGGER IF EXISTS " & trig("_u"))
+        If cols.Count = 0 Then Return
+        Dim conv = Function(c As String()) "__dt(NEW." & QuoteName(c(0)) & ", '" & c(1) & "')"
+        Dim body = " WHEN " & String.Join(" OR ", cols.Select(Function(c) "NEW." & QuoteName(c(0)) & " COLLATE BINARY IS NOT " & conv(c))) &
+            " BEGIN SELECT RAISE(ABORT, '__dtconv') WHERE " & String.Join(" OR ", cols.Select(Function(c) "(NEW." & QuoteName(c(0)) & " IS NOT NULL AND " & conv(c) & " IS NULL)")) &
+            "; UPDATE " & QuoteName(table) & " SET " & String.Join(", ", cols.Select(Function(c) QuoteName(c(0)) & " = " & conv(c))) & " WHERE rowid = NEW.rowid; END"
+        RawExec(conn, "CREATE TRIGGER " & trig("_i") & " AFTER INSERT ON " & QuoteName(table) & body)
+        RawExec(conn, "CREATE TRIGGER " & trig("_u") & " AFTER UPDATE OF " & String.Join(", ", cols.Select(Function(c) QuoteName(c(0)))) & " ON " & QuoteName(table) & body)
+        NonQuery("UPDATE " & QuoteName(schema) & "." & QuoteName(table) & " SET " & String.Join(", ", cols.Select(Function(c) QuoteName(c(0)) & " = " & QuoteName(c(0)))), Nothing)
     End Sub
 
     Private Shared Function RenderRaw(list As List(Of Tok)) As String

@@ -229,6 +229,10 @@ Public Module Parser
         "select", "insert", "update", "delete", "create", "drop", "alter", "declare", "set", "if", "begin", "end",
         "else", "use", "exec", "execute", "print", "truncate", "commit", "rollback", "return", "while", "go", "save", "break", "continue", "raiserror", "grant"}
 
+    Public Function IsStartWord(word As String) As Boolean
+        Return StartWords.Contains(word)
+    End Function
+
     Public Function ParseBatch(tokens As List(Of Tok)) As List(Of Stmt)
         Dim i = 0
         Return ParseList(tokens, i, False)

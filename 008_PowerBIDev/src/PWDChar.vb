@@ -1,0 +1,30 @@
+' Password entry dialog of PWDCharEdit (ReadDTSXFile.DTS文件密码): not in the first commit. Written from
+' its caller: Result holds the password in and out; the box masks it.
+Public Class PWDChar
+    Inherits System.Windows.Forms.Form
+    Friend WithEvents TextBox1 As New System.Windows.Forms.TextBox()
+    Friend WithEvents btnOK As New System.Windows.Forms.Button()
+    Friend WithEvents btnCancel As New System.Windows.Forms.Button()
+    Public Result As String
+
+    Public Sub New()
+        Me.Text = "DTS文件密码"
+        Me.ClientSize = New System.Drawing.Size(260, 70)
+        TextBox1.PasswordChar = "*"c
+        TextBox1.SetBounds(10, 10, 240, 20)
+        btnOK.Text = "确定" : btnOK.SetBounds(90, 40, 75, 23)
+        btnCancel.Text = "取消" : btnCancel.SetBounds(175, 40, 75, 23)
+        Me.Controls.AddRange(New System.Windows.Forms.Control() {TextBox1, btnOK, btnCancel})
+        Me.AcceptButton = btnOK
+        Me.CancelButton = btnCancel
+    End Sub
+
+    Private Sub PWDChar_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        TextBox1.Text = Result
+    End Sub
+
+    Private Sub btnOK_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnOK.Click
+        Result = TextBox1.Text
+        Me.DialogResult = System.Windows.Forms.DialogResult.OK
+    End Sub
+End Class

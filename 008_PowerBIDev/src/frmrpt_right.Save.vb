@@ -1,0 +1,10 @@
+' The save button that frmrpt_right.btnSave_Click (grant the user every scheme listed as granted)
+' handles: the first commit's designer has none, so it is placed here, between the two lists under
+' the add / remove buttons.
+Partial Class frmrpt_right
+    Friend WithEvents btnSave As New Button
+
+    Private Sub frmrpt_right_AddSave(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Load
+        If btnSave.Parent Is Nothing Then place(GroupBox2, btnSave, 181, 209, 63, 23, "保存")
+    End Sub
+End Class

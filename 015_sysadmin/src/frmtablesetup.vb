@@ -1,0 +1,10 @@
+' frmtablesetup (系统设置表导入导出): the first commit has no more of this form than its menu caption (sysadminmain
+' opens it with .Show) and no table or code of its subject. Its job is not in the first commit;
+' the form stays as its caller uses it.
+Partial Friend Class frmtablesetup
+    Inherits System.Windows.Forms.Form
+
+    Public Sub New()
+        Me.Text = "系统设置表导入导出"
+    End Sub
+End Class
