@@ -20,20 +20,26 @@ if [ -d stubs/ReportServer/bin ]; then
   REPORTSERVER_CATALOG="$RUN/catalog" mono bin/WebHost.exe stubs/ReportServer 8085 > "$RUN/reportserver.log" 2>&1 &
   PIDS+=($!)
 fi
-for _ in $(seq 1 50); do
-  (exec 3<>/dev/tcp/127.0.0.1/1433) 2>/dev/null && break || sleep 0.2
+if [ -x /usr/sbin/mariadbd ] && ! (exec 3<>/dev/tcp/127.0.0.1/3306) 2>/dev/null; then
+  # MariaDB serves as the MySQL source server of 001's MySQL jobs.
+  mariadb-install-db --no-defaults --user=root --datadir="$RUN/mysql" --auth-root-authentication-method=normal > "$RUN/mariadb-install.log" 2>&1
+  /usr/sbin/mariadbd --no-defaults --user=root --datadir="$RUN/mysql" --socket="$RUN/mysqld.sock" --port=3306 --bind-address=127.0.0.1 --pid-file="$RUN/mysqld.pid" > "$RUN/mariadb.log" 2>&1 &
+  PIDS+=($!)
+fi
+for port in 1433 3306; do
+  for _ in $(seq 1 50); do
+    (exec 3<>/dev/tcp/127.0.0.1/$port) 2>/dev/null && break || sleep 0.2
+  done
 done
 sleep 1
 PACKAGES=$(dotnet nuget locals global-packages --list | sed 's/^global-packages: //')
 set +e
-mono "$PACKAGES/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe" bin/Tests.dll -parallel none -noshadow 2>&1 | tee "$RUN/xunit.log"
+mono "$PACKAGES/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe" bin/Tests.dll -parallel none -noshadow -verbose 2>&1 | tee "$RUN/xunit.log"
 set -e
-# Mono may time out finalizing the test domain after the summary; the summary decides then.
-summary=$(grep -E "Total: [0-9]+, Errors: [0-9]+, Failed: [0-9]+, Skipped: [0-9]+" "$RUN/xunit.log" | tail -1 || true)
-[ -n "$summary" ] || { echo "no test summary"; exit 1; }
-total=$(sed -E 's/.*Total: ([0-9]+).*/\1/' <<<"$summary")
-errors=$(sed -E 's/.*Errors: ([0-9]+).*/\1/' <<<"$summary")
-failed=$(sed -E 's/.*Failed: ([0-9]+).*/\1/' <<<"$summary")
-skipped=$(sed -E 's/.*Skipped: ([0-9]+).*/\1/' <<<"$summary")
-echo "$((total - errors - failed - skipped)) passed, $((errors + failed)) failed"
-[ "$((errors + failed))" -eq 0 ] && [ "$total" -gt 0 ] || exit 1
+# Mono may time out finalizing the test domain once every test has run, and the runner then
+# exits without its summary: the per-test lines of the finished run decide.
+grep -q "Finished: *Tests" "$RUN/xunit.log" || { echo "the test run did not finish"; exit 1; }
+total=$(grep -c "\[FINISHED\]" "$RUN/xunit.log" || true)
+failed=$(grep -c "\[FAIL\]" "$RUN/xunit.log" || true)
+echo "$((total - failed)) passed, $failed failed"
+[ "$failed" -eq 0 ] && [ "$total" -gt 0 ] || exit 1

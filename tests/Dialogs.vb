@@ -3,7 +3,7 @@
 Imports System.Reflection
 Imports System.Windows.Forms
 
-<Assembly: UnansweredDialogs>
+<Assembly: TestRunSetup>
 
 Public Class Dialogs
     Implements IDisposable
@@ -40,10 +40,12 @@ Public Class Dialogs
     End Sub
 End Class
 
-' A dialog that no test answers would stop the whole run: every test starts a watch that cancels a
-' modal dialog left open for 20 seconds (the test then fails on what it expected instead of hanging).
+' Set up once, before the first test: the data providers are read from Tests.dll.config before a
+' page test's System.Web configuration takes over; and, since a dialog that no test answers would
+' stop the whole run, a watch cancels a modal dialog left open for 20 seconds (the test then fails
+' on what it expected instead of hanging).
 <AttributeUsage(AttributeTargets.Assembly)>
-Public Class UnansweredDialogsAttribute
+Public Class TestRunSetupAttribute
     Inherits Xunit.Sdk.BeforeAfterTestAttribute
 
     Private Shared watcher As Threading.Thread
@@ -51,6 +53,7 @@ Public Class UnansweredDialogsAttribute
 
     Public Overrides Sub Before(methodUnderTest As MethodInfo)
         If watcher IsNot Nothing Then Return
+        Data.Common.DbProviderFactories.GetFactoryClasses()
         watcher = New Threading.Thread(AddressOf Watch) With {.IsBackground = True}
         watcher.Start()
     End Sub

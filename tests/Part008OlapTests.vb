@@ -18,10 +18,6 @@ Public Class Part008OlapTests
         Return GetType(frmmain).Assembly.GetType("PowerBIDev.Module1").GetField(name).GetValue(Nothing)
     End Function
 
-    Private Shared Sub SetG(name As String, value As Object)
-        GetType(frmmain).Assembly.GetType("PowerBIDev.Module1").GetField(name).SetValue(Nothing, value)
-    End Sub
-
     Private Shared Function Child(node As TreeNode, text As String) As TreeNode
         Return node.Nodes.Cast(Of TreeNode)().First(Function(n) n.Text = text)
     End Function
@@ -79,12 +75,11 @@ Public Class Part008OlapTests
         Return o
     End Function
 
-    ''' <summary>Generates OLAP database olapname on the stand-in server as the 生成OLAP page does.</summary>
-    Private Shared Sub Generate(f As frmmain, olapname As String, dest As String)
-        T.Click(f, T.Find(f, "OLAP数据库：" & olapname), MouseButtons.Right)
+    ''' <summary>Generates "Sales" on the stand-in server as the 生成OLAP page does.</summary>
+    Private Shared Sub Generate(f As frmmain)
+        T.Click(f, T.Find(f, "OLAP数据库：Sales"), MouseButtons.Right)
         T.Run(f, "menu生成OLAP_click")
         SetProp(f, "my生成OLAP信息", "OLAP服务器名称", Warehouse.Server)
-        SetProp(f, "my生成OLAP信息", "目的数据库名称", dest)
         Using New T.Modals()
             T.Run(f, "ToolBar_GenerationOLAPobj_Click")
         End Using
@@ -111,7 +106,7 @@ Public Class Part008OlapTests
             T.Edit(f, "myOLAP数据库属性", "PropertyGrid5", "说明", "第二库")
             Assert.Equal("第二库", w.Value("select fdesc from t_olap where fname='新OLAP'"))
             ' generate "Sales" on the server, then process it
-            Generate(f, "Sales", "Sales")
+            Generate(f)
             Assert.Equal(Microsoft.AnalysisServices.AnalysisState.Processed, StoredDatabase("Sales").State)
             T.Click(f, T.Find(f, "OLAP数据库：Sales"), MouseButtons.Right)
             Using m As New T.Modals()
@@ -143,7 +138,7 @@ Public Class Part008OlapTests
     ' ------------------------------------------------------------------ 2. data source views
 
     <Fact>
-    Public Sub DataSourceView_AddTablesQueryBuilderPanoramaDelete()
+    Public Sub DataSourceView_QueryBuilderPanoramaTablesRelationCalcDelete()
         Dim w As New Warehouse("t008dsv")
         Dim f = T.Start(w)
         Try
@@ -182,14 +177,52 @@ Public Class Part008OlapTests
             End Using
             Assert.Equal({"d_prod:2", "f_sales:2"}, tables)
             Assert.Equal({"f_sales.fprodid=d_prod.fid"}, relations)
-            ' a new view, a table added to it, then deleted with its tables
+            ' a new view with both tables, a relation and a named calculation, then deleted with them
             T.Click(f, T.Find(f, "数据源视图：dsvSales").Parent, MouseButtons.Right)
             T.Run(f, "menu新增数据源视图_click")
             Dim dsv = w.Value("select fid from t_datasourceview where fname='新数据源视图'")
             Dim lv5 = T.Ctl(Of ListView)(f, "ListView5")
-            lv5.Items.Cast(Of ListViewItem)().First(Function(i) i.Text = "d_prod").Selected = True
+            For Each table In {"d_prod", "f_sales"}
+                lv5.Items.Cast(Of ListViewItem)().First(Function(i) i.Text = table).Selected = True
+            Next
             T.Run(f, "menu添加到视图_click")
+            Assert.Equal("2", w.Value("select count(*) from t_dsvtable where fdsvid=" & dsv))
+            ' relation by drag: f_sales into the source list, d_prod into the destination list, then
+            ' field fprodid onto fid; Form5 shows the pair and saves it
+            Pick(f, "ListView4", "f_sales")
+            T.Run(f, "ListView6_DragDrop", Nothing, Nothing)
+            Pick(f, "ListView4", "d_prod")
+            T.Run(f, "ListView7_DragDrop", Nothing, Nothing)
+            T.Ctl(Of ListView)(f, "ListView7").Items.Cast(Of ListViewItem)().First(Function(i) i.Text = "fid").Selected = True
+            Pick(f, "ListView6", "fprodid")
+            Dim shown As String = Nothing
+            Using m As New T.Modals()
+                m.OnForm = Sub(form)
+                               shown = T.Ctl(Of Label)(form, "Label1").Text & "|" & T.Ctl(Of Label)(form, "Label2").Text
+                               T.Ctl(Of Button)(form, "Button1").PerformClick()
+                           End Sub
+                T.Run(f, "ListView7_DragDrop", Nothing, Nothing)
+            End Using
+            Assert.Equal("来源表：f_sales|目标表：d_prod", shown)
+            Assert.Equal("f_sales.fprodid=d_prod.fid ", T.Ctl(Of RichTextBox)(f, "RichTextBox4").Text)
+            Assert.Equal("1", w.Value("select count(*) from t_dsvtablerelation where fdsvid=" & dsv))
+            ' a named calculation on the source table
+            T.SetField(f, "Sourcelistview1", T.Ctl(Of ListView)(f, "ListView6"))
+            T.SetField(f, "calctableid", CInt(w.Value("select fid from t_tables where fname='f_sales'")))
+            T.Run(f, "menu增加命名计算_click")
+            SetProp(f, "my命名计算信息", "公式", "famount*2")
+            T.Edit(f, "my命名计算信息", "PropertyGrid8", "名称", "fdouble")
+            Assert.Equal("famount*2", w.Value("select a.fformula from t_dsvtablecalc a join t_dsvtable b on a.fdsvtableid=b.fid where b.fdsvid=" & dsv).Trim())
+            ' remove f_sales from the view through the table list's menu: its relation and calculation go too
+            Pick(f, "ListView4", "f_sales")
+            Dim tablemenu = T.Ctl(Of ListView)(f, "ListView4").ContextMenuStrip
+            GetType(ToolStripDropDown).GetMethod("OnOpening", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(tablemenu, {New System.ComponentModel.CancelEventArgs()})
+            Using New T.Modals()
+                tablemenu.Items.Cast(Of ToolStripItem)().First(Function(i) i.Text = "删除视图表").PerformClick()
+            End Using
             Assert.Equal("1", w.Value("select count(*) from t_dsvtable where fdsvid=" & dsv))
+            Assert.Equal("0", w.Value("select count(*) from t_dsvtablerelation where fdsvid=" & dsv))
+            Assert.Equal("0", w.Value("select count(*) from t_dsvtablecalc"))
             T.Click(f, T.Find(f, "数据源视图：新数据源视图"), MouseButtons.Right)
             Using New T.Modals()
                 T.Run(f, "menu删除数据源视图_click")
@@ -204,7 +237,7 @@ Public Class Part008OlapTests
     ' ------------------------------------------------------------------ 3. dimensions
 
     <Fact>
-    Public Sub Dimension_AddHierarchyEditDelete()
+    Public Sub Dimension_WizardAddHierarchyEditDelete()
         Dim w As New Warehouse("t008dim")
         Dim f = T.Start(w)
         Try
@@ -214,9 +247,9 @@ Public Class Part008OlapTests
             Using m As New T.Modals()
                 m.OnForm = Sub(form)
                                T.Ctl(Of ComboBox)(form, "ComboBox21").SelectedValue = "Regular"
-                               For Each pick In {"ComboBox20:dsvSales", "ComboBox1:d_prod", "ComboBox2:fid", "ComboBox3:fname", "ComboBox5:fid", "ComboBox7:fname"}
-                                   Dim box = T.Ctl(Of ComboBox)(form, pick.Split(":"c)(0))
-                                   box.SelectedIndex = box.FindStringExact(pick.Split(":"c)(1))
+                               For Each choice In {"ComboBox20:dsvSales", "ComboBox1:d_prod", "ComboBox2:fid", "ComboBox3:fname", "ComboBox5:fid", "ComboBox7:fname"}
+                                   Dim box = T.Ctl(Of ComboBox)(form, choice.Split(":"c)(0))
+                                   box.SelectedIndex = box.FindStringExact(choice.Split(":"c)(1))
                                Next
                                T.Ctl(Of Button)(form, "Button1").PerformClick()
                            End Sub
@@ -253,6 +286,80 @@ Public Class Part008OlapTests
         End Try
     End Sub
 
+    ' ------------------------------------------------------------------ 4. cubes
+
+    <Fact>
+    Public Sub Cube_AddFactTableDimensionMeasuresCalcPreviewDelete()
+        Dim w As New Warehouse("t008cube")
+        Dim f = T.Start(w)
+        Try
+            Metadata(w, f)
+            T.Click(f, T.Find(f, "OLAP数据库：Sales").Nodes("多维数据集"), MouseButtons.Right)
+            T.Run(f, "menu新增CUBE_click")
+            Dim cube = w.Value("select fid from t_cube where fname='新CUBE'")
+            ' fact table f_sales, then dimension Prod from the view's lists
+            Pick(f, "ListView10", "f_sales")
+            T.Run(f, "menu添加事实表_click")
+            Assert.Equal("f_sales", w.Value("select fname from t_cubemeasuregroup where fcubeid=" & cube))
+            Pick(f, "ListView12", "Prod")
+            Using New T.Modals()
+                T.Run(f, "menu添加cube维度_click")
+            End Using
+            Assert.Equal("1", w.Value("select count(*) from t_cubedim where fcubeid=" & cube))
+            Assert.Equal("1", w.Value("select count(*) from t_cubemgfactkey a join t_cubemgreference b on a.fmgdimid=b.fid join t_cubemeasuregroup c on b.fmgid=c.fid where c.fcubeid=" & cube))
+            ' generate a sum and a count measure from the fact field famount dropped on the measure sheet
+            Pick(f, "ListView14", "famount")
+            Dim data As New DataObject(DataFormats.Text, "f_sales.famount")
+            T.Run(f, "PropertyGrid2_DragDrop", T.Ctl(Of PropertyGrid)(f, "PropertyGrid2"), New DragEventArgs(data, 0, 0, 0, DragDropEffects.Move, DragDropEffects.Move))
+            SetProp(f, "my生成度量值", "汇总", True)
+            SetProp(f, "my生成度量值", "计数", True)
+            Using m As New T.Modals()
+                T.Run(f, "ToolBar_CUBEGeneration_Click")
+                Assert.Equal("提示: 成功生成度量值与计算单元！", m.All)
+            End Using
+            Assert.Equal("famount:sum,famount计数:count", String.Join(",", {"famount", "famount计数"}.Select(Function(n) n & ":" & w.Value("select faggfunction from t_cubemeasure where fcubeid=" & cube & " and fname='" & n & "'"))))
+            ' a calculated member, its formula written by dropping a measure into the formula editor
+            Dim cubetree = T.Ctl(Of TreeView)(f, "tvwcube1")
+            cubetree.SelectedNode = T.Flatten(cubetree.Nodes).First(Function(n) n.Text = "计算成员")
+            T.Run(f, "menu新增计算成员_click")
+            T.Run(f, "txt_FormulaValue_DragDrop", Nothing, New DragEventArgs(New DataObject(DataFormats.Text, "[Measures].[famount]"), 0, 0, 0, DragDropEffects.Move, DragDropEffects.Move))
+            Assert.Equal("[Measures].[famount]", w.Value("select fformula from t_cubecalcmember where fname='新计算成员' and fcubeid=" & cube))
+            ' the preview: the web host is filled in and its page (olaptest.asp on the IIS host, missing
+            ' here) is given to a WebBrowser, which has no browser engine under Mono: nothing is shown
+            T.Click(f, T.Find(f, "多维数据集：新CUBE"), MouseButtons.Right)
+            Dim host As String = Nothing, failure As Exception = New Exception()
+            Using m As New T.Modals()
+                m.OnForm = Sub(form)
+                               host = T.Ctl(Of ToolStrip)(form, "ToolStrip1").Items.OfType(Of ToolStripTextBox)().First().Text
+                               failure = Record.Exception(Sub() T.Run(form, "ToolStripButton1_Click"))
+                               form.Close()
+                           End Sub
+                T.Run(f, "menu预览CUBE_click")
+            End Using
+            Assert.Equal(Warehouse.Server, host)
+            Assert.Null(failure)
+            ' delete the cube with its parts
+            T.Click(f, T.Find(f, "多维数据集：新CUBE"), MouseButtons.Right)
+            Using New T.Modals()
+                T.Run(f, "menu删除CUBE_click")
+            End Using
+            Assert.Equal("0", w.Value("select count(*) from t_cube where fid=" & cube))
+            Assert.Equal("0", w.Value("select count(*) from t_cubemeasure where fcubeid=" & cube))
+            Assert.Equal("0", w.Value("select count(*) from t_cubedim where fcubeid=" & cube))
+            Assert.Equal("0", w.Value("select count(*) from t_cubecalcmember where fcubeid=" & cube))
+        Finally
+            f.Dispose()
+        End Try
+    End Sub
+
+    ''' <summary>Selects the item of a list as the mouse does before a drag (the list becomes Sourcelistview).</summary>
+    Private Shared Sub Pick(f As frmmain, list As String, text As String)
+        Dim lv = T.Ctl(Of ListView)(f, list)
+        lv.SelectedItems.Clear()
+        lv.Items.Cast(Of ListViewItem)().First(Function(i) i.Text = text).Selected = True
+        T.SetField(f, "Sourcelistview", lv)
+    End Sub
+
     ' ------------------------------------------------------------------ 5. roles
 
     <Fact>
@@ -261,7 +368,7 @@ Public Class Part008OlapTests
         Dim f = T.Start(w)
         Try
             Dim olap = Metadata(w, f)
-            Generate(f, "Sales", "Sales")
+            Generate(f)
             T.Click(f, T.Find(f, "OLAP数据库：Sales").Nodes("角色"), MouseButtons.Right)
             ' the first opening of the role tab lists the Windows users through ADSI (WinNT://), a
             ' host that is missing here: the error ends the role setup after the OLAP connection

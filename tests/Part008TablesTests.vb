@@ -37,7 +37,7 @@ Public Class Part008TablesTests
         target.GetType().GetField(name, BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(target, value)
     End Sub
 
-    ''' <summary>Sets a property of one of frmmain's property objects and raises its grid's change event.</summary>
+    ''' <summary>Sets a property of a property object and raises its grid's change event.</summary>
     Friend Shared Sub Edit(f As frmmain, objfield As String, grid As String, prop As String, value As Object)
         Dim o = Field(f, objfield)
         o.GetType().GetProperty(prop).SetValue(o, value)
@@ -63,8 +63,7 @@ Public Class Part008TablesTests
         Return o.GetType().GetProperty(name).GetValue(o)
     End Function
 
-    ''' <summary>Answers modal forms while it lives: fmLogin logs in to the database, Form hooks
-    ''' other forms (Form6 ...), every message box gets Answer and is kept in Seen.</summary>
+    ''' <summary>Answers modal forms: fmLogin logs in, OnForm takes 008's own forms, message boxes get Answer (kept in Seen).</summary>
     Friend Class Modals
         Implements IDisposable
         Private ReadOnly timer As New Timer With {.Interval = 50}
@@ -107,7 +106,7 @@ Public Class Part008TablesTests
         End Sub
     End Class
 
-    ''' <summary>The program's start (login through fmLogin) with the first solution made as the user makes it.</summary>
+    ''' <summary>The program's start (login) and the first solution.</summary>
     Friend Shared Function Start(w As Warehouse) As frmmain
         w.Run("insert into t_system(fkey,fvalue) values('sqlversion','sql2008')")
         Dim f As New frmmain()
@@ -132,7 +131,7 @@ Public Class Part008TablesTests
         Return nodes.Cast(Of TreeNode)().SelectMany(Function(n) {n}.Concat(Flatten(n.Nodes)))
     End Function
 
-    ''' <summary>Selects a tree node and clicks it (a right click only sets the ids the context menus use).</summary>
+    ''' <summary>Selects and clicks a tree node (a right click only sets the ids the menus use).</summary>
     Friend Shared Sub Click(f As frmmain, node As TreeNode, Optional button As MouseButtons = MouseButtons.Left)
         Tree(f).SelectedNode = node
         Run(f, "tvwmenu_MouseClick", Tree(f), New MouseEventArgs(button, 1, 0, 0, 0))
@@ -267,6 +266,12 @@ Public Class Part008TablesTests
             Assert.Equal({True, True, False}, {dgv.Rows(0).Cells("长度").ReadOnly, dgv.Rows(0).Cells("小数位数").ReadOnly, dgv.Rows(0).Cells("是否种子").ReadOnly})
             Assert.Equal({False, True, True}, {dgv.Rows(1).Cells("长度").ReadOnly, dgv.Rows(1).Cells("小数位数").ReadOnly, dgv.Rows(1).Cells("是否种子").ReadOnly})
             Assert.Equal({False, False, True}, {dgv.Rows(2).Cells("长度").ReadOnly, dgv.Rows(2).Cells("小数位数").ReadOnly, dgv.Rows(2).Cells("是否种子").ReadOnly})
+            ' a name being edited is held to its column size
+            dgv.CurrentCell = dgv.Rows(1).Cells("字段名称")
+            Assert.True(dgv.BeginEdit(True))
+            Assert.Equal(255, CType(dgv.EditingControl, TextBox).MaxLength)
+            dgv.CancelEdit()
+            dgv.EndEdit()
             dgv.CurrentCell = dgv.Rows(2).Cells("小数位数")
             Dim e = Validating(dgv, "长度", 2, "-1")
             Assert.True(e.Cancel)
@@ -496,13 +501,11 @@ Public Class Part008TablesTests
             Click(f, Find(f, "表数据源：src"), MouseButtons.Right)
             Using m As New Modals()
                 Run(f, "menu时间表_click")
-                ' the date prompt is answered with its default; the script defines the create_time
-                ' procedure, which the stand-in cannot create: the job stops with its error
-                Assert.Contains("起始日期", m.All)
-                Assert.Contains("错误: CREATE PROCEDURE", m.All)
-                Assert.DoesNotContain("成功初始化时间表", m.All)
+                ' the date prompt is answered with its default
+                Assert.True(m.All.Contains("起始日期") And m.All.Contains("成功初始化时间表"), m.All)
             End Using
-            Assert.Equal("0", w.Value("select count(*) from t_tables where fname='d_time'"))
+            Assert.NotEqual("0", src.Value("select count(*) from d_time"))
+            Assert.Equal("d_time", Find(f, "表数据源：src").Nodes(0).Text)
             ' MySQL sources are refused
             Dim my = Source(w, "my", "Server=127.0.0.1;Port=3306;Uid=root;Pwd=;Database=mysql;", 5)
             Refresh(f)

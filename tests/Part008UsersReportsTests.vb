@@ -59,6 +59,7 @@ Public Class Part008UsersReportsTests
                     If Not f.IsDisposed AndAlso f.Visible Then f.Close()
                 Else
                     Seen.Add(f.GetType().Name)
+                    busy.Add(f)
                     f.DialogResult = DialogResult.Cancel
                 End If
             Next
@@ -71,6 +72,10 @@ Public Class Part008UsersReportsTests
         Public Sub Dispose() Implements IDisposable.Dispose
             timer.Dispose()
             boxes.Dispose()
+            ' dialogs closed from ShowDialog stay undisposed
+            For Each f In busy
+                f.Dispose()
+            Next
             If failure IsNot Nothing Then Throw New Exception("in a dialog: " & failure.Message, failure)
         End Sub
     End Class

@@ -600,4 +600,38 @@ Public Class Part011EditingTests
         End Using
         Assert.True(members() > before) ' the total row's member
     End Sub
+
+    <Fact>
+    Public Sub Job3_AddsATotalToTheOutermostRowGroup()
+        AddSourceAndDataset()
+        AddTable()
+        Dim t = CType(Open("主体", "表" & Server().Body.ReportItems(0).Name), rp_modify_tablix)
+        Dim tree = Ctl(Of TreeView)(t, "TreeView1")
+        Dim rows = Function() Xml().Split({"<TablixRow>"}, StringSplitOptions.None).Length
+        Dim before = rows()
+        Dim group = PickIn(tree, "行组区域", "行1").Nodes(0) ' the outer group (region)
+        tree.SelectedNode = group.Nodes.Cast(Of TreeNode)().First(Function(x) x.Text = "分组信息")
+        Using d As New Modals()
+            Run(t, "btaddtoall_Click")
+            Assert.Contains("添加总计成功", d.All)
+        End Using
+        Assert.Equal(before + 1, rows()) ' the total row
+    End Sub
+
+    <Fact>
+    Public Sub Job1_RewritesADatasetQueryToFewerFields()
+        AddSourceAndDataset()
+        Dim dset = Open("数据集", "sales")
+        Ctl(Of System.Windows.Forms.TextBox)(dset, "qureytxt").Text = "select city from sales"
+        Using d As New Modals()
+            Run(dset, "ToolStripButton2_Click")
+            Dim g = Ctl(Of DataGridView)(dset, "DataGridView1")
+            System.Console.WriteLine("DBG grid " & String.Join(",", g.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells(0).Value) & "/" & CStr(r.Cells(1).Value))))
+            Dim dt = CType(Field(dset, "DT"), DataTable)
+            System.Console.WriteLine("DBG dt " & String.Join(",", dt.Rows.Cast(Of DataRow).Select(Function(r) r.RowState.ToString() & ":" & If(r.RowState = DataRowState.Deleted, "", CStr(r(0)) & "/" & CStr(r(1))))))
+            Run(dset, "ToolStripButton3_Click")
+            System.Console.WriteLine("DBG " & d.All)
+        End Using
+        Assert.Equal({"city"}, Server().DataSets(0).Fields.Select(Function(f) f.Name).ToArray())
+    End Sub
 End Class

@@ -35,7 +35,11 @@ Public Class PrintTests
         Next
         SessionStateUtility.AddHttpSessionStateToContext(context, New HttpSessionStateContainer("s", items, New HttpStaticObjectsCollection(), 20, True, HttpCookieMode.UseCookies, SessionStateMode.InProc, False))
         HttpContext.Current = context
-        page.RaiseLoad()
+        Try
+            page.RaiseLoad()
+        Finally
+            HttpContext.Current = Nothing
+        End Try
         Dim html As New IO.StringWriter()
         page.Details.RenderControl(New System.Web.UI.HtmlTextWriter(html))
         Return html.ToString()

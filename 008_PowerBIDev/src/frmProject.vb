@@ -193,17 +193,18 @@ Public Class frmProject
     ''' for a new one); it saves reportsql and sets issql.</summary>
     Private Sub btnSQL_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnSQL.Click
         If curkey() = "" Then Exit Sub
-        Dim f As New frmrpt_SQL
         Dim r = rptrows(reportconnstr, "select sqltitle,sqlstr,connstr from reportsql where pro_id=? and sqlkey=?", curproid(), tvwItemNodeMouseClickName)
-        If r.Count = 0 Then
-            f.txtTitle.Text = tvwItem.SelectedNode.Text
-            f.txtConn.Text = conndw
-        Else
-            f.txtTitle.Text = CStr(r(0)(0))
-            f.txtSQL.Text = CStr(r(0)(1))
-            f.txtConn.Text = CStr(r(0)(2))
-        End If
-        f.ShowDialog(Me)
+        Using f As New frmrpt_SQL
+            If r.Count = 0 Then
+                f.txtTitle.Text = tvwItem.SelectedNode.Text
+                f.txtConn.Text = conndw
+            Else
+                f.txtTitle.Text = CStr(r(0)(0))
+                f.txtSQL.Text = CStr(r(0)(1))
+                f.txtConn.Text = CStr(r(0)(2))
+            End If
+            f.ShowDialog(Me)
+        End Using
     End Sub
 
     Private Sub btnDelSQL_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnDelSQL.Click
@@ -218,11 +219,12 @@ Public Class frmProject
         Dim key = curkey()
         If key = "" Then Exit Sub
         Dim s = rptrows(reportconnstr, "select o.fserver from reportitem i join t_olap o on o.fid=i.folapid where i.pro_id=? and i.node_key=?", curproid(), key)
-        Dim f As New frmrpt_MDX(If(s.Count = 0, servername, Trim(CStr(s(0)(0)))), "MSOLAP.3", Trim(txtCube.Text))
         Dim r = rptrows(reportconnstr, "select mdxtitle,mdxtxt from reportmdx where pro_id=? and mdxkey=?", curproid(), key)
-        f.txtTableTitle.Text = If(r.Count = 0, tvwItem.SelectedNode.Text, CStr(r(0)(0)))
-        If r.Count > 0 Then f.txtMDX.Text = CStr(r(0)(1))
-        f.ShowDialog(Me)
+        Using f As New frmrpt_MDX(If(s.Count = 0, servername, Trim(CStr(s(0)(0)))), "MSOLAP.3", Trim(txtCube.Text))
+            f.txtTableTitle.Text = If(r.Count = 0, tvwItem.SelectedNode.Text, CStr(r(0)(0)))
+            If r.Count > 0 Then f.txtMDX.Text = CStr(r(0)(1))
+            f.ShowDialog(Me)
+        End Using
     End Sub
 
     Private Sub btnDelMDX_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnDelMDX.Click
@@ -237,36 +239,41 @@ Public Class frmProject
         If key = "" Then Exit Sub
         Dim r = rptrows(reportconnstr, "select item_id,rpt_measures from reportitem where pro_id=? and node_key=?", curproid(), key)
         If r.Count = 0 Then Exit Sub
-        Dim f As New frmCondition(CInt(r(0)(0)), Trim(CStr(r(0)(1))), Trim(CStr(r(0)(1))))
-        f.ShowDialog(Me)
+        Using f As New frmCondition(CInt(r(0)(0)), Trim(CStr(r(0)(1))), Trim(CStr(r(0)(1))))
+            f.ShowDialog(Me)
+        End Using
     End Sub
 
     Private Sub btnUserPara_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnUserPara.Click
-        Dim f As New frmUserPara
-        f.ShowDialog(Me)
+        Using f As New frmUserPara
+            f.ShowDialog(Me)
+        End Using
     End Sub
 
     ''' <summary>frmrpt_link; the page it returns ("/folder/page.asp") becomes the item's itemlink.</summary>
     Private Sub btnLink_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnLink.Click
         Dim key = curkey()
         If key = "" Then Exit Sub
-        Dim f As New frmrpt_link
-        f.ShowDialog(Me)
-        If f.StrLink.StartsWith("/") Then
-            rptrows(reportconnstr, "update reportitem set itemlink=? where pro_id=? and node_key=?", f.StrLink, curproid(), key)
-        End If
+        Using f As New frmrpt_link
+            f.ShowDialog(Me)
+            If f.StrLink.StartsWith("/") Then
+                rptrows(reportconnstr, "update reportitem set itemlink=? where pro_id=? and node_key=?", f.StrLink, curproid(), key)
+            End If
+        End Using
     End Sub
 
     Private Sub btnImport_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnImport.Click
-        Dim f As New frmrpt_itemimport(Me)
-        f.ShowDialog(Me)
-        loadprojects(If(f.vproname, cboProject.Text))
+        Using f As New frmrpt_itemimport(Me)
+            f.ShowDialog(Me)
+            loadprojects(If(f.vproname, cboProject.Text))
+        End Using
     End Sub
 
     Private Sub btnExport_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnExport.Click
         If curproid() = 0 Then Exit Sub
-        Dim f As New frmrpt_itemexport
-        f.ShowDialog(Me)
+        Using f As New frmrpt_itemexport
+            f.ShowDialog(Me)
+        End Using
     End Sub
 
     Private Sub btnClose_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnClose.Click

@@ -562,7 +562,7 @@ Partial Public Class frmmain
 
             ' The row is found by both fid and ftype. The drag carries the stored fname even when
             ' the list shows fdesc.
-            strsql = "select fname from v_fieldcalc where fid=" & ListView6.SelectedItems(0).SubItems.Item(1).Text & " and ftype=" & ListView6.SelectedItems(0).SubItems.Item(3).Text
+            strsql = "select fname from v_fieldcalc where fid=" & ListView6.SelectedItems(0).SubItems.Item(1).Text & " and ftype=" & ListView6.SelectedItems(0).SubItems.Item(2).Text
 
 
             Dim sourcecolumn As String

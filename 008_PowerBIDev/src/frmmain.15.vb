@@ -50,10 +50,10 @@ Partial Public Class frmmain
 
             ' Column 0 holds the description when showname is off, so the real fname is read back
             ' by id (subitem 1) and type (subitem 3).
-            strsql = "select fname from v_fieldcalc where fid=" & ListView6.SelectedItems.Item(0).SubItems(1).Text & " and ftype=" & ListView6.SelectedItems.Item(0).SubItems(3).Text
+            strsql = "select fname from v_fieldcalc where fid=" & ListView6.SelectedItems.Item(0).SubItems(1).Text & " and ftype=" & ListView6.SelectedItems.Item(0).SubItems(2).Text
             sourcefieldname = sqlexec.getsqlvalue(strsql, conndw, "string")
 
-            strsql = "select fname from v_fieldcalc where fid=" & ListView7.SelectedItems.Item(0).SubItems(1).Text & " and ftype=" & ListView7.SelectedItems.Item(0).SubItems(3).Text
+            strsql = "select fname from v_fieldcalc where fid=" & ListView7.SelectedItems.Item(0).SubItems(1).Text & " and ftype=" & ListView7.SelectedItems.Item(0).SubItems(2).Text
 
             destfieldname = sqlexec.getsqlvalue(strsql, conndw, "string")
 
@@ -157,7 +157,7 @@ Partial Public Class frmmain
                 Exit Sub
             End If
             Sourcelistview = ListView7
-            strsql = "select fname from v_fieldcalc where fid=" & ListView7.SelectedItems.Item(0).SubItems(1).Text & " and ftype=" & ListView7.SelectedItems.Item(0).SubItems(3).Text
+            strsql = "select fname from v_fieldcalc where fid=" & ListView7.SelectedItems.Item(0).SubItems(1).Text & " and ftype=" & ListView7.SelectedItems.Item(0).SubItems(2).Text
             Dim myname As String = sqlexec.getsqlvalue(strsql, conndw, "string")
             '拖动选中的东西开始移动，设置拖放的类型
             ListView7.DoDragDrop(myname, DragDropEffects.Move)

@@ -1,6 +1,7 @@
 ' frmmain members of the OLAP jobs that the first commit calls but does not hold, written from their
 ' callers: the role tab's connection to the OLAP database (ConnectToOlap) and its cube tree
-' (refreshtvwcube, read by tvwcube_AfterSelect_1 by node level), and the 查询构建器 button's hook.
+' (refreshtvwcube, read by tvwcube_AfterSelect_1 by node level), and the hooks of the 查询构建器 button
+' and of the view table menu.
 Imports Microsoft.AnalysisServices.AdomdClient
 
 Partial Public Class frmmain
@@ -81,6 +82,11 @@ Partial Public Class frmmain
         Next
         If dimroot IsNot Nothing Then tvwcube.Nodes.Add(dimroot)
         tvwcube.Enabled = True
+    End Sub
+
+    ' The table menu of the view's table list ListView4 (its Opening handler has no Handles clause).
+    Private Sub CMenu数据源视图表_Hook(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles CMenu数据源视图表.Opening
+        CMenu数据源视图表_Opening(sender, e)
     End Sub
 
     ' The 查询构建器 button of the data source view toolbar (its handler has no Handles clause).

@@ -87,15 +87,20 @@ Partial Public Class frmmain
         initlistcombo(ComboBox3, New Object() {1}, New String() {"日历时间"})
         initlistcombo(ComboBox5, New Object() {"维度表", "事实表", "其他表"}, New String() {"维度表", "事实表", "其他表"})
         initlistcombo(ComboBox35, New Object() {1, 2}, New String() {"物理表", "视图"})
-        Dim conns As DataTable = paramtable("select fid,fname from t_connstr where fprojid=@p1 order by fid", projid)
-        bindcombo(ComboBox37, conns)
+        inittableconns()
         GlobalClass._表字段设计_增量更新属性2 = New String() {"年", "季", "月", "日"}
         GlobalClass._表字段设计_增量更新属性1 = ComboBox2.Items.Cast(Of Object).Select(Function(o) o.ToString).ToArray
         GlobalClass._表字段设计_增量更新时间基于 = New String() {"日历时间"}
         GlobalClass._表字段设计_表类型 = New String() {"维度表", "事实表", "其他表"}
         GlobalClass._表字段设计_表属于 = New String() {"物理表", "视图"}
-        GlobalClass._表字段设计_数据源 = conns.Rows.Cast(Of DataRow).Select(Function(r) r("fname").ToString).ToArray
         isTabPage = False
+    End Sub
+
+    ''' <summary>ComboBox37 and the 数据源 options: the solution's data sources (also on each opening, as sources come and go).</summary>
+    Private Sub inittableconns()
+        Dim conns As DataTable = paramtable("select fid,fname from t_connstr where fprojid=@p1 order by fid", projid)
+        bindcombo(ComboBox37, conns)
+        GlobalClass._表字段设计_数据源 = conns.Rows.Cast(Of DataRow).Select(Function(r) r("fname").ToString).ToArray
     End Sub
 
     ''' <summary>Selects the item of a value-map combo whose value is v and returns its text ("" if none).</summary>
@@ -144,6 +149,7 @@ Partial Public Class frmmain
         DataGridView1.DataSource = dtable
         initdgv(DataGridView1)
 
+        inittableconns()
         Dim tb As DataTable = paramtable("select * from t_tables where fid=@p1", tableid)
         If tb.Rows.Count = 0 Then
             ' a new table gets the values the metadata reader gives a table it reads

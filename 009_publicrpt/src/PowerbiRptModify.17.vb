@@ -83,7 +83,7 @@ Partial Public Class PowerbiRptModify
                         End If
                     Next
                 End If
-                Dim tm1size As ReportSize = tm.TablixHeader.Size
+                Dim tm1size As ReportSize = If(tm.TablixHeader, members.TablixHeader).Size ' under the hierarchy there is no parent member: the member's own header size
                 Dim currentgroup As Integer = grouplist(0).item(0)
                 Dim subtract = -1
                 Dim insertmember1 As New TablixMember

@@ -69,11 +69,11 @@ Public Class PowerbiPublicForm
     End Function
 
     ''' <summary>
-    ''' Inverse of the type-3 branch: it turns pixels back into millimetres. For example, 76 * 150 /
-    ''' 567 = 20.1.
+    ''' Inverse of the type-2 branch: it turns pixels back into centimetres, which the designer
+    ''' stores as SizeTypes.Cm. For example, 76 * 15 / 567 = 2.01.
     ''' </summary>
     Public Shared Function unitconvert(ByVal sizeint As Integer) As Double
-        Return sizeint * 10 * 15 / 567
+        Return sizeint * 15 / 567
 
     End Function
     ''' <summary>

@@ -50,7 +50,7 @@ Partial Class rp_design
         Dim ListViewItem29 As System.Windows.Forms.ListViewItem = New System.Windows.Forms.ListViewItem("三维百分比堆积水平圆柱图", 34)
         Dim ListViewItem30 As System.Windows.Forms.ListViewItem = New System.Windows.Forms.ListViewItem("三维簇状水平圆柱图", 35)
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(rp_design))
-        Me.PropertyEditor1 = New EasyIDE.Controls.PropertyEditor
+        Me.PropertyEditor1 = New Global.EasyIDE.Controls.PropertyEditor
         Me.toolStrip1 = New System.Windows.Forms.ToolStrip
         Me.新建NToolStripButton = New System.Windows.Forms.ToolStripButton
         Me.保存SToolStripButton = New System.Windows.Forms.ToolStripButton

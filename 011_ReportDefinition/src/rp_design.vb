@@ -69,7 +69,7 @@ Partial Public Class rp_design
                                 Dim g As Object = 1
                             ElseIf report1.body.reportitems(j).gettype.Name = "Textbox" Then
                                 Dim textboxlist1 = savetextboxdesign(ctrl)
-                                report1 = public_rpt.powerbirptmodify.modifybody_textbox(report1, ctrl.tag.name, ctrl.name, , , , textboxlist1.Item(1), textboxlist1.Item(2), textboxlist1.Item(3), textboxlist1.Item(2).item(0).item(0).item(1))
+                                report1 = public_rpt.powerbirptmodify.modifybody_textbox(report1, ctrl.tag.name, ctrl.name, textboxlist1.Item(0).item(2), textboxlist1.Item(0).item(3), textboxlist1.Item(0).item(4), textboxlist1.Item(1), textboxlist1.Item(2), textboxlist1.Item(3), textboxlist1.Item(2).item(0).item(0).item(1))
 
 
                             ElseIf report1.body.reportitems(j).gettype.Name = "Tablix" Then

@@ -86,7 +86,7 @@ Partial Public Class rp_design
         rp_textbox1.Text = value
         rp_textbox1.值 = value
         Dim st As Style
-        st = ob(2).item(0).item(0).item(1)
+        st = If(ob(2).item(0).item(0).item(1), New Style) ' a text run without a style (a new text box) reads as an empty one
         rp_textbox1.字体样式 = birptweb.styletofont(st)
         ' A Nothing expression means a plain colour. Otherwise the expression is kept and tried as
         ' a colour name: "Red" converts, while a non-colour string throws and is stored as a

@@ -394,8 +394,8 @@ Public Class rp_modify_datasets
                         DataGridView1.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.Fill
                     End If
                     DT.Rows.Add()
-                    DT.Rows(i)("字段名称") = m_fields.Item(i)
-                    DT.Rows(i)("字段源") = m_fields.Item(i)
+                    DT.Rows(DT.Rows.Count - 1)("字段名称") = m_fields.Item(i)
+                    DT.Rows(DT.Rows.Count - 1)("字段源") = m_fields.Item(i)
                     addfields(m_fields.Item(i), m_fields.Item(i))
                     If m_fields1 Is Nothing Then m_fields1 = New ArrayList
                     m_fields1.Add(m_fields.Item(i))

@@ -1,0 +1,14 @@
+' The image component of the report designer (rp_design), written from its callers: rp_design
+' names it rp_image.rp_image, adds an Image item for it to the body and on save writes its
+' image, SizeMode and name back through PowerbiRptModify.addimage. No part holds it, so it lives
+' here in its own namespace.
+Namespace Global.rp_image
+    Public Class rp_image
+        Inherits PictureBox
+
+        Public Sub New()
+            BorderStyle = Windows.Forms.BorderStyle.FixedSingle
+            Size = New Size(100, 100)
+        End Sub
+    End Class
+End Namespace
