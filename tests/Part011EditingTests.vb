@@ -625,12 +625,7 @@ Public Class Part011EditingTests
         Ctl(Of System.Windows.Forms.TextBox)(dset, "qureytxt").Text = "select city from sales"
         Using d As New Modals()
             Run(dset, "ToolStripButton2_Click")
-            Dim g = Ctl(Of DataGridView)(dset, "DataGridView1")
-            System.Console.WriteLine("DBG grid " & String.Join(",", g.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells(0).Value) & "/" & CStr(r.Cells(1).Value))))
-            Dim dt = CType(Field(dset, "DT"), DataTable)
-            System.Console.WriteLine("DBG dt " & String.Join(",", dt.Rows.Cast(Of DataRow).Select(Function(r) r.RowState.ToString() & ":" & If(r.RowState = DataRowState.Deleted, "", CStr(r(0)) & "/" & CStr(r(1))))))
             Run(dset, "ToolStripButton3_Click")
-            System.Console.WriteLine("DBG " & d.All)
         End Using
         Assert.Equal({"city"}, Server().DataSets(0).Fields.Select(Function(f) f.Name).ToArray())
     End Sub

@@ -407,7 +407,7 @@ Public Class rp_modify_datasets
                 For k As Integer = 0 To m_fields.Count - 1
                     If (DataGridView1.Item(0, i).Value.ToString) = m_fields.Item(k) = True Then [isnot] = True
                 Next
-                If [isnot] = False Then DataGridView1.Rows.RemoveAt(i)
+                If [isnot] = False Then DT.Rows.RemoveAt(i) ' through the table: on Mono a bound grid's RemoveAt leaves the table row
             Next
         End If
         BtnState()
