@@ -33,11 +33,16 @@ for port in 1433 3306; do
 done
 sleep 1
 PACKAGES=$(dotnet nuget locals global-packages --list | sed 's/^global-packages: //')
-set +e
-mono "$PACKAGES/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe" bin/Tests.dll -parallel none -noshadow -verbose 2>&1 | tee "$RUN/xunit.log"
-set -e
-# Mono may time out finalizing the test domain once every test has run, and the runner then
-# exits without its summary: the per-test lines of the finished run decide.
+mono "$PACKAGES/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe" bin/Tests.dll -parallel none -noshadow -verbose > "$RUN/xunit.log" 2>&1 &
+XUNIT=$!
+tail -n +1 -f --pid=$XUNIT "$RUN/xunit.log" &
+# Once every test has run, Mono may time out finalizing the test domain or stall in its WinForms
+# timers, and the runner then never prints its summary: it gets a minute to exit, and the
+# per-test lines of the finished run decide.
+while kill -0 $XUNIT 2>/dev/null && ! grep -q "Finished: *Tests" "$RUN/xunit.log"; do sleep 2; done
+for _ in $(seq 1 30); do kill -0 $XUNIT 2>/dev/null && sleep 2; done
+kill -9 $XUNIT 2>/dev/null || true
+wait $XUNIT 2>/dev/null || true
 grep -q "Finished: *Tests" "$RUN/xunit.log" || { echo "the test run did not finish"; exit 1; }
 total=$(grep -c "\[FINISHED\]" "$RUN/xunit.log" || true)
 failed=$(grep -c "\[FAIL\]" "$RUN/xunit.log" || true)
