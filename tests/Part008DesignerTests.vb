@@ -13,28 +13,9 @@ Public Class Part008DesignerTests
 
     ' ------------------------------------------------------------------ helpers
 
-    ''' <summary>Calls a (private) handler or method as its click would.</summary>
-    Private Shared Function Run(target As Object, method As String, ParamArray args As Object()) As Object
-        Dim m = target.GetType().GetMethod(method, BindingFlags.Public Or BindingFlags.NonPublic Or BindingFlags.Instance)
-        If args.Length = 0 AndAlso m.GetParameters().Length = 2 Then args = {Nothing, EventArgs.Empty}
-        Try
-            Return m.Invoke(target, args)
-        Catch ex As TargetInvocationException
-            Throw ex.InnerException
-        End Try
-    End Function
-
-    Private Shared Function Ctl(Of T As Control)(parent As Control, name As String) As T
-        Return CType(parent.Controls.Find(name, True)(0), T)
-    End Function
-
     ''' <summary>A global of 008's Module1.</summary>
     Private Shared Function G(name As String) As Object
         Return GetType(frmmain).Assembly.GetType("PowerBIDev.Module1").GetField(name).GetValue(Nothing)
-    End Function
-
-    Private Shared Function Field(target As Object, name As String) As Object
-        Return target.GetType().GetField(name, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(target)
     End Function
 
     ''' <summary>Answers modal forms while it lives: fmLogin is filled in and connected, every

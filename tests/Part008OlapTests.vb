@@ -23,7 +23,7 @@ Public Class Part008OlapTests
     End Function
 
     Private Shared Sub SetProp(f As frmmain, objfield As String, name As String, value As Object)
-        Dim o = T.Field(f, objfield)
+        Dim o = Field(f, objfield)
         o.GetType().GetProperty(name).SetValue(o, value)
     End Sub
 
@@ -71,17 +71,17 @@ Public Class Part008OlapTests
         w.Run("insert into t_cubemeasure (fcubeid,fmgid,ftableid,ffieldid,fname,fname_e,fdesc,fisdefault,faggfunction) values (" & cb & "," & mg & "," & s & "," & fid(s, "famount") & ",'Amount','Amount','',1,'sum')" & Chr(2) &
               "insert into t_cubemgreference (fmgid,fdimid,fdimattrid,ftype) values (" & mg & "," & dm & "," & a & ",1)")
         w.Run("insert into t_cubemgfactkey (fmgdimid,ftableid,ffieldid,fsourcetype) values (" & w.Value("select fid from t_cubemgreference where fmgid=" & mg) & "," & s & "," & fid(s, "fprodid") & ",1)")
-        T.Run(f, "refreshtvwmenu", New Object() {Nothing})
+        Run(f, "refreshtvwmenu", New Object() {Nothing})
         Return o
     End Function
 
     ''' <summary>Generates "Sales" on the stand-in server as the 生成OLAP page does.</summary>
     Private Shared Sub Generate(f As frmmain)
         T.Click(f, T.Find(f, "OLAP数据库：Sales"), MouseButtons.Right)
-        T.Run(f, "menu生成OLAP_click")
+        Run(f, "menu生成OLAP_click")
         SetProp(f, "my生成OLAP信息", "OLAP服务器名称", Warehouse.Server)
         Using New T.Modals()
-            T.Run(f, "ToolBar_GenerationOLAPobj_Click")
+            Run(f, "ToolBar_GenerationOLAPobj_Click")
         End Using
     End Sub
 
@@ -95,9 +95,9 @@ Public Class Part008OlapTests
             Dim sales = Metadata(w, f)
             ' add: unregistered, a solution holds at most two
             T.Click(f, T.Find(f, "OLAP数据库元数据"), MouseButtons.Right)
-            T.Run(f, "menu新增OLAP_click")
+            Run(f, "menu新增OLAP_click")
             Using m As New T.Modals()
-                T.Run(f, "menu新增OLAP_click")
+                Run(f, "menu新增OLAP_click")
                 Assert.Contains("请购买软件后使用", m.All)
             End Using
             Assert.Equal("2", w.Value("select count(*) from t_olap"))
@@ -110,20 +110,20 @@ Public Class Part008OlapTests
             Assert.Equal(Microsoft.AnalysisServices.AnalysisState.Processed, StoredDatabase("Sales").State)
             T.Click(f, T.Find(f, "OLAP数据库：Sales"), MouseButtons.Right)
             Using m As New T.Modals()
-                T.Run(f, "menu处理对象_click")
+                Run(f, "menu处理对象_click")
                 Assert.Equal("提示: 成功处理！", m.All)
             End Using
             ' delete the new one, then read "Sales" back over its metadata (a third database would be refused)
             T.Click(f, T.Find(f, "OLAP数据库：新OLAP"), MouseButtons.Right)
             Using New T.Modals()
-                T.Run(f, "menu删除OLAP_click")
+                Run(f, "menu删除OLAP_click")
             End Using
             Assert.Equal("0", w.Value("select count(*) from t_olap where fname='新OLAP'"))
-            T.Run(f, "menu读取OLAP_click")
+            Run(f, "menu读取OLAP_click")
             SetProp(f, "myOLAP数据库信息", "OLAP服务器", Warehouse.Server)
             SetProp(f, "myOLAP数据库信息", "OLAP数据库名称", "Sales")
             Using m As New T.Modals()
-                T.Run(f, "ToolBar_ReadOLAPobj_Click")
+                Run(f, "ToolBar_ReadOLAPobj_Click")
                 Assert.Contains("读取OLAP成功", m.All)
             End Using
             Dim again = w.Value("select fid from t_olap where fname='Sales'")
@@ -148,19 +148,19 @@ Public Class Part008OlapTests
             Dim built As String = Nothing, result As DataTable = Nothing
             Using m As New T.Modals()
                 m.OnForm = Sub(form)
-                               Dim fields = T.Ctl(Of TreeView)(form, "tvwFields")
+                               Dim fields = Ctl(Of TreeView)(form, "tvwFields")
                                Child(fields.Nodes(0), "fname").Checked = True
                                Child(fields.Nodes(1), "famount").Checked = True
-                               T.Run(form, "Field_DoubleClick", fields, New TreeNodeMouseClickEventArgs(Child(fields.Nodes(1), "famount"), MouseButtons.Left, 2, 0, 0))
+                               Run(form, "Field_DoubleClick", fields, New TreeNodeMouseClickEventArgs(Child(fields.Nodes(1), "famount"), MouseButtons.Left, 2, 0, 0))
                                Dim q = form.GetType().GetField("query", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(form)
                                q.GetType().GetProperty("排序类型").SetValue(q, "降序")
-                               T.Ctl(Of Button)(form, "btnSQL").PerformClick()
-                               built = T.Ctl(Of RichTextBox)(form, "txtSQL").Text
-                               T.Ctl(Of Button)(form, "btnRun").PerformClick()
-                               result = CType(T.Ctl(Of DataGridView)(form, "dgvResult").DataSource, DataTable)
+                               Ctl(Of Button)(form, "btnSQL").PerformClick()
+                               built = Ctl(Of RichTextBox)(form, "txtSQL").Text
+                               Ctl(Of Button)(form, "btnRun").PerformClick()
+                               result = CType(Ctl(Of DataGridView)(form, "dgvResult").DataSource, DataTable)
                                form.Close()
                            End Sub
-                T.Ctl(Of ToolStrip)(f, "ToolStrip1").Items("ToolStripButton37").PerformClick()
+                Ctl(Of ToolStrip)(f, "ToolStrip1").Items("ToolStripButton37").PerformClick()
                 Assert.Equal("", m.All)
             End Using
             Assert.Equal("select d_prod.fname,f_sales.famount" & vbCrLf & " from d_prod" & vbCrLf & " join f_sales on f_sales.fprodid=d_prod.fid" & vbCrLf & " order by f_sales.famount desc", built)
@@ -170,52 +170,52 @@ Public Class Part008OlapTests
             Using m As New T.Modals()
                 m.OnForm = Sub(form)
                                tables = form.Controls(0).Controls.OfType(Of ListView)().Select(Function(l) l.Columns(0).Text & ":" & l.Items.Count).ToArray()
-                               relations = T.Ctl(Of ListBox)(form, "lstRelation").Items.Cast(Of String)().ToArray()
+                               relations = Ctl(Of ListBox)(form, "lstRelation").Items.Cast(Of String)().ToArray()
                                form.Close()
                            End Sub
-                T.Run(f, "ToolStripButton34_Click")
+                Run(f, "ToolStripButton34_Click")
             End Using
             Assert.Equal({"d_prod:2", "f_sales:2"}, tables)
             Assert.Equal({"f_sales.fprodid=d_prod.fid"}, relations)
             ' a new view with both tables, a relation and a named calculation, then deleted with them
             T.Click(f, T.Find(f, "数据源视图：dsvSales").Parent, MouseButtons.Right)
-            T.Run(f, "menu新增数据源视图_click")
+            Run(f, "menu新增数据源视图_click")
             Dim dsv = w.Value("select fid from t_datasourceview where fname='新数据源视图'")
-            Dim lv5 = T.Ctl(Of ListView)(f, "ListView5")
+            Dim lv5 = Ctl(Of ListView)(f, "ListView5")
             For Each table In {"d_prod", "f_sales"}
                 lv5.Items.Cast(Of ListViewItem)().First(Function(i) i.Text = table).Selected = True
             Next
-            T.Run(f, "menu添加到视图_click")
+            Run(f, "menu添加到视图_click")
             Assert.Equal("2", w.Value("select count(*) from t_dsvtable where fdsvid=" & dsv))
             ' relation by drag: f_sales into the source list, d_prod into the destination list, then
             ' field fprodid onto fid; Form5 shows the pair and saves it
             Pick(f, "ListView4", "f_sales")
-            T.Run(f, "ListView6_DragDrop", Nothing, Nothing)
+            Run(f, "ListView6_DragDrop", Nothing, Nothing)
             Pick(f, "ListView4", "d_prod")
-            T.Run(f, "ListView7_DragDrop", Nothing, Nothing)
-            T.Ctl(Of ListView)(f, "ListView7").Items.Cast(Of ListViewItem)().First(Function(i) i.Text = "fid").Selected = True
+            Run(f, "ListView7_DragDrop", Nothing, Nothing)
+            Ctl(Of ListView)(f, "ListView7").Items.Cast(Of ListViewItem)().First(Function(i) i.Text = "fid").Selected = True
             Pick(f, "ListView6", "fprodid")
             Dim shown As String = Nothing
             Using m As New T.Modals()
                 m.OnForm = Sub(form)
-                               shown = T.Ctl(Of Label)(form, "Label1").Text & "|" & T.Ctl(Of Label)(form, "Label2").Text
-                               T.Ctl(Of Button)(form, "Button1").PerformClick()
+                               shown = Ctl(Of Label)(form, "Label1").Text & "|" & Ctl(Of Label)(form, "Label2").Text
+                               Ctl(Of Button)(form, "Button1").PerformClick()
                            End Sub
-                T.Run(f, "ListView7_DragDrop", Nothing, Nothing)
+                Run(f, "ListView7_DragDrop", Nothing, Nothing)
             End Using
             Assert.Equal("来源表：f_sales|目标表：d_prod", shown)
-            Assert.Equal("f_sales.fprodid=d_prod.fid ", T.Ctl(Of RichTextBox)(f, "RichTextBox4").Text)
+            Assert.Equal("f_sales.fprodid=d_prod.fid ", Ctl(Of RichTextBox)(f, "RichTextBox4").Text)
             Assert.Equal("1", w.Value("select count(*) from t_dsvtablerelation where fdsvid=" & dsv))
             ' a named calculation on the source table
-            T.SetField(f, "Sourcelistview1", T.Ctl(Of ListView)(f, "ListView6"))
+            T.SetField(f, "Sourcelistview1", Ctl(Of ListView)(f, "ListView6"))
             T.SetField(f, "calctableid", CInt(w.Value("select fid from t_tables where fname='f_sales'")))
-            T.Run(f, "menu增加命名计算_click")
+            Run(f, "menu增加命名计算_click")
             SetProp(f, "my命名计算信息", "公式", "famount*2")
             T.Edit(f, "my命名计算信息", "PropertyGrid8", "名称", "fdouble")
             Assert.Equal("famount*2", w.Value("select a.fformula from t_dsvtablecalc a join t_dsvtable b on a.fdsvtableid=b.fid where b.fdsvid=" & dsv).Trim())
             ' remove f_sales from the view through the table list's menu: its relation and calculation go too
             Pick(f, "ListView4", "f_sales")
-            Dim tablemenu = T.Ctl(Of ListView)(f, "ListView4").ContextMenuStrip
+            Dim tablemenu = Ctl(Of ListView)(f, "ListView4").ContextMenuStrip
             GetType(ToolStripDropDown).GetMethod("OnOpening", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(tablemenu, {New System.ComponentModel.CancelEventArgs()})
             Using New T.Modals()
                 tablemenu.Items.Cast(Of ToolStripItem)().First(Function(i) i.Text = "删除视图表").PerformClick()
@@ -225,7 +225,7 @@ Public Class Part008OlapTests
             Assert.Equal("0", w.Value("select count(*) from t_dsvtablecalc"))
             T.Click(f, T.Find(f, "数据源视图：新数据源视图"), MouseButtons.Right)
             Using New T.Modals()
-                T.Run(f, "menu删除数据源视图_click")
+                Run(f, "menu删除数据源视图_click")
             End Using
             Assert.Equal("0", w.Value("select count(*) from t_datasourceview where fid=" & dsv))
             Assert.Equal("0", w.Value("select count(*) from t_dsvtable where fdsvid=" & dsv))
@@ -246,14 +246,14 @@ Public Class Part008OlapTests
             T.Click(f, T.Find(f, "OLAP数据库：Sales").Nodes("维度"), MouseButtons.Right)
             Using m As New T.Modals()
                 m.OnForm = Sub(form)
-                               T.Ctl(Of ComboBox)(form, "ComboBox21").SelectedValue = "Regular"
+                               Ctl(Of ComboBox)(form, "ComboBox21").SelectedValue = "Regular"
                                For Each choice In {"ComboBox20:dsvSales", "ComboBox1:d_prod", "ComboBox2:fid", "ComboBox3:fname", "ComboBox5:fid", "ComboBox7:fname"}
-                                   Dim box = T.Ctl(Of ComboBox)(form, choice.Split(":"c)(0))
+                                   Dim box = Ctl(Of ComboBox)(form, choice.Split(":"c)(0))
                                    box.SelectedIndex = box.FindStringExact(choice.Split(":"c)(1))
                                Next
-                               T.Ctl(Of Button)(form, "Button1").PerformClick()
+                               Ctl(Of Button)(form, "Button1").PerformClick()
                            End Sub
-                T.Run(f, "menu维度向导_click")
+                Run(f, "menu维度向导_click")
                 Assert.Equal("提示: 成功生成维度！", m.All)
             End Using
             Dim wizard = w.Value("select fid from t_dim where fname='产品' and folapid=" & olap)
@@ -262,7 +262,7 @@ Public Class Part008OlapTests
             Assert.Equal("3", w.Value("select count(*) from t_dimattrkey a join t_dimattr b on a.fdimattrid=b.fid where b.fdimid=" & wizard))
             ' a new dimension saved from its property grid
             T.Click(f, T.Find(f, "OLAP数据库：Sales").Nodes("维度"), MouseButtons.Right)
-            T.Run(f, "menu新增维度_click")
+            Run(f, "menu新增维度_click")
             SetProp(f, "my维度基本信息", "来源视图", "dsvSales")
             SetProp(f, "my维度基本信息", "维度英文名称", "Cust")
             T.Edit(f, "my维度基本信息", "PropertyGrid9", "维度名称", "客户")
@@ -277,7 +277,7 @@ Public Class Part008OlapTests
             ' delete the new one
             T.Click(f, T.Find(f, "维度：客户"), MouseButtons.Right)
             Using New T.Modals()
-                T.Run(f, "menu删除维度_click")
+                Run(f, "menu删除维度_click")
             End Using
             Assert.Equal("0", w.Value("select count(*) from t_dim where fname='客户'"))
             Assert.Equal("2", w.Value("select count(*) from t_dim"))
@@ -295,34 +295,34 @@ Public Class Part008OlapTests
         Try
             Metadata(w, f)
             T.Click(f, T.Find(f, "OLAP数据库：Sales").Nodes("多维数据集"), MouseButtons.Right)
-            T.Run(f, "menu新增CUBE_click")
+            Run(f, "menu新增CUBE_click")
             Dim cube = w.Value("select fid from t_cube where fname='新CUBE'")
             ' fact table f_sales, then dimension Prod from the view's lists
             Pick(f, "ListView10", "f_sales")
-            T.Run(f, "menu添加事实表_click")
+            Run(f, "menu添加事实表_click")
             Assert.Equal("f_sales", w.Value("select fname from t_cubemeasuregroup where fcubeid=" & cube))
             Pick(f, "ListView12", "Prod")
             Using New T.Modals()
-                T.Run(f, "menu添加cube维度_click")
+                Run(f, "menu添加cube维度_click")
             End Using
             Assert.Equal("1", w.Value("select count(*) from t_cubedim where fcubeid=" & cube))
             Assert.Equal("1", w.Value("select count(*) from t_cubemgfactkey a join t_cubemgreference b on a.fmgdimid=b.fid join t_cubemeasuregroup c on b.fmgid=c.fid where c.fcubeid=" & cube))
             ' generate a sum and a count measure from the fact field famount dropped on the measure sheet
             Pick(f, "ListView14", "famount")
             Dim data As New DataObject(DataFormats.Text, "f_sales.famount")
-            T.Run(f, "PropertyGrid2_DragDrop", T.Ctl(Of PropertyGrid)(f, "PropertyGrid2"), New DragEventArgs(data, 0, 0, 0, DragDropEffects.Move, DragDropEffects.Move))
+            Run(f, "PropertyGrid2_DragDrop", Ctl(Of PropertyGrid)(f, "PropertyGrid2"), New DragEventArgs(data, 0, 0, 0, DragDropEffects.Move, DragDropEffects.Move))
             SetProp(f, "my生成度量值", "汇总", True)
             SetProp(f, "my生成度量值", "计数", True)
             Using m As New T.Modals()
-                T.Run(f, "ToolBar_CUBEGeneration_Click")
+                Run(f, "ToolBar_CUBEGeneration_Click")
                 Assert.Equal("提示: 成功生成度量值与计算单元！", m.All)
             End Using
             Assert.Equal("famount:sum,famount计数:count", String.Join(",", {"famount", "famount计数"}.Select(Function(n) n & ":" & w.Value("select faggfunction from t_cubemeasure where fcubeid=" & cube & " and fname='" & n & "'"))))
             ' a calculated member, its formula written by dropping a measure into the formula editor
-            Dim cubetree = T.Ctl(Of TreeView)(f, "tvwcube1")
+            Dim cubetree = Ctl(Of TreeView)(f, "tvwcube1")
             cubetree.SelectedNode = T.Flatten(cubetree.Nodes).First(Function(n) n.Text = "计算成员")
-            T.Run(f, "menu新增计算成员_click")
-            T.Run(f, "txt_FormulaValue_DragDrop", Nothing, New DragEventArgs(New DataObject(DataFormats.Text, "[Measures].[famount]"), 0, 0, 0, DragDropEffects.Move, DragDropEffects.Move))
+            Run(f, "menu新增计算成员_click")
+            Run(f, "txt_FormulaValue_DragDrop", Nothing, New DragEventArgs(New DataObject(DataFormats.Text, "[Measures].[famount]"), 0, 0, 0, DragDropEffects.Move, DragDropEffects.Move))
             Assert.Equal("[Measures].[famount]", w.Value("select fformula from t_cubecalcmember where fname='新计算成员' and fcubeid=" & cube))
             ' the preview: the web host is filled in and its page (olaptest.asp on the IIS host, missing
             ' here) is given to a WebBrowser, which has no browser engine under Mono: nothing is shown
@@ -330,18 +330,18 @@ Public Class Part008OlapTests
             Dim host As String = Nothing, failure As Exception = New Exception()
             Using m As New T.Modals()
                 m.OnForm = Sub(form)
-                               host = T.Ctl(Of ToolStrip)(form, "ToolStrip1").Items.OfType(Of ToolStripTextBox)().First().Text
-                               failure = Record.Exception(Sub() T.Run(form, "ToolStripButton1_Click"))
+                               host = Ctl(Of ToolStrip)(form, "ToolStrip1").Items.OfType(Of ToolStripTextBox)().First().Text
+                               failure = Record.Exception(Sub() Run(form, "ToolStripButton1_Click"))
                                form.Close()
                            End Sub
-                T.Run(f, "menu预览CUBE_click")
+                Run(f, "menu预览CUBE_click")
             End Using
             Assert.Equal(Warehouse.Server, host)
             Assert.Null(failure)
             ' delete the cube with its parts
             T.Click(f, T.Find(f, "多维数据集：新CUBE"), MouseButtons.Right)
             Using New T.Modals()
-                T.Run(f, "menu删除CUBE_click")
+                Run(f, "menu删除CUBE_click")
             End Using
             Assert.Equal("0", w.Value("select count(*) from t_cube where fid=" & cube))
             Assert.Equal("0", w.Value("select count(*) from t_cubemeasure where fcubeid=" & cube))
@@ -354,7 +354,7 @@ Public Class Part008OlapTests
 
     ''' <summary>Selects the item of a list as the mouse does before a drag (the list becomes Sourcelistview).</summary>
     Private Shared Sub Pick(f As frmmain, list As String, text As String)
-        Dim lv = T.Ctl(Of ListView)(f, list)
+        Dim lv = Ctl(Of ListView)(f, list)
         lv.SelectedItems.Clear()
         lv.Items.Cast(Of ListViewItem)().First(Function(i) i.Text = text).Selected = True
         T.SetField(f, "Sourcelistview", lv)
@@ -373,21 +373,21 @@ Public Class Part008OlapTests
             ' the first opening of the role tab lists the Windows users through ADSI (WinNT://), a
             ' host that is missing here: the error ends the role setup after the OLAP connection
             Using New T.Modals()
-                Assert.Equal("Cannot create ActiveX component.", Assert.ThrowsAny(Of Exception)(Sub() T.Run(f, "menu新增角色_click")).Message)
+                Assert.Equal("Cannot create ActiveX component.", Assert.ThrowsAny(Of Exception)(Sub() Run(f, "menu新增角色_click")).Message)
             End Using
             Dim role = w.Value("select fid from t_olaprole where folapid=" & olap)
             Assert.Equal("Everyone", w.Value("select fntuser from t_olaprole where fid=" & role))
             ' the next click on the role finds the tab open and sets it up
             T.Click(f, T.Find(f, "角色：新角色"))
-            Dim cubes = T.Ctl(Of CheckedListBox)(f, "CheckedListBox5")
+            Dim cubes = Ctl(Of CheckedListBox)(f, "CheckedListBox5")
             Assert.Equal({"SalesCube"}, cubes.Items.Cast(Of String)().ToArray())
             Assert.True(cubes.GetItemChecked(0))
-            Dim tvw = T.Ctl(Of TreeView)(f, "tvwcube")
+            Dim tvw = Ctl(Of TreeView)(f, "tvwcube")
             Assert.Equal({"SalesCube", "维度"}, tvw.Nodes.Cast(Of TreeNode)().Select(Function(n) n.Text).ToArray())
             ' members of the cube's Product hierarchy: untick "ink" (选择成员: a denied set) and save
             Dim product = Child(Child(tvw.Nodes(0), "Prod"), "Product")
             tvw.SelectedNode = product
-            Dim members = T.Ctl(Of TreeView)(f, "TreeView1")
+            Dim members = Ctl(Of TreeView)(f, "TreeView1")
             members.Nodes(0).Expand()
             Dim all = members.Nodes(0).Nodes(0)
             all.Expand()
@@ -395,29 +395,29 @@ Public Class Part008OlapTests
             Assert.True(ink.Checked)
             ink.Checked = False
             Using m As New T.Modals()
-                T.Run(f, "ToolBar_RoleSave_Click")
+                Run(f, "ToolBar_RoleSave_Click")
                 Assert.Equal("提示: 成功保存！", m.All)
             End Using
             Assert.Equal("{" & ink.Tag.ToString() & "}", w.Value("select fdeniedset from t_dimperm where froleid=" & role & " and fdimid<>0"))
             Assert.Equal("Prod(授权)", tvw.Nodes(0).Nodes(1).Text)
             ' cube read flag off
             cubes.SetItemChecked(0, False)
-            T.Run(f, "CheckedListBox5_Validating", cubes, New System.ComponentModel.CancelEventArgs())
+            Run(f, "CheckedListBox5_Validating", cubes, New System.ComponentModel.CancelEventArgs())
             Assert.False(CBool(w.Value("select fread from t_dimperm where froleid=" & role & " and fdimid=0")))
             ' update the role on the server
             Using m As New T.Modals()
-                T.Run(f, "ToolBar_RoleUpdate_Click")
+                Run(f, "ToolBar_RoleUpdate_Click")
                 Assert.Equal("提示: 成功更新！", m.All)
             End Using
             Assert.Equal("新角色", StoredDatabase("Sales").Roles(0).Name)
             ' copy, then delete the copy
             T.Click(f, T.Find(f, "角色：新角色"), MouseButtons.Right)
-            T.Run(f, "menu复制角色_click")
+            Run(f, "menu复制角色_click")
             Dim copy = w.Value("select fid from t_olaprole where fname='新角色_复本'")
             Assert.Equal("2", w.Value("select count(*) from t_dimperm where froleid=" & copy))
             T.Click(f, T.Find(f, "角色：新角色_复本"), MouseButtons.Right)
             Using New T.Modals()
-                T.Run(f, "menu删除角色_click")
+                Run(f, "menu删除角色_click")
             End Using
             Assert.Equal("1", w.Value("select count(*) from t_olaprole"))
             Assert.Equal("0", w.Value("select count(*) from t_dimperm where froleid=" & copy))
@@ -435,31 +435,31 @@ Public Class Part008OlapTests
         Try
             Metadata(w, f)
             T.Click(f, T.Find(f, "钻取SQL"), MouseButtons.Right)
-            T.Run(f, "menu新增钻取_click")
+            Run(f, "menu新增钻取_click")
             Dim drill = w.Value("select fid from t_drill where fname='新钻取'")
             Assert.Equal("Sales", T.Prop(f, "my钻取SQL信息", "来源OLAP"))
             Assert.Equal("SalesCube", T.Prop(f, "my钻取SQL信息", "来源CUBE"))
             ' fields of both tables as their drag from the field list writes them: the SQL joins the
             ' tables through the view's relation
-            T.Ctl(Of RichTextBox)(f, "RichTextBox6").Text = "d_prod.fname as 名称,f_sales.famount as 金额,"
+            Ctl(Of RichTextBox)(f, "RichTextBox6").Text = "d_prod.fname as 名称,f_sales.famount as 金额,"
             Using m As New T.Modals()
-                T.Run(f, "ToolBar_GenerationSQL_Click")
+                Run(f, "ToolBar_GenerationSQL_Click")
                 Assert.Equal("", m.All)
             End Using
-            Dim sql = T.Ctl(Of RichTextBox)(f, "RichTextBox9").Text
+            Dim sql = Ctl(Of RichTextBox)(f, "RichTextBox9").Text
             Assert.StartsWith("select d_prod.fname as 名称,f_sales.famount as 金额" & vbCrLf & " from  d_prod,f_sales" & vbCrLf & " where f_sales.fprodid = d_prod.fid", sql)
             ' test: the first 10 rows from the data source
-            T.Run(f, "ToolBar_TestSQL_Click")
-            Assert.Equal(2, CType(T.Ctl(Of DataGridView)(f, "DataGridView6").DataSource, DataTable).Rows.Count)
+            Run(f, "ToolBar_TestSQL_Click")
+            Assert.Equal(2, CType(Ctl(Of DataGridView)(f, "DataGridView6").DataSource, DataTable).Rows.Count)
             Using m As New T.Modals()
-                T.Run(f, "ToolBar_SQLSave_Click")
+                Run(f, "ToolBar_SQLSave_Click")
                 Assert.Equal("提示: 成功保存！", m.All)
             End Using
             Assert.Contains("f_sales.famount", w.Value("select ffield from t_drill where fid=" & drill))
             Assert.NotEqual("", w.Value("select fsql from t_drill where fid=" & drill))
             T.Click(f, T.Find(f, "钻取SQL：新钻取"), MouseButtons.Right)
             Using New T.Modals()
-                T.Run(f, "menu删除钻取_click")
+                Run(f, "menu删除钻取_click")
             End Using
             Assert.Equal("0", w.Value("select count(*) from t_drill"))
         Finally

@@ -32,7 +32,7 @@ Public Class Part008TasksTests
               "insert into t_variables(fname,fdesc,fdatatype,fvalue,fprojid) values('v_n','v_n','9','1'," & projid & ")")
         D.Refresh(f)
         D.Click(f, D.Find(f, "数据转换元数据"), MouseButtons.Right)
-        D.Run(f, "menu新增Dtsx包_click")
+        Run(f, "menu新增Dtsx包_click")
         Dim themeid = w.Value("select max(fid) from t_theme")
         w.Run("insert into t_themeconnstr(fthemeid,fconnid) select " & themeid & ",fid from t_connstr" & Chr(2) &
               "insert into t_themevars(fthemeid,fvarid) select " & themeid & ",fid from t_variables")
@@ -43,20 +43,20 @@ Public Class Part008TasksTests
     ''' <summary>A new task from the package's task folder, named and typed in the property grid.</summary>
     Private Shared Sub NewTask(f As frmmain, name As String, type As String)
         D.Click(f, D.Find(f, "Dts包任务"), MouseButtons.Right)
-        D.Run(f, "menu新增任务_click")
+        Run(f, "menu新增任务_click")
         D.Edit(f, "my任务属性", "PropertyGrid26", "任务名称", name)
         If type <> "SQL任务" Then D.Edit(f, "my任务属性", "PropertyGrid26", "任务类型", type)
     End Sub
 
     Private Shared Sub Save(f As frmmain)
         Using m As New D.Modals()
-            D.Run(f, "ToolBar_SQLTaskSave_Click")
+            Run(f, "ToolBar_SQLTaskSave_Click")
             Assert.Contains("保存成功", m.All)
         End Using
     End Sub
 
     Private Shared Function Script(f As frmmain) As RichTextBox
-        Return D.Ctl(Of RichTextBox)(f, "RichTextBox1")
+        Return Ctl(Of RichTextBox)(f, "RichTextBox1")
     End Function
 
     ' ------------------------------------------------------------------ 1. packages
@@ -68,13 +68,13 @@ Public Class Part008TasksTests
         Try
             Package(w, f)
             D.Click(f, D.Find(f, "数据转换元数据"), MouseButtons.Right)
-            D.Run(f, "menu新增Dtsx包_click")
+            Run(f, "menu新增Dtsx包_click")
             D.Click(f, D.Find(f, "数据转换元数据"), MouseButtons.Right)
-            D.Run(f, "menu新增Dtsx包_click")
+            Run(f, "menu新增Dtsx包_click")
             ' unregistered: at most 3 packages in a solution
             D.Click(f, D.Find(f, "数据转换元数据"), MouseButtons.Right)
             Using m As New D.Modals()
-                D.Run(f, "menu新增Dtsx包_click")
+                Run(f, "menu新增Dtsx包_click")
                 Assert.Contains("请购买软件后使用", m.All)
             End Using
             Assert.Equal("3", w.Value("select count(*) from t_theme"))
@@ -83,7 +83,7 @@ Public Class Part008TasksTests
             D.Edit(f, "my数据转换主题属性", "PropertyGrid16", "主题名称", "Load")
             Assert.Equal("1", w.Value("select count(*) from t_theme where fname='Load'"))
             D.Click(f, D.Find(f, "Dts包：Load"), MouseButtons.Right)
-            D.Run(f, "menu下移Dtsx包_click")
+            Run(f, "menu下移Dtsx包_click")
             Dim packages = D.Find(f, "数据转换元数据").Nodes.Cast(Of TreeNode).Where(Function(n) n.Text.StartsWith("Dts包：")).Select(Function(n) n.Text).ToArray
             Assert.Equal("Dts包：Load", packages(1))
             ' a variable a task uses stays linked; unlinking all keeps it
@@ -93,23 +93,23 @@ Public Class Part008TasksTests
             D.Refresh(f)
             D.Click(f, D.Find(f, "Dts包变量：v_brno"), MouseButtons.Right)
             Using m As New D.Modals()
-                D.Run(f, "menu删除dts变量_click")
+                Run(f, "menu删除dts变量_click")
                 Assert.Contains("不允许删除正在使用的变量", m.All)
             End Using
             D.Click(f, D.Find(f, "Dts包：Load").Nodes("Dts包变量"), MouseButtons.Right)
             Using New D.Modals()
-                D.Run(f, "menu删除dts变量_click")
+                Run(f, "menu删除dts变量_click")
             End Using
             Assert.Equal({"Dts包变量：v_brno"}, D.Find(f, "Dts包：Load").Nodes("Dts包变量").Nodes.Cast(Of TreeNode).Select(Function(n) n.Text).ToArray)
             D.Click(f, D.Find(f, "Dts包数据源：src"), MouseButtons.Right)
             Using New D.Modals()
-                D.Run(f, "menu删除dts数据源_click")
+                Run(f, "menu删除dts数据源_click")
             End Using
             Assert.Equal("0", w.Value("select count(*) from t_themeconnstr a join t_connstr b on a.fconnid=b.fid where b.fname='src'"))
             ' delete the package with its tasks, variables and data sources
             D.Click(f, D.Find(f, "Dts包：Load"), MouseButtons.Right)
             Using m As New D.Modals()
-                D.Run(f, "menu删除Dtsx包_click")
+                Run(f, "menu删除Dtsx包_click")
                 Assert.Contains("成功删除Dts包", m.All)
             End Using
             Assert.Equal("0|0|0|0|2", w.Value("select cast((select count(*) from t_task) as varchar)+'|'+cast((select count(*) from t_taskvar) as varchar)+'|'+cast((select count(*) from t_themevars) as varchar)+'|'+cast((select count(*) from t_themeconnstr) as varchar)+'|'+cast((select count(*) from t_theme) as varchar)"))
@@ -130,7 +130,7 @@ Public Class Part008TasksTests
             D.Edit(f, "my任务属性", "PropertyGrid26", "数据源", "src")
             Script(f).Text = "update s_orders set fname=fname where fid=0" & vbLf & "select 1"
             Using m As New D.Modals()
-                D.Run(f, "ToolBar_SQLTest_Click")
+                Run(f, "ToolBar_SQLTest_Click")
                 Assert.Equal("提示: 测试SQL通过！", m.All)
             End Using
             Save(f)
@@ -138,9 +138,9 @@ Public Class Part008TasksTests
             Assert.Equal("update s_orders set fname=fname where fid=0" & ChrW(3) & "select 1", w.Value("select fsql from t_task"))
             ' a script task reads v_brno and writes v_n
             NewTask(f, "Calc", "脚本任务")
-            Assert.True(D.Ctl(Of GroupBox)(f, "GroupBox6").Visible)
-            D.Ctl(Of CheckedListBox)(f, "CheckedListBox1").SetItemChecked(0, True)
-            D.Ctl(Of CheckedListBox)(f, "CheckedListBox2").SetItemChecked(1, True)
+            Assert.True(Ctl(Of GroupBox)(f, "GroupBox6").Visible)
+            Ctl(Of CheckedListBox)(f, "CheckedListBox1").SetItemChecked(0, True)
+            Ctl(Of CheckedListBox)(f, "CheckedListBox2").SetItemChecked(1, True)
             Script(f).Text = "Dts.TaskResult = 0"
             Save(f)
             Assert.Equal("v_brno|1,v_n|0", String.Join(",", AppHelperRows(w, "select b.fname+'|'+cast(a.freadonly as varchar) from t_taskvar a join t_variables b on a.fvarid=b.fid order by a.forder")))
@@ -150,22 +150,22 @@ Public Class Part008TasksTests
             Assert.Equal("src", D.Prop(f, "my任务属性", "数据源"))
             D.Click(f, D.Find(f, "任务：Calc"))
             Assert.Equal("脚本任务", D.Prop(f, "my任务属性", "任务类型"))
-            Assert.Equal({"v_brno"}, D.Ctl(Of CheckedListBox)(f, "CheckedListBox1").CheckedItems.Cast(Of String).ToArray)
+            Assert.Equal({"v_brno"}, Ctl(Of CheckedListBox)(f, "CheckedListBox1").CheckedItems.Cast(Of String).ToArray)
             Assert.Equal("Dts.TaskResult = 0", Script(f).Text)
             ' move Calc up, then delete it with its variables
             D.Click(f, D.Find(f, "任务：Calc"), MouseButtons.Right)
-            D.Run(f, "menu上移对象_click")
+            Run(f, "menu上移对象_click")
             Assert.Equal({"任务：Calc", "任务：Prepare"}, D.Find(f, "Dts包任务").Nodes.Cast(Of TreeNode).Select(Function(n) n.Text).ToArray)
             D.Click(f, D.Find(f, "任务：Calc"), MouseButtons.Right)
             Using New D.Modals()
-                D.Run(f, "menu删除任务_click")
+                Run(f, "menu删除任务_click")
             End Using
             Assert.Equal("1|0", w.Value("select cast((select count(*) from t_task) as varchar)+'|'+cast((select count(*) from t_taskvar) as varchar)"))
             ' a failing statement is reported
             D.Click(f, D.Find(f, "任务：Prepare"))
             Script(f).Text = "update no_such_table set x=1"
             Using m As New D.Modals()
-                D.Run(f, "ToolBar_SQLTest_Click")
+                Run(f, "ToolBar_SQLTest_Click")
                 Assert.StartsWith("错误:", m.All)
             End Using
         Finally
@@ -189,10 +189,10 @@ Public Class Part008TasksTests
             D.Edit(f, "my任务属性", "PropertyGrid26", "目的表", "d_orders")
             Script(f).Text = "select fid, fname from s_orders"
             ' preview: the first rows of the source
-            D.Run(f, "ToolBar_SQLTest_Click")
-            Assert.Equal(2, D.Ctl(Of DataGridView)(f, "DataGridView5").Rows.Count)
+            Run(f, "ToolBar_SQLTest_Click")
+            Assert.Equal(2, Ctl(Of DataGridView)(f, "DataGridView5").Rows.Count)
             Using m As New D.Modals()
-                D.Run(f, "ToolBar_CreateScript_Click")
+                Run(f, "ToolBar_CreateScript_Click")
                 Assert.Contains("Create Table脚本", m.All)
             End Using
             Assert.Contains("create table", Clipboard.GetText().ToLower())
@@ -201,7 +201,7 @@ Public Class Part008TasksTests
                          w.Value("select cast(ftype as varchar)+'|'+cast(fsqlsource as varchar)+'|'+cast(fdestconnid as varchar)+'|'+cast(fdesttableid as varchar) from t_task"))
             D.Click(f, D.Find(f, "数据流任务：Flow"))
             Assert.Equal("d_orders", D.Prop(f, "my任务属性", "目的表"))
-            Assert.Equal(2, D.Ctl(Of ListView)(f, "ListView15").Items.Count)
+            Assert.Equal(2, Ctl(Of ListView)(f, "ListView15").Items.Count)
         Finally
             If f IsNot Nothing Then f.Dispose()
         End Try
@@ -227,11 +227,11 @@ Public Class Part008TasksTests
             Save(f)
             ' generate the package file into a folder
             D.Click(f, D.Find(f, "Dts包：新Dtsx包"), MouseButtons.Right)
-            D.Run(f, "menu生成Dtsx包_click")
-            Dim props = D.Field(f, "my生成文件信息")
+            Run(f, "menu生成Dtsx包_click")
+            Dim props = Field(f, "my生成文件信息")
             props.GetType().GetProperty("生成路径").SetValue(props, work)
             Using m As New D.Modals()
-                D.Run(f, "ToolBar_GenerationObj_Click")
+                Run(f, "ToolBar_GenerationObj_Click")
                 Assert.Contains("已经成功保存为", m.All)
             End Using
             Dim file = work & "\新Dtsx包.dtsx"
@@ -239,31 +239,31 @@ Public Class Part008TasksTests
             ' execute it
             D.Click(f, D.Find(f, "Dts包：新Dtsx包"), MouseButtons.Right)
             Using m As New D.Modals()
-                D.Run(f, "menu执行对象_click")
+                Run(f, "menu执行对象_click")
                 Assert.Contains("成功执行Dtsx包", m.All)
             End Using
             ' (run from the file "c:\<name>.dtsx"; the engine stand-in checks the tasks and moves no data)
             Assert.True(IO.File.Exists(IO.Path.Combine(work, "c:\新Dtsx包.dtsx")))
             ' read it back into metadata (with the package's password)
             w.Run("delete from t_task")
-            D.Run(f, "menu读取Dtsx包_click")
-            Dim read = D.Field(f, "my读取文件信息")
+            Run(f, "menu读取Dtsx包_click")
+            Dim read = Field(f, "my读取文件信息")
             read.GetType().GetProperty("文件名称").SetValue(read, file)
             read.GetType().GetProperty("主题类型").SetValue(read, "数据转换")
             read.GetType().GetProperty("是否输入DTS文件密码").SetValue(read, True)
             read.GetType().GetProperty("DTS文件密码").SetValue(read, CStr(CreateObject("dllpowerbidev2008.comclasstodtsx").dtsgencode("新Dtsx包.dtsx")))
             Using m As New D.Modals()
-                D.Run(f, "ToolBar_ReadDTSXobj_Click")
+                Run(f, "ToolBar_ReadDTSXobj_Click")
                 Assert.Contains("已经成功读取DTSX文件", m.All)
             End Using
             Assert.Equal("Flow", w.Value("select fname from t_task where ftype=4"))
             ' unregistered: no import once the solution holds 3 packages
             For i = 1 To 2
                 D.Click(f, D.Find(f, "数据转换元数据"), MouseButtons.Right)
-                D.Run(f, "menu新增Dtsx包_click")
+                Run(f, "menu新增Dtsx包_click")
             Next
             Using m As New D.Modals()
-                D.Run(f, "ToolBar_ReadDTSXobj_Click")
+                Run(f, "ToolBar_ReadDTSXobj_Click")
                 Assert.Contains("请购买软件后使用", m.All)
             End Using
         Finally

@@ -8,16 +8,6 @@ Imports PowerBIDev
 
 Public Class Part008UsersReportsTests
 
-    Private Shared Function Run(target As Object, method As String, ParamArray args As Object()) As Object
-        Dim m = target.GetType().GetMethod(method, BindingFlags.Public Or BindingFlags.NonPublic Or BindingFlags.Instance)
-        If args.Length = 0 AndAlso m.GetParameters().Length = 2 Then args = {Nothing, EventArgs.Empty}
-        Try
-            Return m.Invoke(target, args)
-        Catch ex As TargetInvocationException
-            Throw ex.InnerException
-        End Try
-    End Function
-
     ''' <summary>Answers modal forms while it lives: a form type given to [On] gets its action (then
     ''' is closed), message boxes get Answer, any other form is noted by type and cancelled.</summary>
     Private Class Modals

@@ -71,26 +71,6 @@ Public Class Part011DesignerTests
 
     ' ------------------------------------------------------------------ helpers
 
-    Private Shared Function Run(target As Object, method As String, ParamArray args As Object()) As Object
-        Dim mi = target.GetType().GetMethod(method, BindingFlags.Public Or BindingFlags.NonPublic Or BindingFlags.Instance)
-        If args.Length = 0 AndAlso mi.GetParameters().Length = 2 Then args = {Nothing, EventArgs.Empty}
-        Try
-            Return mi.Invoke(target, args)
-        Catch ex As TargetInvocationException
-            Throw ex.InnerException
-        End Try
-    End Function
-
-    Private Shared Function Field(target As Object, name As String) As Object
-        Const all = BindingFlags.Public Or BindingFlags.NonPublic Or BindingFlags.Instance
-        Dim f = target.GetType().GetField(name, all)
-        Return If(f IsNot Nothing, f.GetValue(target), target.GetType().GetProperty(name, all).GetValue(target))
-    End Function
-
-    Private Shared Function Ctl(Of T As Control)(parent As Control, name As String) As T
-        Return CType(parent.Controls.Find(name, True)(0), T)
-    End Function
-
     ''' <summary>Answers modal forms while it lives: `special` may handle a form (return True);
     ''' message boxes and the rest get OK.</summary>
     Private Class Modals

@@ -12,21 +12,6 @@ Public Class Part011Tests
 
     ' ------------------------------------------------------------------ helpers
 
-    ''' <summary>Calls a (private) handler or method of a form as its click would.</summary>
-    Private Shared Function Run(target As Object, method As String, ParamArray args As Object()) As Object
-        Dim m = target.GetType().GetMethod(method, BindingFlags.Public Or BindingFlags.NonPublic Or BindingFlags.Instance)
-        If args.Length = 0 AndAlso m.GetParameters().Length = 2 Then args = {Nothing, EventArgs.Empty}
-        Try
-            Return m.Invoke(target, args)
-        Catch ex As TargetInvocationException
-            Throw ex.InnerException
-        End Try
-    End Function
-
-    Private Shared Function Ctl(Of T As Control)(parent As Control, name As String) As T
-        Return CType(parent.Controls.Find(name, True)(0), T)
-    End Function
-
     ''' <summary>Answers modal forms while it lives: `special` may handle a form (return True),
     ''' every other modal form (message boxes) gets OK.</summary>
     Private Class Modals

@@ -8,21 +8,6 @@ Imports sysadmin
 
 Public Class Part015MenuFormsTests
 
-    Private Shared Function Run(target As Object, method As String, ParamArray args As Object()) As Object
-        Dim t = target.GetType()
-        Dim m As MethodInfo = Nothing
-        Do While m Is Nothing ' a private handler of the base form (fbudget_account1 is fbudget_account's editor)
-            m = t.GetMethod(method, BindingFlags.Public Or BindingFlags.NonPublic Or BindingFlags.Instance Or BindingFlags.DeclaredOnly)
-            t = t.BaseType
-        Loop
-        If args.Length = 0 AndAlso m.GetParameters().Length = 2 Then args = {Nothing, EventArgs.Empty}
-        Try
-            Return m.Invoke(target, args)
-        Catch ex As TargetInvocationException
-            Throw ex.InnerException
-        End Try
-    End Function
-
     Private Shared Function Account(prefix As String) As Warehouse
         Dim w As New Warehouse(prefix)
         w.Run("insert into multidatabase(acctname,dwname,olapname,asserver) values('A','" & w.Name & "','olap1','127.0.0.1')")

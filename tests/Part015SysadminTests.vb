@@ -7,16 +7,6 @@ Imports sysadmin
 
 Public Class Part015SysadminTests
 
-    Private Shared Function Run(target As Object, method As String, ParamArray args As Object()) As Object
-        Dim m = target.GetType().GetMethod(method, BindingFlags.Public Or BindingFlags.NonPublic Or BindingFlags.Instance)
-        If args.Length = 0 AndAlso m.GetParameters().Length = 2 Then args = {Nothing, EventArgs.Empty}
-        Try
-            Return m.Invoke(target, args)
-        Catch ex As TargetInvocationException
-            Throw ex.InnerException
-        End Try
-    End Function
-
     ''' <summary>A fresh warehouse listed as account "A" in its own multidatabase, and the login
     ''' globals the start sets (kingdee).</summary>
     Private Shared Function Account(prefix As String) As Warehouse
