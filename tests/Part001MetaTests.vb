@@ -186,8 +186,10 @@ Public Class Part001MetaTests
 
         Dim insert As String = Meta().createinsertmysql(w.Conn, connid, "customer")
         Assert.Equal("insert into customer( cname )" & vbCrLf & " values('x' );" & vbCrLf & "insert into customer( cname )" & vbCrLf & " values('y''z' );" & vbCrLf, insert)
-        Dim dest = MySqlDatabase("create table customer (cid int not null auto_increment primary key, cname varchar(30))")
+        Dim dest = MySqlDatabase(init)
+        Assert.Equal("", sqlexec.executeSQLbyTranmysql(init, dest, 5))
         Assert.Equal("", sqlexec.executeSQLbyTranmysql(insert, dest, 5))
         Assert.Equal("1|x,2|y'z", Rows(dest, "select cid, cname from customer order by cid", 5))
+        Assert.Equal("0", Rows(dest, "select count(*) from v_orders", 5))
     End Sub
 End Class

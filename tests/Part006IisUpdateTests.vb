@@ -21,6 +21,8 @@ Public Class Part006IisUpdateTests
         page("Powerbi2005/powerbi_default/default.inc", "<a href=""http://devserver.example/bi"">")
         page("Powerbi2005/powerbi_default/connvb.asp", "old")
         page("Powerbi2005/powerbi_default/rpt/r.aspx", "Data Source=devpc.example;Provider=MSOLAP.3;Initial Catalog=bramelin_uf_u8")
+        page("Powerbi2005/powerbi_default/rpt/budget/connvb.aspx", "old")
+        page("Powerbi2005/powerbi_default/rpt/budget/budgetsel.aspx", "url=http://devsrv1.example;")
         page("Powerbi2005/powerbi_default/manager/m.asp", "admin")
         dw.Run("delete from multidatabase delete from installinfo delete from t_system where fkey='sqlversion'")
         dw.Run("insert into multidatabase(acctname,databasename,sourceservername,sourceuserpass,dwname,destservername,destuserpass,olapname,isgroup,asserver,sourceusername,destusername,iisserver) " &
@@ -47,6 +49,9 @@ Public Class Part006IisUpdateTests
         Assert.Equal("<a href=""http://iis1/bi"">", File.ReadAllText(Path.Combine(pages, "default.inc")))
         Assert.Contains("User ID=sa;Password=dp;Initial Catalog=bramelin_u8_dw;Data Source=127.0.0.1", File.ReadAllText(Path.Combine(pages, "connvb.asp")))
         Assert.Equal("Data Source=as1;Provider=MSOLAP.4;Initial Catalog=olap1", File.ReadAllText(Path.Combine(pages, "rpt", "r.aspx")))
+        ' a folder two levels down lands inside rpt and is patched with it
+        Assert.Contains("connstr As String = ""server=127.0.0.1;database=bramelin_u8_dw;uid=sa;pwd=dp""", File.ReadAllText(Path.Combine(pages, "rpt", "budget", "connvb.aspx")))
+        Assert.Equal("url=http://as1;", File.ReadAllText(Path.Combine(pages, "rpt", "budget", "budgetsel.aspx")))
         Assert.False(Directory.Exists(Path.Combine(pages, "manager")))
         Directory.Delete(root, True)
     End Sub

@@ -43,10 +43,24 @@ Public Class Part010RegistTests
 
     <Fact>
     Public Sub ConnectionTestReachesTheServerAndLooksForTheEtlJobInMsdb()
+        ' the program's start (My.MyApplication) in a working folder with a kingdee appsetting.xml
+        Dim dw As New Warehouse("bramelin_kd_k3_dw", fixed:=True)
+        Dim work = IO.Path.Combine(IO.Path.GetTempPath(), "part010_" & Guid.NewGuid().ToString("N").Substring(0, 8))
+        IO.Directory.CreateDirectory(work)
+        IO.File.WriteAllText(IO.Path.Combine(work, "appsetting.xml"), "<basesetting><erpbrand><value>kingdee</value></erpbrand></basesetting>")
+        Dim app = Activator.CreateInstance(Part.GetType("readregistcode.My.MyApplication"), True), before = CurDir()
+        Try
+            ChDir(work)
+            app.GetType().GetMethod("OnCreateMainForm", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(app, Nothing)
+        Finally
+            ChDir(before)
+            IO.Directory.Delete(work, True)
+        End Try
         Using f = NewForm("dwdataconn"), d As New Dialogs()
             Click(f, "dwdataconn_Load")
             Ctl(Of TextBox)(f, "destserver").Text = "127.0.0.1"
             Click(f, "OKButton_Click")
+            Assert.Contains("Initial Catalog=bramelin_kd_k3_dw;", Global1("connstr1"))
             Assert.StartsWith("提示: 数据连接测试成功！" & vbLf & "提示: 发生错误：", d.All)
             Assert.Contains("msdb", d.All)
             Assert.False(Ctl(Of Button)(f, "nextbutton").Enabled)

@@ -1373,7 +1373,7 @@ Public Class ComClasstoMeta
                 If rs("fclass").Value = 1 Then
                     Dim tableid As Integer = rs("fid").Value
                     tablename = rs("fname").Value
-                    script = "--新建表" & rs("fdesc").Value & vbCrLf
+                    script = "-- 新建表" & rs("fdesc").Value & vbCrLf
                     script = script & "drop table if exists " & tablename & " ;" & vbCrLf
                     script = script & "CREATE TABLE " & tablename & " ( " & vbCrLf
 
@@ -1382,7 +1382,7 @@ Public Class ComClasstoMeta
                     Dim i As Integer = 0
                     While Not rs1.EOF
                         If CType(rs1("fdesc").Value.ToString.ToLower, String) <> CType(rs1("fname").Value.ToString.ToLower, String) Then
-                            script = script & "--" & rs1("fdesc").Value & vbCrLf
+                            script = script & "-- " & rs1("fdesc").Value & vbCrLf
                         End If
                         script = script & rs1("fname").Value & " " & rs1("fdatatype").Value & " "
                         If CType(rs1("fisidentity").Value, Boolean) = True Then
@@ -1411,11 +1411,8 @@ Public Class ComClasstoMeta
                     End While
                     script = script & " ) " & vbCrLf
                 Else
-                    script = "--新建视图" & rs("fdesc").Value & vbCrLf
-                    script = script & "GO" & vbCrLf
-                    script = script & "IF  EXISTS (SELECT * FROM dbo.sysobjects WHERE id = OBJECT_ID(N'[dbo].[" & rs("fname").Value & "]') AND OBJECTPROPERTY(id, N'IsView') = 1)" & vbCrLf
-                    script = script & " DROP VIEW [dbo].[" & rs("fname").Value & "] " & vbCrLf
-                    script = script & "GO" & vbCrLf
+                    script = "-- 新建视图" & rs("fdesc").Value & vbCrLf
+                    script = script & "drop view if exists " & rs("fname").Value & " ;" & vbCrLf
                     script = script & pub.sqldecode(rs("fscript").Value)
                 End If
                 rs.MoveNext()

@@ -56,7 +56,8 @@ Namespace Scripting
             Next
         End Sub
 
-        ' Copies the folder's files and subfolders into destination (made when missing).
+        ' Copies the folder's files and subfolders into destination (made when missing); each
+        ' subfolder is made inside it first, so its path, which exists, is not split again.
         Public Sub CopyFolder(source As String, destination As String, Optional overwrite As Boolean = True)
             Dim from = GetFolder(source)
             destination = Resolve(destination)
@@ -65,7 +66,7 @@ Namespace Scripting
                 IO.File.Copy(f.Path, IO.Path.Combine(destination, f.Name), overwrite)
             Next
             For Each d In from.SubFolders
-                CopyFolder(d.Path, IO.Path.Combine(destination, d.Name), overwrite)
+                CopyFolder(d.Path, Directory.CreateDirectory(IO.Path.Combine(destination, d.Name)).FullName, overwrite)
             Next
         End Sub
 
