@@ -267,11 +267,12 @@ Public Class Part008UsersReportsTests
     End Sub
 
     <Fact>
-    Public Sub SchemeIsExportedToTextFilesAndImportedBackAfterDeletion()
+    Public Sub SchemeIsExportedToTextFilesAndImportedUnderANewName()
         Dim w = Login("p008imp")
-        w.Run("insert into reportproject(pro_name,rpt_title) values('S2','Quarterly')")
-        w.Run("insert into reportitem(item_name,node_key,pro_id) values('Quarterly','KEY1',1) insert into reportitem(item_name,node_key,pro_id,issql) values('Stock','KEY1_1',1,1)")
+        w.Run("insert into t_olap(fname) values('SalesDB') insert into reportproject(pro_name,rpt_title) values('S2','Quarterly')")
+        w.Run("insert into reportitem(item_name,node_key,pro_id) values('Quarterly','KEY1',1) insert into reportitem(item_name,node_key,pro_id,issql,ismdx,folapid) values('Stock','KEY1_1',1,1,1,1)")
         w.Run("insert into reportsql(sqltitle,sqlstr,connstr,addtype,sqlkey,pro_id) values('Stock','select 1','Data Source=x;User ID=sa','manymea,table','KEY1_1',1)")
+        w.Run("insert into reportmdx(mdxtitle,mdxprovider,mdxkey,pro_id,mdxtxt,mdxolap) values('Stock','MSOLAP.3','KEY1_1',1,'select {} on 0 from [SalesCube]','SalesDB')")
         InFolder(
             Sub(dir)
                 Dim f As New frmProject()
@@ -283,23 +284,27 @@ Public Class Part008UsersReportsTests
                         Dim main = IO.Path.Combine(dir, "C:\powerbi\report\S2 Quarterly.txt")
                         Dim lines = IO.File.ReadAllLines(main)
                         Assert.Equal("S2;Quarterly", lines(0))
-                        Assert.Equal("Stock;KEY1_1;;;;;;1;;;;0;;;;1;0", lines(3))
+                        ' the item line ends with its OLAP database's name, which the import resolves
+                        Assert.Equal("Stock;KEY1_1;;;;;;1;;;;0;;;;1;1;SalesDB", lines(3))
                         Assert.Equal("Stock;select 1;Data Source=x|User ID=sa;manymea,table;KEY1_1;1", IO.File.ReadAllLines(main.Replace(".txt", " rptsql.txt"))(0))
-                        ' 008's import reads one field more per item than this export writes: the
-                        ' item's OLAP database name (empty here)
-                        IO.File.WriteAllLines(main, lines.Select(Function(l, i) If(i < 2, l, l & ";")))
-                        Run(f, "btnDelProject_Click")
-                        Assert.Equal("0", w.Value("select count(*) from reportitem"))
 
+                        ' the first line names the scheme: imported under a new name beside S2
+                        lines(0) = "S3;Quarterly"
+                        IO.File.WriteAllLines(main, lines)
                         m.On(Of frmrpt_itemimport)(
                             Sub(d)
                                 d.txtFolderAddress.Text = main
                                 Run(d, "Button1_Click")
                             End Sub)
                         Run(f, "btnImport_Click")
-                        Assert.Equal("S2", f.cboProject.Text)
+                        Assert.Equal({"S2", "S3"}, f.cboProject.Items.Cast(Of String)().ToArray())
+                        Assert.Equal("S3", f.cboProject.Text)
                         Assert.Equal("Stock", f.tvwItem.Nodes("KEY1").Nodes("KEY1_1").Text)
-                        Assert.Equal("select 1", w.Value("select sqlstr from reportsql where sqlkey='KEY1_1'"))
+                        Assert.Equal("1/1/1|select 1|select {} on 0 from [SalesCube]|SalesDB", w.Value("select cast(i.issql as varchar)+'/'+cast(i.ismdx as varchar)+'/'+cast(i.folapid as varchar)+'|'+s.sqlstr+'|'+x.mdxtxt+'|'+x.mdxolap from reportitem i join reportsql s on s.pro_id=i.pro_id join reportmdx x on x.pro_id=i.pro_id where i.pro_id=2 and i.node_key='KEY1_1'"))
+                        ' deleting S2 leaves S3's rows
+                        f.cboProject.Text = "S2"
+                        Run(f, "btnDelProject_Click")
+                        Assert.Equal("0/2/1/1", w.Value("select cast((select count(*) from reportitem where pro_id=1) as varchar)+'/'+cast((select count(*) from reportitem where pro_id=2) as varchar)+'/'+cast((select count(*) from reportsql) as varchar)+'/'+cast((select count(*) from reportmdx) as varchar)"))
                     Finally
                         f.Close()
                     End Try
@@ -405,19 +410,30 @@ Public Class Part008UsersReportsTests
     <Fact>
     Public Sub DesignerTreeAndSysadminMenusOpenTheSameForms()
         Dim w = Login("p008open")
-        w.Run("insert into t_user(username) values('admin') insert into reportproject(pro_name,rpt_title) values('S1','Monthly') insert into menu(fmenuid,fmenuname) values(1,'System')")
-        ' 008: the tree's handlers open each form as a dialog
+        ' solution 1 (t_project) and its account, named after it as 008's addacct names it
+        w.Run("insert into t_project(fname) values('P1') insert into multidatabase(acctname,dwname) values('P1','" & w.Name & "')")
+        w.Run("insert into t_user(username,fprojid) values('admin',1) insert into menu(fmenuid,fmenuname,fprojid) values(1,'System',1)")
+        ' 008, in solution 1: the tree's handlers open each form as a dialog; scheme S1 is made in frmProject
+        Module1.projid = 1
         Dim main As New frmmain()
         Using m As New Modals()
+            m.On(Of frmProject)(
+                Sub(d)
+                    d.cboProject.Text = "S1"
+                    d.txtTitle.Text = "Monthly"
+                    Run(d, "btnNewProject_Click")
+                End Sub)
             For Each setup In {"SetUpuser", "SetUpmenu", "SetUpreport", "SetUpreportformat", "SetUpreportright", "SetUpreportgen"}
                 Run(main, setup)
             Next
             Assert.Equal("fmodiuser,fmodimenu,frmProject,frmrpt_format,frmrpt_right,frmReport", m.All.Replace(vbLf, ","))
         End Using
         main.Dispose()
+        Assert.Equal("1", w.Value("select fprojid from reportproject where pro_name='S1'"))
 
-        ' 015: its menus show 008's forms on its warehouse login (defaultdw)
+        ' 015: its menus show 008's forms on its warehouse login (defaultdw) and its account's solution
         Module1.conndw = Nothing
+        Module1.projid = 0
         sysadmin.M_admin.destservername = Warehouse.Server
         sysadmin.M_admin.destusername = "sa"
         sysadmin.M_admin.destuserpass = "x"
@@ -441,7 +457,6 @@ Public Class Part008UsersReportsTests
                 Next
             End Try
             ' and from its report login (account picker): connect, pick the account, open the designer
-            w.Run("insert into multidatabase(acctname,dwname) values('A','" & w.Name & "')")
             Dim login As New sysadmin.frmlogin()
             login.Show()
             Run(login, "btnConnTest_Click")

@@ -154,14 +154,20 @@ Public Class Part015SysadminTests
                 Run(f, "c_ok_Click")
                 Assert.Equal("Profit centre", w.Value("select fname from t_budgetdimension where faccountid='9000001' and fparentid='0'"))
                 Assert.Equal("9000001", w.Value("select fdeptid from t_itemdetailv where fdetailid=8000001"))
+                ' a second centre takes the next number (faccountid<10000000 compares as numbers)
+                f.TreeView1.SelectedNode = f.TreeView1.Nodes(0)
+                Run(f, "Command2_Click")
+                f.menuname.Text = "Cost centre"
+                Run(f, "c_ok_Click")
+                Assert.Equal("Cost centre", w.Value("select fname from t_budgetdimension where faccountid='9000002'"))
 
-                f.TreeView1.SelectedNode = f.TreeView1.Nodes(0).Nodes("9000001 ID")
+                f.TreeView1.SelectedNode = f.TreeView1.Nodes(0).Nodes("9000002 ID")
                 f.TreeView2.Nodes(0).Nodes("101 ID").Checked = True
                 Run(f, "Command5_Click")
-                Assert.Equal("9000001/2/0", w.Value("select fparentid+'/'+cast(flevel as varchar)+'/'+cast(fisclass as varchar) from t_budgetdimension where faccountid='101'"))
+                Assert.Equal("9000002/2/0", w.Value("select fparentid+'/'+cast(flevel as varchar)+'/'+cast(fisclass as varchar) from t_budgetdimension where faccountid='101'"))
                 Assert.Equal(1, f.TreeView2.Nodes(0).Nodes.Count)
 
-                f.TreeView1.SelectedNode = f.TreeView1.Nodes(0).Nodes("9000001 ID")
+                f.TreeView1.SelectedNode = f.TreeView1.Nodes(0).Nodes("9000002 ID")
                 Run(f, "del_Click")
                 Assert.Contains("该项目下有子项目，不允许直接删除！", d.All)
             Finally

@@ -76,7 +76,7 @@ Public Class frmrpt_itemexport
               ";" & Trim(rst.Fields("itemlink").Value.ToString) & ";" & Trim(rst.Fields("tabletype").Value.ToString) & _
               ";" & Trim(rst.Fields("rpt_dimensions2").Value.ToString) & ";" & Trim(rst.Fields("item_output").Value.ToString) & _
               ";" & Trim(rst.Fields("meacfilter").Value.ToString) & ";" & Trim(rst.Fields("topline").Value.ToString) & _
-              ";" & Trim(rst.Fields("toplineoutputtype").Value.ToString) & ";" & Trim(rst.Fields("issql").Value.ToString) & ";" & Trim(rst.Fields("ismdx").Value.ToString) & vbCrLf
+              ";" & Trim(rst.Fields("toplineoutputtype").Value.ToString) & ";" & Trim(rst.Fields("issql").Value.ToString) & ";" & Trim(rst.Fields("ismdx").Value.ToString) & ";" & olapdbname(rst.Fields("folapid").Value) & vbCrLf
 
         Dim lg As String = ""
         Dim rptsql As String = ""
@@ -98,6 +98,13 @@ Public Class frmrpt_itemexport
         TipMsg("导出成功", Tips.提示)
 
     End Sub
+
+    ''' <summary>Field 17 of an item line: the name of the item's OLAP database (t_olap), which the
+    ''' import resolves to its id again.</summary>
+    Private Function olapdbname(ByVal folapid As Object) As String
+        Dim r = rptrows(reportconnstr, "select fname from t_olap where fid=?", CInt(folapid))
+        Return If(r.Count = 0, "", Trim(CStr(r(0)(0))))
+    End Function
 
     Private Sub exportitem(ByVal vitem As IO.StreamWriter, ByVal lg As IO.StreamWriter, _
                            ByVal vrptsql As IO.StreamWriter, ByVal vrptmdx As IO.StreamWriter, _
@@ -143,7 +150,7 @@ Public Class frmrpt_itemexport
                ";" & Trim(rstout.Fields("itemlink").Value.ToString) & ";" & Trim(rstout.Fields("tabletype").Value.ToString) & _
                ";" & Trim(rstout.Fields("rpt_dimensions2").Value.ToString) & ";" & Trim(rstout.Fields("item_output").Value.ToString) & _
                ";" & Trim(rstout.Fields("meacfilter").Value.ToString) & ";" & Trim(rstout.Fields("topline").Value.ToString) & _
-               ";" & Trim(rstout.Fields("toplineoutputtype").Value.ToString) & ";" & Trim(rstout.Fields("issql").Value.ToString) & ";" & Trim(rstout.Fields("ismdx").Value.ToString) & vbCrLf
+               ";" & Trim(rstout.Fields("toplineoutputtype").Value.ToString) & ";" & Trim(rstout.Fields("issql").Value.ToString) & ";" & Trim(rstout.Fields("ismdx").Value.ToString) & ";" & olapdbname(rstout.Fields("folapid").Value) & vbCrLf
 
                 ' Each item is written before its descendants. The item file is therefore a
                 ' depth-first listing in nodeorder.

@@ -9,6 +9,10 @@ Module Mreportforms
         PowerBIDev.Module1.conndw = "Provider=SQLOLEDB.1;Password=" & destuserpass & ";Persist Security Info=False;User ID=" & destusername & ";Initial Catalog=" & defaultdw & ";Data Source=" & destservername
         PowerBIDev.Module1.reportconnstr = PowerBIDev.Module1.conndw
         PowerBIDev.Module1.servername = destservername
+        ' projid (the forms' fprojid filter) is the solution of 015's account: the multidatabase row of
+        ' its warehouse, named after its solution (t_project) as 008's addacct and renames keep it.
+        Dim r = PowerBIDev.rptrows(PowerBIDev.Module1.conndw, "select p.fid from multidatabase m join t_project p on p.fname=m.acctname where m.dwname=? order by m.fid", defaultdw)
+        PowerBIDev.Module1.projid = If(r.Count = 0, 0, CInt(r(0)(0)))
     End Sub
 
     Public ReadOnly Property frmProject As PowerBIDev.frmProject

@@ -643,6 +643,18 @@ Public Class FnCeiling
     End Function
 End Class
 
+' A character value compared with a number (the translator's __num(value, 'int' or 'float')): the
+' text is converted to the number's type as SQL Server's type precedence does, '' giving 0 and
+' text that is no number failing with error 245. Numbers, NULL and stored datetimes pass as they are.
+<SqliteFunction(Name:="__num", Arguments:=2, FuncType:=FunctionType.Scalar)>
+Public Class FnNum
+    Inherits FnBase
+    Protected Overrides Function Run(args() As Object) As Object
+        If Not TypeOf args(0) Is String OrElse CStr(args(0)) Like "####-##-## ##:##:##.###" Then Return args(0)
+        Return If(CStr(args(0)).Trim() = "", 0L, ConvertTo(CStr(args(1)), args(0), 0))
+    End Function
+End Class
+
 ' Text comparison as SQL Server's default collations do it: case-insensitive, trailing spaces ignored.
 <SqliteFunction(Name:="SSCI", FuncType:=FunctionType.Collation)>
 Public Class CollationSsci

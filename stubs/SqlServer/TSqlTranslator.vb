@@ -374,15 +374,16 @@ Public Class Translator
     End Function
 
     ' ---------- translation passes ----------
-    Public Function Translate(input As List(Of Tok)) As List(Of Tok)
+    Public Function Translate(input As List(Of Tok), Optional inner As Boolean = False) As List(Of Tok)
         Dim list As New List(Of Tok)
         For Each t In input
-            If t.Kind = TK.Group Then list.Add(Tok.G(Translate(t.Children))) Else list.Add(t)
+            If t.Kind = TK.Group Then list.Add(Tok.G(Translate(t.Children, True))) Else list.Add(t)
         Next
         list = Names(list)
         list = Functions(list)
         list = Top(list)
         list = Plus(list)
+        list = Compare(list, inner)
         Return list
     End Function
 
@@ -582,6 +583,34 @@ Public Class Translator
                 i += 1
             End While
             r.AddRange(RewriteRun(l.GetRange(st, i - st)))
+        End While
+        Return r
+    End Function
+
+    ' A character value compared with a number is converted to the number's type, as SQL Server's
+    ' data type precedence does (SQLite would compare the number as text): the side facing a
+    ' numeric literal becomes __num(side, 'int' or 'float'). An = that assigns (set x = 1,
+    ' select x = 1) is left alone: only one after where, and, or, on, when, having, not or an
+    ' opening parenthesis compares.
+    Private Function Compare(l As List(Of Tok), inner As Boolean) As List(Of Tok)
+        Dim r As New List(Of Tok)(l)
+        Dim stops = Function(x As Tok, y As Tok) IsBoundary(x) OrElse IsBoundary(y) OrElse (IsValue(x) AndAlso IsValue(y) AndAlso Not (x.Kind = TK.Word AndAlso y.Kind = TK.Group))
+        Dim isNum = Function(run As List(Of Tok)) run.Count > 0 AndAlso run(run.Count - 1).Kind = TK.Num AndAlso Not run(run.Count - 1).Text.StartsWith("0x", StringComparison.OrdinalIgnoreCase) AndAlso (run.Count = 1 OrElse (run.Count = 2 AndAlso (run(0).IsOp("-") OrElse run(0).IsOp("+"))))
+        Dim j = 1
+        While j < r.Count - 1
+            j += 1
+            If r(j - 1).Kind <> TK.Op OrElse Not {"=", "<>", "!=", "<", ">", "<=", ">="}.Contains(r(j - 1).Text) OrElse IsBoundary(r(j - 2)) OrElse IsBoundary(r(j)) Then Continue While
+            Dim op = j - 1, a = op - 1, b = op + 1
+            While a > 0 AndAlso Not stops(r(a - 1), r(a)) : a -= 1 : End While
+            While b < r.Count - 1 AndAlso Not stops(r(b), r(b + 1)) : b += 1 : End While
+            If r(op).Text = "=" AndAlso Not If(a = 0, inner, r(a - 1).IsW("where", "and", "or", "on", "when", "having", "not")) Then Continue While
+            Dim left = r.GetRange(a, op - a), right = r.GetRange(op + 1, b - op)
+            If isNum(left) = isNum(right) Then Continue While
+            Dim numLeft = isNum(left), num = If(numLeft, left, right), other = If(numLeft, right, left), st = If(numLeft, op + 1, a)
+            r.RemoveRange(st, other.Count)
+            other.AddRange({Tok.O(","), Tok.S(If(num.Last().Text.IndexOfAny({"."c, "e"c, "E"c}) >= 0, "float", "int"))})
+            r.InsertRange(st, {Tok.W("__num"), Tok.G(other)})
+            j = st + If(numLeft, 2, 3 + num.Count)
         End While
         Return r
     End Function
