@@ -373,10 +373,10 @@ Public Class Part009PublicRptTests
         PowerbiRptModify.group = New List(Of Object)
         PowerbiRptModify.count = 0
         Dim groups = PowerbiRptModify.getgroup(tablix.TablixRowHierarchy.TablixMembers(0), True)
-        ' one triple per header: region (level 0), city inside it (level 1, toggled by the region
-        ' header) and the region total (level 1, no group)
+        ' one triple per header: region (level 1), city inside it (level 2, toggled by the region
+        ' header) and the region total (level 2, no group)
         Assert.Equal(9, groups.Count)
-        Assert.Equal({0, 1, 1}, {groups(0)(0), groups(3)(0), groups(6)(0)})
+        Assert.Equal({1, 2, 2}, {groups(0)(0), groups(3)(0), groups(6)(0)})
         Assert.Equal(1, groups(6).Count)
         Dim city = L(groups(3), groups(4), groups(5))
         Assert.Equal("=Fields!city.Value", city(0)(2))

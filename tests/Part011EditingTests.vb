@@ -45,6 +45,7 @@ Public Class Part011EditingTests
         PowerbiRptModify.public_path = Warehouse.SourceFile("011_ReportDefinition/src")
         console.catalogTreeView.SelectedNode = console.catalogTreeView.Nodes.Find(path, True)(0)
         Run(console, "catalogTreeView_MouseClick", Nothing, Nothing)
+        Run(console, "ContextMenuStrip1_Click") ' the click on the menu shows the editing side
         Run(console, "修改ToolStripMenuItem_Click")
         m = CType(Ctl(Of TabControl)(console, "TabControl2").SelectedTab.Controls(0), rp_modify)
         Application.DoEvents()
@@ -131,6 +132,17 @@ Public Class Part011EditingTests
         Application.DoEvents()
         Return Ctl(Of TabControl)(m, "tabcontrol").SelectedTab.Controls(0)
     End Function
+
+    ''' <summary>An editor's own 确定 (ToolStripButton3) clicked while the focus is in `typed`, as after
+    ''' typing, with the editor the only tab: it closes its tab and shows no box.</summary>
+    Private Shared Sub Confirm(editor As Control, typed As Control)
+        typed.Focus()
+        Using d As New Modals()
+            CType(Field(editor, "ToolStripButton3"), ToolStripItem).PerformClick()
+            Application.DoEvents()
+            Assert.Equal("", d.All)
+        End Using
+    End Sub
 
     Private Function Server() As Report
         Return CType(PowerbiRptModify.LoadReportDefinition(PowerbiRptModify.public_rs2010, New Report(), path)(1), Report)
@@ -457,7 +469,9 @@ Public Class Part011EditingTests
             Run(g, "EditButton_Click", g.Button16, EventArgs.Empty) ' the button sits on a hidden tab page
         End Using
         Assert.Equal("=Sum(Fields!amount.Value) & "" sold""", Box(g, "gaugeprompt").Text)
-        Run(g, "ToolStripButton3_Click")
+        Confirm(g, Box(g, "gaugeprompt"))
+        Assert.True(console.Visible)
+        Assert.Equal(0, Ctl(Of TabControl)(m, "tabcontrol").TabCount)
         Dim text = Xml()
         Assert.Contains("<MaximumValue>", text)
         Assert.Contains("<ScaleRange Name=""top"">", text)
@@ -563,12 +577,34 @@ Public Class Part011EditingTests
         End Using
         Assert.Equal("=Sum(Fields!amount.Value) * 2", Box(cell, "TextBox1").Text)
         Run(detail, "ToolStripButton2_Click")
-        Using d As New Modals()
-            Run(detail, "ToolStripButton3_Click")
-            Assert.Equal("", d.All)
-        End Using
+        Confirm(detail, Box(cell, "TextBox1"))
+        Assert.Equal(0, tabs.TabCount)
         Dim text = Xml()
         Assert.Contains("=Sum(Fields!amount.Value) * 2", text)
+        ' 插入成员 on the outer group (列1) adds a member without a group below it, with its own
+        ' header and corner cell; 删除 on that member's 详细信息 takes it out again.
+        Dim count = Function(tag As String) Xml().Split({tag}, StringSplitOptions.None).Length - 1
+        Dim headers = count("<TablixHeader>")
+        Dim corner = count("<TablixCornerCell>")
+        Dim groups = count("<Group Name=")
+        ' Levels count from 1: the outer group, then the inner group and its total.
+        Dim levels = Function() PickIn(tree, "行组区域", "行1").Nodes.Cast(Of TreeNode)().Select(Function(x) x.Text).ToArray()
+        Assert.Equal({"列1", "列2", "列2"}, levels())
+        PickIn(tree, "行组区域", "行1", "列1")
+        Using d As New Modals()
+            CType(Field(t, "btinsertmember"), ToolStripItem).PerformClick()
+            Assert.Equal("温馨提示！: 添加成功！", d.All)
+        End Using
+        Assert.Equal({headers + 2, corner + 1, groups}, {count("<TablixHeader>"), count("<TablixCornerCell>"), count("<Group Name=")})
+        Assert.Equal({"列1", "列2", "列3", "列3"}, levels())
+        PickIn(tree, "行组区域", "行1", "列2", "详细信息")
+        Using d As New Modals()
+            CType(Field(t, "btdel"), ToolStripItem).PerformClick()
+            Assert.Equal("温馨提示！: 删除成功！", d.All)
+        End Using
+        Assert.Equal({headers, corner, groups}, {count("<TablixHeader>"), count("<TablixCornerCell>"), count("<Group Name=")})
+        Assert.Equal({"列1", "列2", "列2"}, levels())
+        text = Xml()
         ' 行组区域: a total for the inner row group.
         Dim members = Function() Xml().Split({"<TablixMember>"}, StringSplitOptions.None).Length
         Dim before = members()

@@ -7,7 +7,8 @@ Partial Public Class PowerbiRptModify
     ''' shared group list one triple for every member with a header: the group entry
     ''' {level, group name, first group expression, first sort expression, sort direction, hidden, toggle item}
     ''' (only {level} when the member has no group), the group's filters (getfilters), and the header
-    ''' text box (gettextbox). The level starts at the shared count and grows by one below each header.
+    ''' text box (gettextbox). Levels are 1-based, as del_left and the other readers take them: the
+    ''' level is the shared count plus one and grows by one below each header.
     ''' flag True marks the outermost call, which starts a new list.
     ''' </summary>
     Public Shared Function getgroup(ByVal member As TablixMember, ByVal flag As Boolean) As List(Of Object)
@@ -18,7 +19,7 @@ Partial Public Class PowerbiRptModify
 
         If member.TablixHeader IsNot Nothing Then
             Dim entry As New List(Of Object)
-            entry.Add(level)
+            entry.Add(level + 1)
             Dim filters As New List(Of Object)
             If member.Group IsNot Nothing Then
                 entry.Add(member.Group.Name)

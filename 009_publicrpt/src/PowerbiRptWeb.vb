@@ -41,6 +41,10 @@ Public Class PowerbiRptWeb
         page.Controls.Add(my_control)
         Tabcontrol2.Controls.Add(page)
         Tabcontrol2.SelectedTab = page
+        ' An editor closes by removing its own page. When that page is the selected last one and holds
+        ' the focus, Mono moves the focus to the next tab stop before the TabControl updates its
+        ' selection, and the TabControl then throws from SelectedTab. Out of the tab order, it is passed.
+        Tabcontrol2.TabStop = False
         page = Nothing
     End Sub
     ''' <summary>
@@ -65,6 +69,7 @@ Public Class PowerbiRptWeb
         page.Controls.Add(my_control)
         Tabcontrol2.Controls.Add(page)
         Tabcontrol2.SelectedTab = page
+        Tabcontrol2.TabStop = False ' as above
         page = Nothing
     End Sub
 
