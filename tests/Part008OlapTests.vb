@@ -318,8 +318,15 @@ Public Class Part008OlapTests
                 Assert.Equal("提示: 成功生成度量值与计算单元！", m.All)
             End Using
             Assert.Equal("famount:sum,famount计数:count", String.Join(",", {"famount", "famount计数"}.Select(Function(n) n & ":" & w.Value("select faggfunction from t_cubemeasure where fcubeid=" & cube & " and fname='" & n & "'"))))
-            ' a calculated member, its formula written by dropping a measure into the formula editor
+            ' open a measure, change its description and aggregate and save: all of them are kept
             Dim cubetree = Ctl(Of TreeView)(f, "tvwcube1")
+            cubetree.SelectedNode = T.Flatten(cubetree.Nodes).First(Function(n) n.Text = "度量值：famount")
+            Run(f, "tvwcube1_DoubleClick")
+            SetProp(f, "my度量值", "说明", "销售金额")
+            SetProp(f, "my度量值", "类型", "最大值")
+            T.Edit(f, "my度量值", "PropertyGrid4", "度量值名称", "famount")
+            Assert.Equal("销售金额|max", w.Value("select fdesc+'|'+faggfunction from t_cubemeasure where fcubeid=" & cube & " and fname='famount'"))
+            ' a calculated member, its formula written by dropping a measure into the formula editor
             cubetree.SelectedNode = T.Flatten(cubetree.Nodes).First(Function(n) n.Text = "计算成员")
             Run(f, "menu新增计算成员_click")
             Run(f, "txt_FormulaValue_DragDrop", Nothing, New DragEventArgs(New DataObject(DataFormats.Text, "[Measures].[famount]"), 0, 0, 0, DragDropEffects.Move, DragDropEffects.Move))
@@ -370,14 +377,16 @@ Public Class Part008OlapTests
             Dim olap = Metadata(w, f)
             Generate(f)
             T.Click(f, T.Find(f, "OLAP数据库：Sales").Nodes("角色"), MouseButtons.Right)
-            ' the first opening of the role tab lists the Windows users through ADSI (WinNT://), a
-            ' host that is missing here: the error ends the role setup after the OLAP connection
+            ' the role tab lists Everyone, this machine's groups, then its users as server\name
             Using New T.Modals()
-                Assert.Equal("Cannot create ActiveX component.", Assert.ThrowsAny(Of Exception)(Sub() Run(f, "menu新增角色_click")).Message)
+                Run(f, "menu新增角色_click")
             End Using
             Dim role = w.Value("select fid from t_olaprole where folapid=" & olap)
             Assert.Equal("Everyone", w.Value("select fntuser from t_olaprole where fid=" & role))
-            ' the next click on the role finds the tab open and sets it up
+            Dim users = Ctl(Of CheckedListBox)(f, "CheckedListBox4").Items.Cast(Of String)().ToList()
+            Assert.Equal({"Everyone", "root"}, users.Take(2).ToArray())
+            Assert.Contains(Warehouse.Server & "\root", users)
+            ' a later click on the role sets the tab up again
             T.Click(f, T.Find(f, "角色：新角色"))
             Dim cubes = Ctl(Of CheckedListBox)(f, "CheckedListBox5")
             Assert.Equal({"SalesCube"}, cubes.Items.Cast(Of String)().ToArray())
@@ -441,7 +450,21 @@ Public Class Part008OlapTests
             Assert.Equal("SalesCube", T.Prop(f, "my钻取SQL信息", "来源CUBE"))
             ' fields of both tables as their drag from the field list writes them: the SQL joins the
             ' tables through the view's relation
-            Ctl(Of RichTextBox)(f, "RichTextBox6").Text = "d_prod.fname as 名称,f_sales.famount as 金额,"
+            ' the 列字段 row, then two fields dropped into its box: the second at its start
+            Dim grid = Ctl(Of PropertyGrid)(f, "PropertyGrid25")
+            Dim root = grid.SelectedGridItem
+            Do While root.Parent IsNot Nothing
+                root = root.Parent
+            Loop
+            grid.SelectedGridItem = root.GridItems.Cast(Of GridItem)().SelectMany(Function(c) {c}.Concat(c.GridItems.Cast(Of GridItem)())).First(Function(i) i.Label = "列字段")
+            Dim box = Ctl(Of RichTextBox)(f, "RichTextBox6")
+            Dim drop = Sub(text As String, x As Integer)
+                           Dim p = box.PointToScreen(New Drawing.Point(x, 5))
+                           GetType(Control).GetMethod("OnDragDrop", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(box, {New DragEventArgs(New DataObject(DataFormats.Text, text), 0, p.X, p.Y, DragDropEffects.Move, DragDropEffects.Move)})
+                       End Sub
+            drop("f_sales.famount as 金额,", box.Width - 10)
+            drop("d_prod.fname as 名称,", 0)
+            Assert.Equal("d_prod.fname as 名称,f_sales.famount as 金额,", box.Text)
             Using m As New T.Modals()
                 Run(f, "ToolBar_GenerationSQL_Click")
                 Assert.Equal("", m.All)

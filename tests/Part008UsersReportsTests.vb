@@ -97,7 +97,7 @@ Public Class Part008UsersReportsTests
     ' ------------------------------------------------------------------ 1. users (008's fmodiuser)
 
     <Fact>
-    Public Sub UsersAreAddedChangedAndDeletedWithMenuRightsAndNtSyncNeedsTheDomainHost()
+    Public Sub UsersAreAddedChangedAndDeletedWithMenuRightsAndNtSyncMeetsTheLicenceCheck()
         Dim w = Login("p008user")
         w.Run("insert into t_user(username,userrealname) values('admin','Administrator')")
         w.Run("insert into menu(fmenuid,fmenuname,fparentid,flevel) values(1,'System',0,1) insert into menu(fmenuid,fmenuname,fparentid,flevel) values(2,'Users',1,3)")
@@ -124,8 +124,9 @@ Public Class Part008UsersReportsTests
                 Assert.Equal("User 1", w.Value("select userrealname from t_user where username='u1'"))
                 Assert.Equal("0", w.Value("select count(*) from menu where fright like '%u1%'"))
 
-                ' sync Windows users: the WinNT:// directory is a host that is not here
+                ' sync this machine's users (WinNT stand-in): unregistered, the first new one meets the licence check
                 Run(f, "Command1_Click")
+                Assert.Contains("请购买软件后使用！", m.All)
                 Assert.Equal("2", w.Value("select count(*) from t_user"))
 
                 f.username.Text = "u1"

@@ -357,6 +357,9 @@ Public Class Part015SysadminTests
                 Run(f, "b4_Click")
                 Assert.Equal("123456/salecost,", w.Value("select userpassword+'/'+userright from t_user where username='u1'"))
                 Assert.Equal(";u1;|;u1;", w.Value("select (select fright from menu where fmenuid=1)+'|'+(select fright from menu where fmenuid=2)"))
+                ' sync this machine's users (WinNT stand-in)
+                Run(f, "Command1_Click")
+                Assert.Equal("123456", w.Value("select userpassword from t_user where username='root'"))
 
                 f.username.Text = "u1"
                 Run(f, "b5_Click")

@@ -295,7 +295,7 @@ Public Class fmodiuser
 
         Try
             code1 = CreateObject("pbcode.code")
-            x = GetObject("WinNT://" & servername & ",computer")
+            x = CreateObject("WinNT.Computer", servername)
             code = code1.KeyGeN
 
             key = ""

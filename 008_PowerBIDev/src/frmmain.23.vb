@@ -119,7 +119,7 @@ Partial Public Class frmmain
         CheckedListBox4.Items.Clear()
         ' Late-bound ADSI WinNT provider; the Filter limits enumeration first to groups, then to
         ' users.
-        computer = GetObject("WinNT://" & cname & ",computer")
+        computer = CreateObject("WinNT.Computer", cname)
         computer.Filter = New Object() {"group"}
         CheckedListBox4.Items.Add("Everyone")
         For Each Z In computer

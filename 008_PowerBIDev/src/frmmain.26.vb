@@ -364,8 +364,6 @@ Partial Public Class frmmain
             If errcode <> "" Then
                 TipMsg(errcode, Tips.错误)
             Else
-                refreshtvwcube1(Me.tvwcube1.SelectedNode)
-                tvwcube1.SelectedNode = searchnode(tvwcube1.SelectedNode, measureid.ToString, "")
                 strsql = String.Format("update t_cubemeasure set fname_e='{0}' where fid={1}", Replace(my度量值.英文名称, "'", "''"), measureid)
                 errcode = executeSQLbyTran1(strsql, conndw)
                 If errcode <> "" Then
@@ -389,6 +387,8 @@ Partial Public Class frmmain
                             If errcode <> "" Then
                                 TipMsg(errcode, Tips.错误)
                             Else
+                                refreshtvwcube1(Me.tvwcube1.SelectedNode)
+                                tvwcube1.SelectedNode = searchnode(tvwcube1.SelectedNode, measureid.ToString, "")
                                 PropertyGrid4.Refresh()
                             End If
                         End If

@@ -392,7 +392,15 @@ Partial Public Class frmmain
     Private Sub ListView16_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
     End Sub
 
+    Private Sub RichTextBox6_DragEnter(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles RichTextBox6.DragEnter
+        e.Effect = e.AllowedEffect
+    End Sub
+
     Private Sub RichTextBox6_DragDrop(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles RichTextBox6.DragDrop
+        ' The box's own drop (EnableAutoDragDrop, which Mono's RichTextBox lacks): the dragged text
+        ' goes in at the character under the drop point.
+        RichTextBox6.Select(RichTextBox6.GetCharIndexFromPosition(RichTextBox6.PointToClient(New Point(e.X, e.Y))), 0)
+        RichTextBox6.SelectedText = e.Data.GetData(DataFormats.Text)
     End Sub
 
     Private Sub RichTextBox6_LostFocus(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RichTextBox6.LostFocus

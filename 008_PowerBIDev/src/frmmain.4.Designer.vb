@@ -646,6 +646,7 @@ Partial Class frmmain
                     Or System.Windows.Forms.AnchorStyles.Left) _
                     Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.RichTextBox6.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+        Me.RichTextBox6.AllowDrop = True
         Me.RichTextBox6.EnableAutoDragDrop = True
         Me.RichTextBox6.Location = New System.Drawing.Point(0, 3)
         Me.RichTextBox6.Name = "RichTextBox6"

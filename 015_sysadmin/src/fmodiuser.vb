@@ -325,7 +325,7 @@ Public Class fmodiuser
             Dim obj1 As Object
             Dim ss As String
             code1 = CreateObject("pbcode.code")
-            Dim userobj As Object = GetObject("WinNT://" & destserver.Text & ",computer")
+            Dim userobj As Object = CreateObject("WinNT.Computer", destserver.Text)
             ss = code1.KeyGeN
             dwsql = ""
             userobj.Filter = New Object() {"user"}
