@@ -318,14 +318,18 @@ Public Class Part008OlapTests
                 Assert.Equal("提示: 成功生成度量值与计算单元！", m.All)
             End Using
             Assert.Equal("famount:sum,famount计数:count", String.Join(",", {"famount", "famount计数"}.Select(Function(n) n & ":" & w.Value("select faggfunction from t_cubemeasure where fcubeid=" & cube & " and fname='" & n & "'"))))
-            ' open a measure, change its description and aggregate and save: all of them are kept
+            ' open a measure, change its description, then its aggregate and default flag: all of them are kept
             Dim cubetree = Ctl(Of TreeView)(f, "tvwcube1")
             cubetree.SelectedNode = T.Flatten(cubetree.Nodes).First(Function(n) n.Text = "度量值：famount")
             Run(f, "tvwcube1_DoubleClick")
-            SetProp(f, "my度量值", "说明", "销售金额")
-            SetProp(f, "my度量值", "类型", "最大值")
-            T.Edit(f, "my度量值", "PropertyGrid4", "度量值名称", "famount")
+            T.Edit(f, "my度量值", "PropertyGrid4", "说明", "销售金额")
+            SetProp(f, "my度量值", "是否默认", True)
+            T.Edit(f, "my度量值", "PropertyGrid4", "类型", "最大值")
             Assert.Equal("销售金额|max", w.Value("select fdesc+'|'+faggfunction from t_cubemeasure where fcubeid=" & cube & " and fname='famount'"))
+            Assert.Equal(2, T.Flatten(cubetree.Nodes).Count(Function(n) n.Text.StartsWith("度量值：")))
+            cubetree.SelectedNode = T.Flatten(cubetree.Nodes).First(Function(n) n.Text = "度量值：famount")
+            Run(f, "tvwcube1_DoubleClick")
+            Assert.Equal("销售金额|最大值|True", T.Prop(f, "my度量值", "说明") & "|" & T.Prop(f, "my度量值", "类型") & "|" & T.Prop(f, "my度量值", "是否默认"))
             ' a calculated member, its formula written by dropping a measure into the formula editor
             cubetree.SelectedNode = T.Flatten(cubetree.Nodes).First(Function(n) n.Text = "计算成员")
             Run(f, "menu新增计算成员_click")

@@ -595,6 +595,9 @@ Partial Public Class frmmain
                 ' group reload uses mgid, so mgid must already name the group this node belongs
                 ' to.
                 node = node.Parent '只选择父节点；如果直接刷新父节点，显示的节点相应的也会打开；
+                ' Mono selects another node when the selected one is cleared, and getid_cube would
+                ' then reset mgid and measureid; nothing is selected while the group reloads.
+                tvwcube1.SelectedNode = Nothing
                 node.Nodes.Clear()
                 node.ContextMenuStrip = CMenu度量值
                 node.Expand()
