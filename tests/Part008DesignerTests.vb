@@ -81,11 +81,17 @@ Public Class Part008DesignerTests
         Return nodes.Cast(Of TreeNode)().SelectMany(Function(n) {n}.Concat(Flatten(n.Nodes)))
     End Function
 
-    ''' <summary>Selects a tree node and clicks it (tvwmenu_MouseClick reads ids with getid).</summary>
+    ''' <summary>Clicks a tree node with the mouse (tvwmenu_MouseClick reads ids with getid).</summary>
     Private Shared Sub Click(f As frmmain, node As TreeNode, Optional button As MouseButtons = MouseButtons.Left)
-        Tree(f).SelectedNode = node
-        Run(f, "tvwmenu_MouseClick", Tree(f), New MouseEventArgs(button, 1, 0, 0, 0))
+        Part008TablesTests.Click(f, node, button)
     End Sub
+
+    ''' <summary>Opens a node's context menu as a right click shows it; returns the texts of its items.</summary>
+    Private Shared Function Menu(f As frmmain, node As TreeNode) As ContextMenuStrip
+        Click(f, node, MouseButtons.Right)
+        node.ContextMenuStrip.Show(Tree(f), node.Bounds.Location)
+        Return node.ContextMenuStrip
+    End Function
 
     ''' <summary>A warehouse with its first solution, as the initialise job leaves it.</summary>
     Private Shared Function WithSolution(f As frmmain) As TreeNode
@@ -185,6 +191,14 @@ Public Class Part008DesignerTests
         Try
             Dim solution = WithSolution(f)
             Dim projid = solution.Name
+            ' one click opens the clicked node's page, left or right after another node
+            Dim pages = Ctl(Of TabControl)(f, "TabControl1")
+            Click(f, solution)
+            Assert.Equal("解决方案设计", pages.SelectedTab.Text)
+            Click(f, Find(f, "数据源：dw connection"))
+            Assert.Equal("数据源设计", pages.SelectedTab.Text)
+            Click(f, Find(f, "数据转换元数据"), MouseButtons.Right)
+            Assert.Equal("数据转换元数据", Tree(f).SelectedNode.Text)
             w.Run("insert into t_variables(fname,fdesc,fdatatype,fvalue,fprojid) values('v1','变量一','int','1'," & projid & ")")
             ' refresh the variable folder from its context menu
             Dim folder = Find(f, "数据转换元数据").Nodes("变量")
@@ -296,8 +310,11 @@ Public Class Part008DesignerTests
         Dim f = Start(w)
         Try
             WithSolution(f)
-            Click(f, Find(f, "数据转换元数据").Nodes("数据源"), MouseButtons.Right)
-            Run(f, "menu新增数据源_click")
+            ' the 共享数据源 menu: its items, and 新增数据源 from it
+            Dim dsmenu = Menu(f, Find(f, "共享数据源"))
+            Assert.Equal({"新增数据源", "删除数据源", "初始化时间表", "新增数据源视图", "删除数据源视图", "查询构建器", "刷新"}, dsmenu.Items.Cast(Of ToolStripItem).Select(Function(i) i.Text).ToArray())
+            dsmenu.Items(0).PerformClick()
+            dsmenu.Close()
             Dim props = Field(f, "myOLAP数据源属性")
             props.GetType().GetProperty("数据源名称").SetValue(props, "src1")
             props.GetType().GetProperty("连接串").SetValue(props, Warehouse.OleDb(w.Name))
@@ -318,11 +335,12 @@ Public Class Part008DesignerTests
                 Run(f, "ToolBar_ConnTest_Click")
                 Assert.Contains("成功", m.All)
             End Using
-            ' delete it (the preset warehouse connection stays)
-            Click(f, Find(f, "数据源：src1"), MouseButtons.Right)
+            ' delete it from its 共享数据源 menu (the preset warehouse connection stays)
+            Dim dsmenu2 = Menu(f, Find(f, "共享数据源").Nodes.Cast(Of TreeNode).First(Function(n) n.Text = "数据源：src1"))
             Using New Modals()
-                Run(f, "menu删除数据源_click")
+                dsmenu2.Items(1).PerformClick()
             End Using
+            dsmenu2.Close()
             Assert.Equal("0", w.Value("select count(*) from t_connstr where fname='src1'"))
             Assert.Equal("1", w.Value("select count(*) from t_connstr"))
         Finally

@@ -112,10 +112,33 @@ Public Class Part008TablesTests
         Return nodes.Cast(Of TreeNode)().SelectMany(Function(n) {n}.Concat(Flatten(n.Nodes)))
     End Function
 
-    ''' <summary>Selects and clicks a tree node (a right click only sets the ids the menus use).</summary>
+    ''' <summary>Clicks a tree node with the mouse (a right click only sets the ids the menus use).</summary>
     Friend Shared Sub Click(f As frmmain, node As TreeNode, Optional button As MouseButtons = MouseButtons.Left)
-        Tree(f).SelectedNode = node
-        Run(f, "tvwmenu_MouseClick", Tree(f), New MouseEventArgs(button, 1, 0, 0, 0))
+        node.EnsureVisible()
+        Mouse(Tree(f), node.Bounds.X + 2, node.Bounds.Y + 2, button)
+    End Sub
+
+    ''' <summary>A mouse click at (x, y) of a control, as its window gets it: button down, then up.</summary>
+    Friend Shared Sub Mouse(c As Control, x As Integer, y As Integer, Optional button As MouseButtons = MouseButtons.Left)
+        Dim down = If(button = MouseButtons.Right, &H204, &H201)
+        Dim lparam = New IntPtr((y << 16) Or (x And &HFFFF))
+        Run(c, "WndProc", Message.Create(c.Handle, down, New IntPtr(If(button = MouseButtons.Right, 2, 1)), lparam))
+        Run(c, "WndProc", Message.Create(c.Handle, down + 1, IntPtr.Zero, lparam))
+    End Sub
+
+    ''' <summary>A key pressed on a control, as the message loop hands it on: pre-processing, then its window.</summary>
+    Friend Shared Sub Key(c As Control, k As Keys)
+        Dim m = Message.Create(c.Handle, &H100, New IntPtr(k), IntPtr.Zero)
+        If Not c.PreProcessMessage(m) Then Run(c, "WndProc", m)
+    End Sub
+
+    ''' <summary>Types text into a grid cell as a user does: a click on the cell, the text into its editor, Tab.</summary>
+    Friend Shared Sub TypeInto(dgv As DataGridView, row As Integer, column As String, text As String)
+        Dim r = dgv.GetCellDisplayRectangle(dgv.Columns(column).Index, row, False)
+        Mouse(dgv, r.X + 5, r.Y + 5)
+        dgv.BeginEdit(True)
+        dgv.EditingControl.Text = text
+        Key(dgv.EditingControl, Keys.Tab)
     End Sub
 
     Friend Shared Sub Refresh(f As frmmain)
@@ -207,13 +230,14 @@ Public Class Part008TablesTests
             Dim dgv = Grid(f, "DataGridView1")
             Assert.Equal("数据类型", dgv.Columns(2).HeaderText)
             Assert.IsType(Of DataGridViewComboBoxColumn)(dgv.Columns(2))
-            Dim dt = CType(Field(f, "dtable"), DataTable)
-            dt.Rows.Add(Nothing, "fcode", Nothing, "varchar", 20)
-            dt.Rows(1)("说明") = "名称"
-            dgv.ClearSelection()
-            dgv.Rows(2).Selected = True
-            Run(f, "DataGridView1_UserDeletingRow", dgv, New DataGridViewRowCancelEventArgs(dgv.Rows(2)))
-            dt.Rows(2).Delete()
+            TypeInto(dgv, 1, "说明", "名称")
+            TypeInto(dgv, dgv.NewRowIndex, "字段名称", "fcode")
+            TypeInto(dgv, dgv.CurrentCell.RowIndex, "数据类型", "varchar")
+            TypeInto(dgv, dgv.CurrentCell.RowIndex, "长度", "20")
+            ' famount: its row header clicked, Delete pressed
+            Mouse(dgv, 5, dgv.GetRowDisplayRectangle(2, False).Y + 5)
+            Key(dgv, Keys.Delete)
+            Dim dt As DataTable
             Using m As New Modals()
                 Run(f, "ToolBarTableField_Save_Click")
                 Assert.Contains("保存成功", m.All)
@@ -284,28 +308,30 @@ Public Class Part008TablesTests
         Dim f As frmmain = Nothing
         Try
             WithOrders(w, f)
+            ' a second table of the source: Mono's grid adds a row typed into the new row twice, and loses it,
+            ' when the current row before it is the last one (as with a single row)
+            w.Run("insert into t_tables(fname,fdesc,ftype,ftemptable,fprojid,fconnid) select 'product','product','其他表',0,fprojid,fconnid from t_tables where fname='orders'")
             Click(f, Find(f, "表数据源：src"), MouseButtons.Right)
             Run(f, "menu新增表_click")
             Dim dgv = Grid(f, "DataGridView3")
-            Dim dt = CType(Field(f, "dtable3"), DataTable)
-            Assert.Equal(1, dt.Rows.Count)
-            dt.Rows(0)("说明") = "订单表"
-            dt.Rows.Add(Nothing, "customer", "客户", "维度表", False)
+            Assert.Equal(2, CType(Field(f, "dtable3"), DataTable).Rows.Count)
+            TypeInto(dgv, dgv.NewRowIndex, "表名称", "customer")
+            TypeInto(dgv, dgv.CurrentCell.RowIndex, "说明", "客户")
+            TypeInto(dgv, dgv.CurrentCell.RowIndex, "表类型", "维度表")
+            TypeInto(dgv, dgv.Rows.Cast(Of DataGridViewRow).First(Function(r) CStr(r.Cells("表名称").Value) = "orders").Index, "说明", "订单表")
             Using m As New Modals()
                 Run(f, "ToolBar_TableDesign_Save_Click")
                 Assert.Contains("保存成功", m.All)
             End Using
             Assert.Equal("订单表", w.Value("select fdesc from t_tables where fname='orders'"))
             Assert.Equal("维度表", w.Value("select ftype from t_tables where fname='customer'"))
-            Assert.Equal({"customer", "orders"}, Find(f, "表数据源：src").Nodes.Cast(Of TreeNode).Select(Function(n) n.Text).ToArray)
+            Assert.Equal({"customer", "product", "orders"}, Find(f, "表数据源：src").Nodes.Cast(Of TreeNode).Select(Function(n) n.Text).ToArray)
             ' a table needs a name; deleting a row deletes the table and its fields
             dgv.CurrentCell = dgv.Rows(0).Cells("表名称")
             Assert.True(Validating(dgv, "表名称", 0, " ").Cancel)
-            dgv.ClearSelection()
             Dim orders = dgv.Rows.Cast(Of DataGridViewRow).First(Function(r) CStr(r.Cells("表名称").Value) = "orders")
-            orders.Selected = True
-            Run(f, "DataGridView3_UserDeletingRow", dgv, New DataGridViewRowCancelEventArgs(orders))
-            CType(orders.DataBoundItem, DataRowView).Row.Delete()
+            Mouse(dgv, 5, dgv.GetRowDisplayRectangle(orders.Index, False).Y + 5)
+            Key(dgv, Keys.Delete)
             Using New Modals()
                 Run(f, "ToolBar_TableDesign_Save_Click")
             End Using
@@ -415,18 +441,32 @@ Public Class Part008TablesTests
         Dim f As frmmain = Nothing
         Try
             Dim orders = WithOrders(w, f)
-            w.Run("insert into t_libclass(fname,fdesc,fclass,ftype,fparent,frelationid,findustryid,fisdefault,fisleaf) values('销售','销售',1,1,0,0,1,0,0)")
             Click(f, orders)
             Run(f, "ToolBarTableField_SaveLibrary_Click")
             Assert.Equal("3", w.Value("select count(*) from l_fields a join l_tables b on a.ftableid=b.fid where b.fname='orders'"))
+            ' the root is no place for it: a folder init.sql ships is
             Dim libtree = Ctl(Of TreeView)(f, "tvwlibclass")
+            Using m As New Modals()
+                Run(f, "Tool_StandardLibrary_Save_Click")
+                Assert.Contains("请选择一个最明细的对象属性值", m.All)
+            End Using
             libtree.SelectedNode = libtree.Nodes(0).Nodes(0)
+            Assert.Equal("数据库表", libtree.SelectedNode.Text)
             Using m As New Modals()
                 Run(f, "Tool_StandardLibrary_Save_Click")
                 Assert.Contains("成功保存标准库", m.All)
             End Using
             Assert.Equal(w.Value("select fid from l_tables where fname='orders'"), w.Value("select frelationid from t_libclass where fisleaf=1 and fname='orders'"))
-            Assert.Equal(w.Value("select fid from t_libclass where fname='销售'"), w.Value("select fparent from t_libclass where fisleaf=1"))
+            Assert.Equal(libtree.Nodes(0).Nodes(0).Name, w.Value("select fparent from t_libclass where fisleaf=1"))
+            ' fetched back into the solution from the table menu: 新增表, 从标准库中复制, the folder, the table
+            Dim src = Find(f, "表数据源：src")
+            Click(f, src, MouseButtons.Right)
+            src.ContextMenuStrip.Show(Tree(f), src.Bounds.Location)
+            Dim copy = CType(CType(src.ContextMenuStrip.Items.Cast(Of ToolStripItem).First(Function(i) i.Text = "新增表"), ToolStripMenuItem).DropDownItems(1), ToolStripMenuItem)
+            Assert.Equal("从标准库中复制", copy.Text)
+            CType(copy.DropDownItems(0), ToolStripMenuItem).DropDownItems(0).PerformClick()
+            src.ContextMenuStrip.Close()
+            Assert.Equal("3", w.Value("select count(*) from t_fields a join t_tables b on a.ftableid=b.fid where b.fname='orders_orders'"))
         Finally
             If f IsNot Nothing Then f.Dispose()
         End Try

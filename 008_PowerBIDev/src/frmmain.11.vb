@@ -198,6 +198,8 @@ Partial Public Class frmmain
    End Sub
 
    Private Sub tvwmenu_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles tvwmenu.MouseClick
+      ' Mono raises MouseClick before it selects the clicked node (NodeMouseClick comes later), so the node is selected here.
+      If Not tvwmenu.GetNodeAt(e.X, e.Y) Is Nothing Then tvwmenu.SelectedNode = tvwmenu.GetNodeAt(e.X, e.Y)
       If tvwmenu.SelectedNode Is Nothing Then Return
       Dim xmlnodes As TreeNode
       xmlnodes = Me.tvwmenu.SelectedNode

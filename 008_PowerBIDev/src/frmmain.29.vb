@@ -391,7 +391,7 @@ Partial Public Class frmmain
 
 
     '定义结点的右键菜单
-    Private Sub CMenu共享数据源_Opening(ByVal sender As System.Object, ByVal e As System.ComponentModel.CancelEventArgs)
+    Private Sub CMenu共享数据源_Opening(ByVal sender As System.Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles CMenu共享数据源.Opening
         ' Rebuilt on every opening, like the view-table menu, so each item has exactly one Click
         ' handler.
         CMenu共享数据源.Items.Clear()

@@ -61,6 +61,13 @@ Partial Public Class frmmain
     Private Sub dataGridView1_CellValidating(ByVal sender As Object, _
              ByVal e As DataGridViewCellValidatingEventArgs) _
              Handles DataGridView1.CellValidating
+        ' Mono leaves a row typed into the new row pending, and ending its edit there cancels it and
+        ' ends the program (ArgumentOutOfRangeException in OnCellEnter): the row is ended here, and
+        ' Mono's new-row flag, which only that path clears, is cleared with it.
+        If TypeOf DataGridView1.Rows(e.RowIndex).DataBoundItem Is DataRowView AndAlso CType(DataGridView1.Rows(e.RowIndex).DataBoundItem, DataRowView).IsNew Then
+            DataGridView1.BindingContext(dtable).EndCurrentEdit()
+            GetType(DataGridView).GetField("new_row_editing", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)?.SetValue(DataGridView1, False)
+        End If
 
         ' Locked cells and DBNull values are not validated, so the rules below apply only to
         ' values the user can actually type.
@@ -327,11 +334,14 @@ Partial Public Class frmmain
         Next
         Return Nothing
     End Function
-    Private Sub DataGridView1_UserDeletingRow(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewRowCancelEventArgs) Handles DataGridView1.UserDeletingRow
+    Private Sub DataGridView1_UserDeletingRow(ByVal sender As Object, ByVal e As System.EventArgs) Handles DataGridView1.UserDeletingRow, DataGridView1.KeyDown
         Dim myrow As DataGridViewRow
+        ' Mono never raises UserDeletingRow: its Delete key removes the selected rows right after KeyDown.
+        If TypeOf e Is KeyEventArgs AndAlso CType(e, KeyEventArgs).KeyCode <> Keys.Delete Then Exit Sub
         ' Each deletion appends the fid (first item of the bound row) of every selected row plus a
         ' comma. The list is used at the next save.
         For Each myrow In Me.DataGridView1.SelectedRows
+            If myrow.IsNewRow Then Continue For
             StrDelRow = StrDelRow & myrow.DataBoundItem.Row.ItemArray(0).ToString() & ","
         Next
     End Sub

@@ -242,6 +242,11 @@ Partial Public Class frmmain
 
     ''' <summary>A table needs a name; an empty description takes the name (as for fields).</summary>
     Private Sub DataGridView3_CellValidating(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellValidatingEventArgs) Handles DataGridView3.CellValidating
+        ' as for fields: Mono's row typed into the new row is ended here, and its new-row flag cleared
+        If TypeOf DataGridView3.Rows(e.RowIndex).DataBoundItem Is DataRowView AndAlso CType(DataGridView3.Rows(e.RowIndex).DataBoundItem, DataRowView).IsNew Then
+            DataGridView3.BindingContext(dtable3).EndCurrentEdit()
+            GetType(DataGridView).GetField("new_row_editing", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)?.SetValue(DataGridView3, False)
+        End If
         If DataGridView3.Rows(e.RowIndex).IsNewRow Then Exit Sub
         DataGridView3.Rows(e.RowIndex).ErrorText = ""
         If DataGridView3.Columns(e.ColumnIndex).HeaderText = "表名称" Then
@@ -254,9 +259,11 @@ Partial Public Class frmmain
         End If
     End Sub
 
-    Private Sub DataGridView3_UserDeletingRow(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewRowCancelEventArgs) Handles DataGridView3.UserDeletingRow
-        ' as for fields: the fids of the rows deleted are kept for the next save
+    Private Sub DataGridView3_UserDeletingRow(ByVal sender As Object, ByVal e As System.EventArgs) Handles DataGridView3.UserDeletingRow, DataGridView3.KeyDown
+        ' as for fields: the fids of the rows deleted are kept for the next save (Mono: on the Delete key)
+        If TypeOf e Is KeyEventArgs AndAlso CType(e, KeyEventArgs).KeyCode <> Keys.Delete Then Exit Sub
         For Each myrow As DataGridViewRow In DataGridView3.SelectedRows
+            If myrow.IsNewRow Then Continue For
             StrDelRow3 = StrDelRow3 & myrow.DataBoundItem.Row.ItemArray(0).ToString() & ","
         Next
     End Sub

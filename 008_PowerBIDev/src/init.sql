@@ -275,3 +275,20 @@ if not exists(select * from reportformat where idname=N'charttypecol') insert in
 go
 if not exists(select * from reportformat where idname=N'charttypebar') insert into reportformat(idname,font,fontname,fontsize,color1,color2,color3) values(N'charttypebar',N'簇状条形图',N'xlBarClustered',N'57',0,0,0)
 go
+-- top-level folders of the standard library (t_libclass fisleaf=0, fparent=0): one for each 对象大类 (t_type fclassid 1) and 对象属性 (表 1, 字段 2)
+if not exists(select * from t_libclass where fisleaf=0 and fparent=0 and fclass=1 and ftype=1) insert into t_libclass(fname,fdesc,fclass,ftype,fparent,fisleaf) values(N'数据库表',N'数据库表',1,1,0,0)
+go
+if not exists(select * from t_libclass where fisleaf=0 and fparent=0 and fclass=1 and ftype=2) insert into t_libclass(fname,fdesc,fclass,ftype,fparent,fisleaf) values(N'数据库表',N'数据库表',1,2,0,0)
+go
+if not exists(select * from t_libclass where fisleaf=0 and fparent=0 and fclass=2 and ftype=1) insert into t_libclass(fname,fdesc,fclass,ftype,fparent,fisleaf) values(N'数据集市表',N'数据集市表',2,1,0,0)
+go
+if not exists(select * from t_libclass where fisleaf=0 and fparent=0 and fclass=2 and ftype=2) insert into t_libclass(fname,fdesc,fclass,ftype,fparent,fisleaf) values(N'数据集市表',N'数据集市表',2,2,0,0)
+go
+if not exists(select * from t_libclass where fisleaf=0 and fparent=0 and fclass=3 and ftype=1) insert into t_libclass(fname,fdesc,fclass,ftype,fparent,fisleaf) values(N'数据模型',N'数据模型',3,1,0,0)
+go
+if not exists(select * from t_libclass where fisleaf=0 and fparent=0 and fclass=3 and ftype=2) insert into t_libclass(fname,fdesc,fclass,ftype,fparent,fisleaf) values(N'数据模型',N'数据模型',3,2,0,0)
+go
+if not exists(select * from t_libclass where fisleaf=0 and fparent=0 and fclass=4 and ftype=1) insert into t_libclass(fname,fdesc,fclass,ftype,fparent,fisleaf) values(N'维度',N'维度',4,1,0,0)
+go
+if not exists(select * from t_libclass where fisleaf=0 and fparent=0 and fclass=4 and ftype=2) insert into t_libclass(fname,fdesc,fclass,ftype,fparent,fisleaf) values(N'维度',N'维度',4,2,0,0)
+go

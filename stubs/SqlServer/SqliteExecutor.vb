@@ -1301,7 +1301,8 @@ Public Class SqlSession
     ' datetime columns hold one stored form, as SQL Server holds datetime values rather than the
     ' text written: triggers convert what an insert or update writes (any date text, parameters,
     ' insert ... select), and text that is no date fails the statement with error 241. Rows that
-    ' are already there are converted too (after ALTER TABLE).
+    ' are already there are converted too (after ALTER TABLE). bit columns take the text 'true' /
+    ' 'false' as 1 / 0, as SQL Server converts it.
     Private Sub DateTriggers(schema As String, table As String)
         Dim cols As New List(Of String())
         Using cmd = conn.CreateCommand()
@@ -1311,7 +1312,7 @@ Public Class SqlSession
             Using r = cmd.ExecuteReader()
                 While r.Read()
                     Dim ty = r.GetString(1).Trim()
-                    If ty = "datetime" OrElse ty = "smalldatetime" Then cols.Add({r.GetString(0), ty})
+                    If ty = "datetime" OrElse ty = "smalldatetime" OrElse ty = "bit" Then cols.Add({r.GetString(0), ty})
                 End While
             End Using
         End Using
@@ -1319,7 +1320,7 @@ Public Class SqlSession
         RawExec(conn, "DROP TRIGGER IF EXISTS " & trig("_i"))
         RawExec(conn, "DROP TRIGGER IF EXISTS " & trig("_u"))
         If cols.Count = 0 Then Return
-        Dim conv = Function(c As String()) "__dt(NEW." & QuoteName(c(0)) & ", '" & c(1) & "')"
+        Dim conv = Function(c As String()) If(c(1) = "bit", "(CASE lower(NEW." & QuoteName(c(0)) & ") WHEN 'true' THEN 1 WHEN 'false' THEN 0 ELSE NEW." & QuoteName(c(0)) & " END)", "__dt(NEW." & QuoteName(c(0)) & ", '" & c(1) & "')")
         Dim body = " WHEN " & String.Join(" OR ", cols.Select(Function(c) "NEW." & QuoteName(c(0)) & " COLLATE BINARY IS NOT " & conv(c))) &
             " BEGIN SELECT RAISE(ABORT, '__dtconv') WHERE " & String.Join(" OR ", cols.Select(Function(c) "(NEW." & QuoteName(c(0)) & " IS NOT NULL AND " & conv(c) & " IS NULL)")) &
             "; UPDATE " & QuoteName(table) & " SET " & String.Join(", ", cols.Select(Function(c) QuoteName(c(0)) & " = " & conv(c))) & " WHERE rowid = NEW.rowid; END"
