@@ -308,24 +308,22 @@ Public Class Part008TablesTests
         Dim f As frmmain = Nothing
         Try
             WithOrders(w, f)
-            ' a second table of the source: Mono's grid adds a row typed into the new row twice, and loses it,
-            ' when the current row before it is the last one (as with a single row)
-            w.Run("insert into t_tables(fname,fdesc,ftype,ftemptable,fprojid,fconnid) select 'product','product','其他表',0,fprojid,fconnid from t_tables where fname='orders'")
             Click(f, Find(f, "表数据源：src"), MouseButtons.Right)
             Run(f, "menu新增表_click")
             Dim dgv = Grid(f, "DataGridView3")
-            Assert.Equal(2, CType(Field(f, "dtable3"), DataTable).Rows.Count)
+            Assert.Equal(1, CType(Field(f, "dtable3"), DataTable).Rows.Count)
+            ' the only (last) row edited, then the new row
+            TypeInto(dgv, 0, "说明", "订单表")
             TypeInto(dgv, dgv.NewRowIndex, "表名称", "customer")
             TypeInto(dgv, dgv.CurrentCell.RowIndex, "说明", "客户")
             TypeInto(dgv, dgv.CurrentCell.RowIndex, "表类型", "维度表")
-            TypeInto(dgv, dgv.Rows.Cast(Of DataGridViewRow).First(Function(r) CStr(r.Cells("表名称").Value) = "orders").Index, "说明", "订单表")
             Using m As New Modals()
                 Run(f, "ToolBar_TableDesign_Save_Click")
                 Assert.Contains("保存成功", m.All)
             End Using
             Assert.Equal("订单表", w.Value("select fdesc from t_tables where fname='orders'"))
             Assert.Equal("维度表", w.Value("select ftype from t_tables where fname='customer'"))
-            Assert.Equal({"customer", "product", "orders"}, Find(f, "表数据源：src").Nodes.Cast(Of TreeNode).Select(Function(n) n.Text).ToArray)
+            Assert.Equal({"customer", "orders"}, Find(f, "表数据源：src").Nodes.Cast(Of TreeNode).Select(Function(n) n.Text).ToArray)
             ' a table needs a name; deleting a row deletes the table and its fields
             dgv.CurrentCell = dgv.Rows(0).Cells("表名称")
             Assert.True(Validating(dgv, "表名称", 0, " ").Cancel)
@@ -450,7 +448,9 @@ Public Class Part008TablesTests
                 Run(f, "Tool_StandardLibrary_Save_Click")
                 Assert.Contains("请选择一个最明细的对象属性值", m.All)
             End Using
-            libtree.SelectedNode = libtree.Nodes(0).Nodes(0)
+            Dim folder = libtree.Nodes(0).Nodes(0)
+            libtree.Focus()
+            Mouse(libtree, folder.Bounds.X + 2, folder.Bounds.Y + 2)
             Assert.Equal("数据库表", libtree.SelectedNode.Text)
             Using m As New Modals()
                 Run(f, "Tool_StandardLibrary_Save_Click")

@@ -198,8 +198,9 @@ Partial Public Class frmmain
    End Sub
 
    Private Sub tvwmenu_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles tvwmenu.MouseClick
-      ' Mono raises MouseClick before it selects the clicked node (NodeMouseClick comes later), so the node is selected here.
-      If Not tvwmenu.GetNodeAt(e.X, e.Y) Is Nothing Then tvwmenu.SelectedNode = tvwmenu.GetNodeAt(e.X, e.Y)
+      ' Mono raises MouseClick before it selects the clicked node (NodeMouseClick comes later), so a
+      ' click on a node's text or image selects it here.
+      If (tvwmenu.HitTest(e.X, e.Y).Location And (TreeViewHitTestLocations.Label Or TreeViewHitTestLocations.Image)) <> 0 Then tvwmenu.SelectedNode = tvwmenu.HitTest(e.X, e.Y).Node
       If tvwmenu.SelectedNode Is Nothing Then Return
       Dim xmlnodes As TreeNode
       xmlnodes = Me.tvwmenu.SelectedNode

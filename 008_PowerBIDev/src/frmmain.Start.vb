@@ -23,6 +23,9 @@ Partial Public Class frmmain
         ' every page hidden, as SelectTabPages(Nothing) does (Mono's TabPageCollection enumerator
         ' skips pages that are removed while it runs)
         TabControl1.TabPages.Clear()
+        ' a page that holds the focus is removed on saves and closes: Mono then moves the focus to the
+        ' next tab stop before TabControl1 updates its selection, and it throws from SelectedTab
+        TabControl1.TabStop = False
         ToolStripComboBox1.Items.Clear()
         ToolStripComboBox1.Items.Add("显示名称")
         ToolStripComboBox1.Items.Add("显示描述")

@@ -201,6 +201,17 @@ Partial Public Class frmmain
         my表属性.表类型 = ComboBox5.Text
     End Sub
 
+    ''' <summary>
+    ''' Mono adds the bound row for the new row while the current cell is still on it, and where the
+    ''' current row does not move with it (the last row, or none) it cancels the current row's edit
+    ''' and adds two rows: the current cell leaves the new row first.
+    ''' </summary>
+    Private Sub DataGridView1_RowEnter(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DataGridView1.RowEnter, DataGridView3.RowEnter
+        Dim dgv As DataGridView = sender
+        If Type.GetType("Mono.Runtime") Is Nothing OrElse Not dgv.Rows(e.RowIndex).IsNewRow OrElse Not dgv.Rows(e.RowIndex).DataBoundItem Is Nothing Then Exit Sub
+        dgv.CurrentCell = If(e.RowIndex > 0, dgv.Rows(e.RowIndex - 1).Cells(e.ColumnIndex), Nothing)
+    End Sub
+
     ''' <summary>A click on a check box cell commits it at once, so the row rules see the new value.</summary>
     Private Sub DataGridView1_CellContentClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DataGridView1.CellContentClick, DataGridView3.CellContentClick
         Dim dgv As DataGridView = sender
