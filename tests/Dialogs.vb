@@ -4,6 +4,7 @@ Imports System.Reflection
 Imports System.Windows.Forms
 
 <Assembly: TestRunSetup>
+<Assembly: Xunit.TestFramework("Tests.TestRunFramework", "Tests")>
 
 Public Class Dialogs
     Implements IDisposable
@@ -40,10 +41,21 @@ Public Class Dialogs
     End Sub
 End Class
 
-' Set up once, before the first test: the data providers are read from Tests.dll.config before a
-' page test's System.Web configuration takes over; and, since a dialog that no test answers would
-' stop the whole run, a watch cancels a modal dialog left open for 20 seconds (the test then fails
-' on what it expected instead of hanging).
+' The data providers are read from Tests.dll.config before any test class is made: once a page test
+' or a web service proxy (made in a test class's constructor) brings in System.Web's configuration,
+' the MySQL provider that Tests.dll.config registers is no longer found.
+Public Class TestRunFramework
+    Inherits Xunit.Sdk.XunitTestFramework
+
+    Public Sub New(sink As Xunit.Abstractions.IMessageSink)
+        MyBase.New(sink)
+        Data.Common.DbProviderFactories.GetFactoryClasses()
+    End Sub
+End Class
+
+' Set up once, before the first test: since a dialog that no test answers would stop the whole run,
+' a watch cancels a modal dialog left open for 20 seconds (the test then fails on what it expected
+' instead of hanging).
 <AttributeUsage(AttributeTargets.Assembly)>
 Public Class TestRunSetupAttribute
     Inherits Xunit.Sdk.BeforeAfterTestAttribute
@@ -53,7 +65,6 @@ Public Class TestRunSetupAttribute
 
     Public Overrides Sub Before(methodUnderTest As MethodInfo)
         If watcher IsNot Nothing Then Return
-        Data.Common.DbProviderFactories.GetFactoryClasses()
         watcher = New Threading.Thread(AddressOf Watch) With {.IsBackground = True}
         watcher.Start()
     End Sub

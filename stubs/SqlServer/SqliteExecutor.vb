@@ -302,16 +302,7 @@ Public Class SqlSession
     Private Shared Function SafeGet(r As SqliteDataReader, i As Integer) As Object
         If r.IsDBNull(i) Then Return DBNull.Value
         Try
-            Dim v = r.GetValue(i)
-            ' A bit column that holds the text 'True' (where SQL Server would have stored 1) reads
-            ' as False here; its text goes on to BuildResult, which reads it as SQL Server does.
-            If TypeOf v Is Boolean AndAlso Not CBool(v) Then
-                Try
-                    Return r.GetString(i)
-                Catch
-                End Try
-            End If
-            Return v
+            Return r.GetValue(i)
         Catch
             Try
                 Return r.GetString(i)
