@@ -335,6 +335,16 @@ Public Class Part008TablesTests
             End Using
             Assert.Equal("0", w.Value("select count(*) from t_tables where fname='orders'"))
             Assert.Equal("0", w.Value("select count(*) from t_fields"))
+            ' a source with no tables: the new row is the grid's only row
+            Source(w, "empty", w.Conn)
+            Refresh(f)
+            Click(f, Find(f, "表数据源：empty"), MouseButtons.Right)
+            Run(f, "menu新增表_click")
+            TypeInto(dgv, dgv.NewRowIndex, "表名称", "product")
+            Using New Modals()
+                Run(f, "ToolBar_TableDesign_Save_Click")
+            End Using
+            Assert.Equal({"product"}, Find(f, "表数据源：empty").Nodes.Cast(Of TreeNode).Select(Function(n) n.Text).ToArray)
         Finally
             If f IsNot Nothing Then f.Dispose()
         End Try
