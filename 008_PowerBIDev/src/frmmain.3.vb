@@ -61,13 +61,7 @@ Partial Public Class frmmain
     Private Sub dataGridView1_CellValidating(ByVal sender As Object, _
              ByVal e As DataGridViewCellValidatingEventArgs) _
              Handles DataGridView1.CellValidating
-        ' Mono leaves a row typed into the new row pending, and ending its edit there cancels it and
-        ' ends the program (ArgumentOutOfRangeException in OnCellEnter): the row is ended here, and
-        ' Mono's new-row flag, which only that path clears, is cleared with it.
-        If TypeOf DataGridView1.Rows(e.RowIndex).DataBoundItem Is DataRowView AndAlso CType(DataGridView1.Rows(e.RowIndex).DataBoundItem, DataRowView).IsNew Then
-            DataGridView1.BindingContext(dtable).EndCurrentEdit()
-            GetType(DataGridView).GetField("new_row_editing", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)?.SetValue(DataGridView1, False)
-        End If
+        endnewrow(DataGridView1, dtable, e.RowIndex)
 
         ' Locked cells and DBNull values are not validated, so the rules below apply only to
         ' values the user can actually type.

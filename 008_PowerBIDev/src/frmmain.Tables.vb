@@ -212,6 +212,18 @@ Partial Public Class frmmain
         dgv.CurrentCell = If(e.RowIndex > 0, dgv.Rows(e.RowIndex - 1).Cells(e.ColumnIndex), Nothing)
     End Sub
 
+    ''' <summary>
+    ''' Mono leaves a row typed into the new row pending, and ending its edit there cancels it and
+    ''' ends the program (ArgumentOutOfRangeException in OnCellEnter): the grids' CellValidating ends
+    ''' the row here, and clears Mono's new-row flag, which only that path clears, with it.
+    ''' </summary>
+    Private Sub endnewrow(ByVal dgv As DataGridView, ByVal table As DataTable, ByVal rowindex As Integer)
+        Dim view = TryCast(dgv.Rows(rowindex).DataBoundItem, DataRowView)
+        If view Is Nothing OrElse Not view.IsNew Then Exit Sub
+        dgv.BindingContext(table).EndCurrentEdit()
+        GetType(DataGridView).GetField("new_row_editing", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)?.SetValue(dgv, False)
+    End Sub
+
     ''' <summary>A click on a check box cell commits it at once, so the row rules see the new value.</summary>
     Private Sub DataGridView1_CellContentClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DataGridView1.CellContentClick, DataGridView3.CellContentClick
         Dim dgv As DataGridView = sender
@@ -253,11 +265,7 @@ Partial Public Class frmmain
 
     ''' <summary>A table needs a name; an empty description takes the name (as for fields).</summary>
     Private Sub DataGridView3_CellValidating(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellValidatingEventArgs) Handles DataGridView3.CellValidating
-        ' as for fields: Mono's row typed into the new row is ended here, and its new-row flag cleared
-        If TypeOf DataGridView3.Rows(e.RowIndex).DataBoundItem Is DataRowView AndAlso CType(DataGridView3.Rows(e.RowIndex).DataBoundItem, DataRowView).IsNew Then
-            DataGridView3.BindingContext(dtable3).EndCurrentEdit()
-            GetType(DataGridView).GetField("new_row_editing", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)?.SetValue(DataGridView3, False)
-        End If
+        endnewrow(DataGridView3, dtable3, e.RowIndex)
         If DataGridView3.Rows(e.RowIndex).IsNewRow Then Exit Sub
         DataGridView3.Rows(e.RowIndex).ErrorText = ""
         If DataGridView3.Columns(e.ColumnIndex).HeaderText = "表名称" Then
