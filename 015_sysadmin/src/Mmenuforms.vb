@@ -36,41 +36,15 @@ Module Mmenuforms
         connsource = "Provider=SQLOLEDB.1;Password=" & destuserpass & ";Persist Security Info=False;User ID=" & destusername & ";Initial Catalog=" & destdataname & ";Data Source=" & destservername
     End Sub
 
-    ''' <summary>Runs sql on connsource with each "?" bound to the next value; returns the rows of
-    ''' a select (read in full) or an empty list.</summary>
+    ''' <summary>Runs sql on connsource with each "?" bound to the next value as text (008's
+    ''' rptrows); returns the rows of a select (read in full, each value as text) or an empty list.</summary>
     Public Function runsql(ByVal sql As String, ByVal ParamArray values() As Object) As List(Of Object())
-        Dim rows As New List(Of Object())
-        Dim conn As New ADODB.Connection
-        conn.Open(connsource)
-        Try
-            Dim cmd As New ADODB.Command
-            cmd.ActiveConnection = conn
-            cmd.CommandText = sql
-            For Each v As Object In values
-                cmd.Parameters.Append(cmd.CreateParameter("p", ADODB.DataTypeEnum.adVarWChar, ADODB.ParameterDirectionEnum.adParamInput, 4000, CStr(v)))
-            Next
-            Dim rs As ADODB.Recordset = cmd.Execute()
-            If rs IsNot Nothing AndAlso rs.State <> 0 Then
-                Do While Not rs.EOF
-                    Dim row(rs.Fields.Count - 1) As Object
-                    For k As Integer = 0 To row.Length - 1
-                        row(k) = rs.Fields(k).Value.ToString
-                    Next
-                    rows.Add(row)
-                    rs.MoveNext()
-                Loop
-            End If
-        Finally
-            conn.Close()
-        End Try
-        Return rows
+        Return PowerBIDev.rptrows(connsource, sql, values.Select(Function(v) CObj(CStr(v))).ToArray()) _
+            .Select(Function(row) row.Select(Function(v) CObj(v.ToString)).ToArray()).ToList()
     End Function
 
-    ''' <summary>Adds ctl to the form at x, y with size w, h (text for labels and buttons).</summary>
+    ''' <summary>Adds ctl to the form at x, y with size w, h (text for labels and buttons), as 008's place.</summary>
     Public Function place(Of T As Control)(ByVal f As Form, ByVal ctl As T, ByVal x As Integer, ByVal y As Integer, ByVal w As Integer, ByVal h As Integer, Optional ByVal text As String = Nothing) As T
-        ctl.SetBounds(x, y, w, h)
-        If text IsNot Nothing Then ctl.Text = text
-        f.Controls.Add(ctl)
-        Return ctl
+        Return PowerBIDev.place(f, ctl, x, y, w, h, text)
     End Function
 End Module
