@@ -29,21 +29,7 @@ Public Class Part011DesignerTests
     ''' <summary>A report on the server with a data source and the dataset "sales" (region, amount),
     ''' a text box at 2 cm, 1 cm sized 4 cm × 1 cm, opened with 修改.</summary>
     Public Sub New()
-        PowerbiRptModify.conndw = Dw.Value.Conn
-        Dim web As New PowerbiRptWeb()
-        Dim rs = web.CreateProxy(PowerbiRptModify.public_rs2005, Url)
-        For Each item In rs.ListChildren("/", True)
-            If item.Type = ItemTypeEnum.Report Then rs.DeleteItem(item.Path)
-        Next
-        rs.CreateFolder(folder.Substring(1), "/", Nothing)
-        PowerbiRptModify.public_rs2005 = rs
-        PowerbiRptModify.createreport(rs, "r", folder, Nothing)
-        console = New reportdesign(Url)
-        Using New Modals()
-            console.Show()
-            Application.DoEvents()
-        End Using
-        PowerbiRptModify.public_path = Warehouse.SourceFile("011_ReportDefinition/src")
+        console = OpenConsole(folder, Dw.Value.Conn)
         Dim r = Server()
         Dim source As New Microsoft.ReportingServices.RdlObjectModel.DataSource With {.Name = "dw"}
         source.ConnectionProperties = New ConnectionProperties With {.DataProvider = "SQL", .ConnectString = "Data Source=127.0.0.1;Initial Catalog=" & Dw.Value.Name & ";User ID=sa;Password=x"}
@@ -63,6 +49,27 @@ Public Class Part011DesignerTests
         Application.DoEvents()
     End Sub
 
+    ''' <summary>The console as 连接 leaves it, with a report "r" of its own in folder on the server
+    ''' (the reports left by earlier tests removed first: 009's licence counts them).</summary>
+    Friend Shared Function OpenConsole(folder As String, conndw As String) As reportdesign
+        PowerbiRptModify.conndw = conndw
+        Dim web As New PowerbiRptWeb()
+        Dim rs = web.CreateProxy(PowerbiRptModify.public_rs2005, Url)
+        For Each item In rs.ListChildren("/", True)
+            If item.Type = ItemTypeEnum.Report Then rs.DeleteItem(item.Path)
+        Next
+        rs.CreateFolder(folder.Substring(1), "/", Nothing)
+        PowerbiRptModify.public_rs2005 = rs
+        PowerbiRptModify.createreport(rs, "r", folder, Nothing)
+        Dim console = New reportdesign(Url)
+        Using New Modals()
+            console.Show()
+            Application.DoEvents()
+        End Using
+        PowerbiRptModify.public_path = Warehouse.SourceFile("011_ReportDefinition/src")
+        Return console
+    End Function
+
     Public Sub Dispose() Implements IDisposable.Dispose
         If d IsNot Nothing Then d.Dispose()
         console.Dispose()
@@ -71,9 +78,9 @@ Public Class Part011DesignerTests
 
     ' ------------------------------------------------------------------ helpers
 
-    ''' <summary>Answers modal forms while it lives: `special` may handle a form (return True);
-    ''' message boxes and the rest get OK.</summary>
-    Private Class Modals
+    ''' <summary>Answers modal forms while it lives (here and in Part011EditingTests): `special` may
+    ''' handle a form (return True); message boxes and the rest get OK.</summary>
+    Friend Class Modals
         Implements IDisposable
         Private ReadOnly timer As New Timer With {.Interval = 50}
         Private ReadOnly special As Func(Of Form, Boolean)
@@ -88,6 +95,7 @@ Public Class Part011DesignerTests
             For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
                 If Not f.Modal OrElse Not f.Visible Then Continue For
                 Dim text = f.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
+                ' While `special` handles a form, only the message boxes it raises are answered.
                 If busy AndAlso text Is Nothing Then Continue For
                 Seen.Add(f.Text & ": " & If(text Is Nothing, "", CStr(text.GetValue(f))))
                 If busy OrElse special Is Nothing Then

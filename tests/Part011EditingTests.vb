@@ -9,6 +9,7 @@ Imports Microsoft.ReportingServices.RdlObjectModel
 Imports public_rpt
 Imports public_rpt.ReportService2005
 Imports ReportDefinition
+Imports Modals = Tests.Part011DesignerTests.Modals
 
 Public Class Part011EditingTests
     Implements IDisposable
@@ -28,21 +29,7 @@ Public Class Part011EditingTests
 
     ''' <summary>The console as 连接 leaves it, a report of its own on the server, opened with 修改.</summary>
     Public Sub New()
-        PowerbiRptModify.conndw = Dw.Value.Conn
-        Dim web As New PowerbiRptWeb()
-        Dim rs = web.CreateProxy(PowerbiRptModify.public_rs2005, Url)
-        For Each item In rs.ListChildren("/", True)
-            If item.Type = ItemTypeEnum.Report Then rs.DeleteItem(item.Path)
-        Next
-        rs.CreateFolder(folder.Substring(1), "/", Nothing)
-        PowerbiRptModify.public_rs2005 = rs
-        PowerbiRptModify.createreport(rs, "r", folder, Nothing)
-        console = New reportdesign(Url)
-        Using New Modals()
-            console.Show()
-            Application.DoEvents()
-        End Using
-        PowerbiRptModify.public_path = Warehouse.SourceFile("011_ReportDefinition/src")
+        console = Part011DesignerTests.OpenConsole(folder, Dw.Value.Conn)
         console.catalogTreeView.SelectedNode = console.catalogTreeView.Nodes.Find(path, True)(0)
         Run(console, "catalogTreeView_MouseClick", Nothing, Nothing)
         Run(console, "ContextMenuStrip1_Click") ' the click on the menu shows the editing side
@@ -58,51 +45,6 @@ Public Class Part011EditingTests
 
     ' ------------------------------------------------------------------ helpers
 
-    ''' <summary>Answers modal forms while it lives: `special` may handle a form (return True);
-    ''' message boxes and the rest get OK.</summary>
-    Private Class Modals
-        Implements IDisposable
-        Private ReadOnly timer As New Timer With {.Interval = 50}
-        Private ReadOnly special As Func(Of Form, Boolean)
-        Public ReadOnly Seen As New List(Of String)
-        Public Sub New(Optional special As Func(Of Form, Boolean) = Nothing)
-            Me.special = special
-            AddHandler timer.Tick, AddressOf Tick
-            timer.Start()
-        End Sub
-        Private busy As Boolean
-        Private Sub Tick(sender As Object, e As EventArgs)
-            For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
-                If Not f.Modal OrElse Not f.Visible Then Continue For
-                Dim text = f.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
-                ' While `special` handles a form, only the message boxes it raises are answered.
-                If busy AndAlso text Is Nothing Then Continue For
-                Seen.Add(f.Text & ": " & If(text Is Nothing, "", CStr(text.GetValue(f))))
-                If busy OrElse special Is Nothing Then
-                    f.DialogResult = DialogResult.OK
-                    Continue For
-                End If
-                busy = True
-                Try
-                    If Not special(f) Then f.DialogResult = DialogResult.OK
-                Catch ex As Exception
-                    Seen.Add("failed: " & ex.ToString())
-                    f.DialogResult = DialogResult.Cancel
-                Finally
-                    busy = False
-                End Try
-            Next
-        End Sub
-        Public ReadOnly Property All As String
-            Get
-                Return String.Join(vbLf, Seen)
-            End Get
-        End Property
-        Public Sub Dispose() Implements IDisposable.Dispose
-            timer.Stop()
-            timer.Dispose()
-        End Sub
-    End Class
 
     ''' <summary>Selects a node of rp_modify's report tree (by its path of texts) as a click does.</summary>
     Private Function Pick(ParamArray texts As String()) As TreeNode
