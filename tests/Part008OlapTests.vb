@@ -335,6 +335,14 @@ Public Class Part008OlapTests
             Run(f, "menu新增计算成员_click")
             Run(f, "txt_FormulaValue_DragDrop", Nothing, New DragEventArgs(New DataObject(DataFormats.Text, "[Measures].[famount]"), 0, 0, 0, DragDropEffects.Move, DragDropEffects.Move))
             Assert.Equal("[Measures].[famount]", w.Value("select fformula from t_cubecalcmember where fname='新计算成员' and fcubeid=" & cube))
+            ' renamed so that it sorts after the next new member, whose formula and 说明 then go into its own row only
+            T.Edit(f, "my计算成员", "PropertyGrid3", "成员名称", "盈利")
+            cubetree.SelectedNode = T.Flatten(cubetree.Nodes).First(Function(n) n.Text = "计算成员")
+            Run(f, "menu新增计算成员_click")
+            Run(f, "txt_FormulaValue_DragDrop", Nothing, New DragEventArgs(New DataObject(DataFormats.Text, "[Measures].[famount计数]"), 0, 0, 0, DragDropEffects.Move, DragDropEffects.Move))
+            T.Edit(f, "my计算成员", "PropertyGrid3", "说明", "利润说明")
+            Assert.Equal("利润说明|[Measures].[famount计数]", w.Value("select fdesc+'|'+fformula from t_cubecalcmember where fname='新计算成员' and fcubeid=" & cube))
+            Assert.Equal("新计算成员|新计算成员|[Measures].[famount]", w.Value("select fname_e+'|'+fdesc+'|'+fformula from t_cubecalcmember where fname='盈利' and fcubeid=" & cube))
             ' the preview: the web host is filled in and its page (olaptest.asp on the IIS host, missing
             ' here) is given to a WebBrowser, which has no browser engine under Mono: nothing is shown
             T.Click(f, T.Find(f, "多维数据集：新CUBE"), MouseButtons.Right)
@@ -462,13 +470,17 @@ Public Class Part008OlapTests
             Loop
             grid.SelectedGridItem = root.GridItems.Cast(Of GridItem)().SelectMany(Function(c) {c}.Concat(c.GridItems.Cast(Of GridItem)())).First(Function(i) i.Label = "列字段")
             Dim box = Ctl(Of RichTextBox)(f, "RichTextBox6")
-            Dim drop = Sub(text As String, x As Integer)
-                           Dim p = box.PointToScreen(New Drawing.Point(x, 5))
-                           GetType(Control).GetMethod("OnDragDrop", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(box, {New DragEventArgs(New DataObject(DataFormats.Text, text), 0, p.X, p.Y, DragDropEffects.Move, DragDropEffects.Move)})
+            Dim drop = Sub(target As RichTextBox, text As String, x As Integer)
+                           Dim p = target.PointToScreen(New Drawing.Point(x, 5))
+                           GetType(Control).GetMethod("OnDragDrop", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(target, {New DragEventArgs(New DataObject(DataFormats.Text, text), 0, p.X, p.Y, DragDropEffects.Move, DragDropEffects.Move)})
                        End Sub
-            drop("f_sales.famount as 金额,", box.Width - 10)
-            drop("d_prod.fname as 名称,", 0)
+            drop(box, "f_sales.famount as 金额,", box.Width - 10)
+            drop(box, "d_prod.fname as 名称,", 0)
             Assert.Equal("d_prod.fname as 名称,f_sales.famount as 金额,", box.Text)
+            ' a field dropped into the sort box loses its alias there
+            Dim sortbox = Ctl(Of RichTextBox)(f, "RichTextBox8")
+            drop(sortbox, "f_sales.famount as 金额,", 0)
+            Assert.Equal("f_sales.famount,", sortbox.Text)
             Using m As New T.Modals()
                 Run(f, "ToolBar_GenerationSQL_Click")
                 Assert.Equal("", m.All)
@@ -484,6 +496,28 @@ Public Class Part008OlapTests
             End Using
             Assert.Contains("f_sales.famount", w.Value("select ffield from t_drill where fid=" & drill))
             Assert.NotEqual("", w.Value("select fsql from t_drill where fid=" & drill))
+            ' fields added from the field list's menu to both boxes: each column keeps its description as alias
+            box.Text = ""
+            sortbox.Text = ""
+            Dim tables = Ctl(Of ListView)(f, "ListView18")
+            Dim sales = tables.Items.Cast(Of ListViewItem)().First(Function(i) i.Text = "f_sales")
+            sales.Selected = True
+            Dim fields = Ctl(Of ListView)(f, "ListView16")
+            For Each i As ListViewItem In fields.Items
+                i.Selected = i.Text = "famount" OrElse i.Text = "fprodid"
+            Next
+            For Each item In {"添加到列字段", "添加到排序字段"}
+                fields.ContextMenuStrip.Show(fields, New Drawing.Point(5, 5))
+                fields.ContextMenuStrip.Items.Cast(Of ToolStripItem)().First(Function(i) i.Text = item).PerformClick()
+                fields.ContextMenuStrip.Close()
+            Next
+            Assert.Equal("[f_sales].famount as 金额,[f_sales].fprodid as 产品,", box.Text)
+            Using m As New T.Modals()
+                Run(f, "ToolBar_GenerationSQL_Click")
+                Run(f, "ToolBar_TestSQL_Click")
+                Assert.Equal("", m.All)
+            End Using
+            Assert.Equal(2, CType(Ctl(Of DataGridView)(f, "DataGridView6").DataSource, DataTable).Rows.Count)
             T.Click(f, T.Find(f, "钻取SQL：新钻取"), MouseButtons.Right)
             Using New T.Modals()
                 Run(f, "menu删除钻取_click")

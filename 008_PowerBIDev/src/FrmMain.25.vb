@@ -296,6 +296,10 @@ Partial Public Class frmmain
     End Sub
 
     Private Sub RichTextBox8_DragDrop(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles RichTextBox8.DragDrop
+        ' As RichTextBox6's drop: the text goes in under the drop point, then loses its aliases.
+        RichTextBox8.Select(RichTextBox8.GetCharIndexFromPosition(RichTextBox8.PointToClient(New Point(e.X, e.Y))), 0)
+        RichTextBox8.SelectedText = e.Data.GetData(DataFormats.Text)
+        RTB8()
     End Sub
 
     Private Sub RichTextBox8_LostFocus(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RichTextBox8.LostFocus
@@ -425,14 +429,14 @@ Partial Public Class frmmain
         Dim str_框 As String = ""
         Dim litem As ListViewItem
         ' Both branches put the same underlying field before "as". The field query swaps fname and
-        ' fdesc between modes, and subitems 0 and 3 are swapped here to match.
+        ' fdesc between modes, and subitems 0 and 2 are swapped here to match.
         For Each litem In ListView16.SelectedItems
             If showname Then
                 '显示名称
-                str_框 &= "[" & tablename & "]." & litem.SubItems(0).Text & " as " & litem.SubItems(3).Text & ","
+                str_框 &= "[" & tablename & "]." & litem.SubItems(0).Text & " as " & litem.SubItems(2).Text & ","
             Else
                 '隐藏名称
-                str_框 &= "[" & tablename & "]." & litem.SubItems(3).Text & " as " & litem.SubItems(0).Text & ","
+                str_框 &= "[" & tablename & "]." & litem.SubItems(2).Text & " as " & litem.SubItems(0).Text & ","
             End If
         Next
         RichTextBox6.Text &= str_框

@@ -49,7 +49,7 @@ Partial Public Class frmmain
         If Sourcelistview.Columns(0).Text.IndexOf("来源表[") >= 0 Then
 
             ' Column 0 holds the description when showname is off, so the real fname is read back
-            ' by id (subitem 1) and type (subitem 3).
+            ' by id (subitem 1) and type (subitem 2).
             strsql = "select fname from v_fieldcalc where fid=" & ListView6.SelectedItems.Item(0).SubItems(1).Text & " and ftype=" & ListView6.SelectedItems.Item(0).SubItems(2).Text
             sourcefieldname = sqlexec.getsqlvalue(strsql, conndw, "string")
 

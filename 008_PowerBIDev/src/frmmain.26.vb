@@ -14,7 +14,7 @@ Partial Public Class frmmain
             If showname Then
                 strres += "[" & tablename & "]." & item.SubItems(0).Text & ","
             Else
-                strres += "[" & tablename & "]." & item.SubItems(3).Text & ","
+                strres += "[" & tablename & "]." & item.SubItems(2).Text & ","
             End If
         Next
         Me.RichTextBox8.Text = Me.RichTextBox8.Text & strres
@@ -303,8 +303,6 @@ Partial Public Class frmmain
                 If errcode <> "" Then
                     TipMsg(errcode, Tips.错误)
                 Else
-                    refreshtvwcube1(Me.tvwcube1.SelectedNode)
-                    tvwcube1.SelectedNode = searchnode(tvwcube1.SelectedNode, memberid.ToString, "")
                     strsql = String.Format("update t_cubecalcmember set fname_e='{0}' where fid={1}", Replace(my计算成员.英文名称, "'", "''"), memberid)
                     errcode = executeSQLbyTran1(strsql, conndw)
                     If errcode <> "" Then
@@ -340,6 +338,8 @@ Partial Public Class frmmain
                                         TipMsg(errcode, Tips.错误)
                                         Exit Sub
                                     Else
+                                        refreshtvwcube1(Me.tvwcube1.SelectedNode)
+                                        tvwcube1.SelectedNode = searchnode(tvwcube1.SelectedNode, memberid.ToString, "")
                                         PropertyGrid3.Refresh()
 
                                     End If

@@ -392,7 +392,7 @@ Partial Public Class frmmain
     Private Sub ListView16_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
     End Sub
 
-    Private Sub RichTextBox6_DragEnter(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles RichTextBox6.DragEnter
+    Private Sub RichTextBox6_DragEnter(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles RichTextBox6.DragEnter, RichTextBox8.DragEnter
         e.Effect = e.AllowedEffect
     End Sub
 

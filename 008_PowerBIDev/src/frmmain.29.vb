@@ -68,12 +68,12 @@ Partial Public Class frmmain
 
         ' Each column becomes "table.column as alias," and keeps a trailing comma. For example,
         ' two columns give "t.a as A,t.b as B,". showname decides whether SubItems(0) or
-        ' SubItems(3) is the column and which is the alias.
+        ' SubItems(2) is the column and which is the alias.
         For Each lvi As ListViewItem In Sourcelistview.SelectedItems
             If showname Then
-                strtmp = strtmp + "" + tablename + "." + lvi.SubItems(0).Text + " as " + lvi.SubItems(3).Text + ","
+                strtmp = strtmp + "" + tablename + "." + lvi.SubItems(0).Text + " as " + lvi.SubItems(2).Text + ","
             Else
-                strtmp = strtmp + "" + tablename + "." + lvi.SubItems(3).Text + " as " + lvi.SubItems(0).Text + ","
+                strtmp = strtmp + "" + tablename + "." + lvi.SubItems(2).Text + " as " + lvi.SubItems(0).Text + ","
             End If
         Next
 

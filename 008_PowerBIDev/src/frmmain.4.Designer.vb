@@ -623,6 +623,7 @@ Partial Class frmmain
                     Or System.Windows.Forms.AnchorStyles.Left) _
                     Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.RichTextBox8.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+        Me.RichTextBox8.AllowDrop = True
         Me.RichTextBox8.EnableAutoDragDrop = True
         Me.RichTextBox8.Location = New System.Drawing.Point(3, 3)
         Me.RichTextBox8.Name = "RichTextBox8"
