@@ -343,6 +343,11 @@ Public Class Part008OlapTests
             T.Edit(f, "my计算成员", "PropertyGrid3", "说明", "利润说明")
             Assert.Equal("利润说明|[Measures].[famount计数]", w.Value("select fdesc+'|'+fformula from t_cubecalcmember where fname='新计算成员' and fcubeid=" & cube))
             Assert.Equal("新计算成员|新计算成员|[Measures].[famount]", w.Value("select fname_e+'|'+fdesc+'|'+fformula from t_cubecalcmember where fname='盈利' and fcubeid=" & cube))
+            ' an opened member keeps its formula when another property is edited
+            cubetree.SelectedNode = T.Flatten(cubetree.Nodes).First(Function(n) n.Text = "计算成员：盈利")
+            Run(f, "tvwcube1_DoubleClick")
+            T.Edit(f, "my计算成员", "PropertyGrid3", "英文名称", "Profit")
+            Assert.Equal("Profit|[Measures].[famount]", w.Value("select fname_e+'|'+fformula from t_cubecalcmember where fname='盈利' and fcubeid=" & cube))
             ' the preview: the web host is filled in and its page (olaptest.asp on the IIS host, missing
             ' here) is given to a WebBrowser, which has no browser engine under Mono: nothing is shown
             T.Click(f, T.Find(f, "多维数据集：新CUBE"), MouseButtons.Right)

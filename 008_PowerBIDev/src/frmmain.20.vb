@@ -167,6 +167,7 @@ Partial Public Class frmmain
             ' The stored formula goes through sqldecode1 with Chr(3) before display, then
             ' surrounding blanks are trimmed.
             my计算成员.公式 = sqldecode1(CStr(rs.Fields("fformula").Value), Chr(3)).Trim
+            txt_FormulaValue.Text = my计算成员.公式 ' PropertyGrid3_Save takes the formula from this box
             memberid = rs.Fields("fid").Value
             ' ComboBox23_Validating reads the member id back from this box.
             TextBox76.Text = memberid
