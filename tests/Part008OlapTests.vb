@@ -473,7 +473,8 @@ Public Class Part008OlapTests
             Do While root.Parent IsNot Nothing
                 root = root.Parent
             Loop
-            grid.SelectedGridItem = root.GridItems.Cast(Of GridItem)().SelectMany(Function(c) {c}.Concat(c.GridItems.Cast(Of GridItem)())).First(Function(i) i.Label = "列字段")
+            Dim row = Sub(label As String) grid.SelectedGridItem = root.GridItems.Cast(Of GridItem)().SelectMany(Function(c) {c}.Concat(c.GridItems.Cast(Of GridItem)())).First(Function(i) i.Label = label)
+            row("列字段")
             Dim box = Ctl(Of RichTextBox)(f, "RichTextBox6")
             Dim drop = Sub(target As RichTextBox, text As String, x As Integer)
                            Dim p = target.PointToScreen(New Drawing.Point(x, 5))
@@ -501,22 +502,26 @@ Public Class Part008OlapTests
             End Using
             Assert.Contains("f_sales.famount", w.Value("select ffield from t_drill where fid=" & drill))
             Assert.NotEqual("", w.Value("select fsql from t_drill where fid=" & drill))
-            ' fields added from the field list's menu to both boxes: each column keeps its description as alias
+            ' fields of both tables added from the field list's menu: each keeps its description as alias, and the tables are joined
             box.Text = ""
             sortbox.Text = ""
-            Dim tables = Ctl(Of ListView)(f, "ListView18")
-            Dim sales = tables.Items.Cast(Of ListViewItem)().First(Function(i) i.Text = "f_sales")
-            sales.Selected = True
             Dim fields = Ctl(Of ListView)(f, "ListView16")
-            For Each i As ListViewItem In fields.Items
-                i.Selected = i.Text = "famount" OrElse i.Text = "fprodid"
-            Next
-            For Each item In {"添加到列字段", "添加到排序字段"}
-                fields.ContextMenuStrip.Show(fields, New Drawing.Point(5, 5))
-                fields.ContextMenuStrip.Items.Cast(Of ToolStripItem)().First(Function(i) i.Text = item).PerformClick()
-                fields.ContextMenuStrip.Close()
-            Next
-            Assert.Equal("[f_sales].famount as 金额,[f_sales].fprodid as 产品,", box.Text)
+            Dim add = Sub(table As String, field As String, item As String)
+                          For Each i As ListViewItem In Ctl(Of ListView)(f, "ListView18").Items
+                              i.Selected = i.Text = table
+                          Next
+                          For Each i As ListViewItem In fields.Items
+                              i.Selected = i.Text = field
+                          Next
+                          fields.ContextMenuStrip.Show(fields, New Drawing.Point(5, 5))
+                          fields.ContextMenuStrip.Items.Cast(Of ToolStripItem)().First(Function(i) i.Text = item).PerformClick()
+                          fields.ContextMenuStrip.Close()
+                      End Sub
+            add("f_sales", "famount", "添加到列字段")
+            add("d_prod", "fname", "添加到列字段")
+            add("f_sales", "famount", "添加到排序字段")
+            row("排序字段")
+            Assert.Equal("[f_sales].famount as 金额,[d_prod].fname as 名称,|[f_sales].famount,", box.Text & "|" & sortbox.Text)
             Using m As New T.Modals()
                 Run(f, "ToolBar_GenerationSQL_Click")
                 Run(f, "ToolBar_TestSQL_Click")

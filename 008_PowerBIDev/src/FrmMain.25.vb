@@ -205,14 +205,14 @@ Partial Public Class frmmain
             tableused = ""
             'cube基表
             If RichTextBox6.Text.Trim <> "" Then
-                ' Each entry is "table.field ..." and the text before the first dot is taken as
-                ' the table name. It is lowercased and quote-doubled because tableused is pasted
+                ' Each entry is "table.field ..." or "[table].field ..." and the text before the first
+                ' dot, without brackets, is taken as the table name. It is lowercased and quote-doubled because tableused is pasted
                 ' into IN (...) lists.
                 Dim strs() As String = RichTextBox6.Text.Trim(",").Split(",")
                 Dim i As Integer
                 For i = 0 To strs.Length - 1
                     Dim strs1() As String = strs(i).Split(".")
-                    Dim tname As String = Replace(strs1(0).ToLower, "'", "''")
+                    Dim tname As String = Replace(strs1(0).ToLower.Trim("["c, "]"c), "'", "''")
                     ' The quoted form is searched so one table listed under several fields appears
                     ' only once.
                     If tableused.IndexOf("'" & tname & "'") < 0 Then tableused = tableused & "'" & tname & "',"
@@ -223,7 +223,7 @@ Partial Public Class frmmain
                 Dim i As Integer
                 For i = 0 To strs.Length - 1
                     Dim strs1() As String = strs(i).Split(".")
-                    Dim tname As String = Replace(strs1(0).ToLower, "'", "''")
+                    Dim tname As String = Replace(strs1(0).ToLower.Trim("["c, "]"c), "'", "''")
                     If tableused.IndexOf("'" & tname & "'") < 0 Then tableused = tableused & "'" & tname & "',"
                 Next
             End If
@@ -440,6 +440,7 @@ Partial Public Class frmmain
             End If
         Next
         RichTextBox6.Text &= str_框
+        RTB6() ' kept in the property too, which the box is reloaded from when its row is selected
     End Sub
 
 End Class

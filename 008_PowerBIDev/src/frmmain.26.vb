@@ -18,6 +18,7 @@ Partial Public Class frmmain
             End If
         Next
         Me.RichTextBox8.Text = Me.RichTextBox8.Text & strres
+        RTB8() ' kept in the property too, which the box is reloaded from when its row is selected
     End Sub
     Public Sub ToolStripButton1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButton1.Click
         Try
