@@ -205,9 +205,9 @@ Partial Public Class frmmain
             tableused = ""
             'cube基表
             If RichTextBox6.Text.Trim <> "" Then
-                ' Each entry is "table.field ..." or "[table].field ..." and the text before the first
-                ' dot, without brackets, is taken as the table name. It is lowercased and quote-doubled because tableused is pasted
-                ' into IN (...) lists.
+                ' Each entry is "table.field ..." or "[table].field ..." and the text before the
+                ' first dot, without brackets, is taken as the table name. It is lowercased and
+                ' quote-doubled because tableused is pasted into IN (...) lists.
                 Dim strs() As String = RichTextBox6.Text.Trim(",").Split(",")
                 Dim i As Integer
                 For i = 0 To strs.Length - 1
