@@ -296,9 +296,8 @@ Partial Public Class frmmain
     End Sub
 
     Private Sub RichTextBox8_DragDrop(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles RichTextBox8.DragDrop
-        ' As RichTextBox6's drop: the text goes in under the drop point, then loses its aliases.
-        RichTextBox8.Select(RichTextBox8.GetCharIndexFromPosition(RichTextBox8.PointToClient(New Point(e.X, e.Y))), 0)
-        RichTextBox8.SelectedText = e.Data.GetData(DataFormats.Text)
+        ' As RichTextBox6's drop, then the sort entries lose their aliases.
+        droptext(RichTextBox8, e)
         RTB8()
     End Sub
 

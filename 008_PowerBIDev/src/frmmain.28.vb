@@ -397,10 +397,16 @@ Partial Public Class frmmain
     End Sub
 
     Private Sub RichTextBox6_DragDrop(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles RichTextBox6.DragDrop
-        ' The box's own drop (EnableAutoDragDrop, which Mono's RichTextBox lacks): the dragged text
-        ' goes in at the character under the drop point.
-        RichTextBox6.Select(RichTextBox6.GetCharIndexFromPosition(RichTextBox6.PointToClient(New Point(e.X, e.Y))), 0)
-        RichTextBox6.SelectedText = e.Data.GetData(DataFormats.Text)
+        droptext(RichTextBox6, e)
+    End Sub
+
+    ''' <summary>
+    ''' A field box's own drop (EnableAutoDragDrop, which Mono's RichTextBox lacks): the dragged text
+    ''' goes in at the character under the drop point.
+    ''' </summary>
+    Private Sub droptext(ByVal box As RichTextBox, ByVal e As System.Windows.Forms.DragEventArgs)
+        box.Select(box.GetCharIndexFromPosition(box.PointToClient(New Point(e.X, e.Y))), 0)
+        box.SelectedText = e.Data.GetData(DataFormats.Text)
     End Sub
 
     Private Sub RichTextBox6_LostFocus(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RichTextBox6.LostFocus
