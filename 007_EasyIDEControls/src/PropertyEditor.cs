@@ -81,9 +81,11 @@ namespace EasyIDE.Controls
 
         public void _compchangeSvc_ComponentRename(object sender, ComponentRenameEventArgs e)
         {
-            // The renamed component is written back into the slot at the combo's current selection
+            // The renamed component is written back into its own slot in the combo
             // so its displayed text is refreshed.
-            _combo.Items[_combo.SelectedIndex] = e.Component;
+            int index = _combo.Items.IndexOf(e.Component);
+            if(index >= 0)
+                _combo.Items[index] = e.Component;
         }
     }
 
