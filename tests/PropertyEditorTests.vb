@@ -30,5 +30,15 @@ Public Class PropertyEditorTests
         editor._combo.SelectedItem = b2
         Assert.Same(b2, selection.PrimarySelection)
         Assert.Equal(1, selection.SelectionCount)
+
+        ' A rename while the combo has no selection, and a rename of a component other than
+        ' the selected one, each keep every component listed once.
+        selection.SetSelectedComponents(New Object() {b1, b2})
+        b1.Site.Name = "b3"
+        selection.SetSelectedComponents(New Object() {b1}, SelectionTypes.Replace)
+        b2.Site.Name = "b4"
+        Assert.Equal(1, editor._combo.Items.Cast(Of Object)().Count(Function(x) x Is b1))
+        Assert.Equal(1, editor._combo.Items.Cast(Of Object)().Count(Function(x) x Is b2))
+        Assert.Same(b1, editor._combo.SelectedItem)
     End Sub
 End Class
