@@ -1,4 +1,4 @@
-' 011_ReportDefinition: the visual report designer rp_design (issue 18), opened with 设计 from
+' 011_ReportDefinition: the visual report designer rp_design, opened with 设计 from
 ' rp_modify on a report of the report server stand-in, as the console's 修改 leaves it. Each test
 ' removes the reports left on the server first (009's licence counts them).
 Imports System.ComponentModel

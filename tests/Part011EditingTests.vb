@@ -1,4 +1,4 @@
-' 011_ReportDefinition: the report editing jobs (issue 17), from the console's 修改 on a report of
+' 011_ReportDefinition: the report editing jobs, from the console's 修改 on a report of
 ' the report server stand-in (http://127.0.0.1:8085/ReportServer/) through rp_modify and the
 ' editors it opens; each change is published and checked in the RDL reloaded from the server.
 ' The program runs unregistered: the licence in 009 counts every report on the server, so each

@@ -1,4 +1,4 @@
-' Statements of the report engine forms written for the users/menus/report issue (frmProject,
+' Statements of the report engine forms (frmProject,
 ' fmodimenu, frmReport): ADODB.Command with "?" markers bound by position, as frmrpt_format and
 ' frmrpt_right bind theirs.
 Module Mreport

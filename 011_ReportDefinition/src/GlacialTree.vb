@@ -1,4 +1,4 @@
-' Written for issue 17 from its caller rp_modify_datasets: the report tree's image indexes, as
+' Written from its caller rp_modify_datasets: the report tree's image indexes, as
 ' rp_modify.loadreport gives them (dataset 9, field/query 10).
 Public Class GlacialTree
     Public Enum ImageIndexes

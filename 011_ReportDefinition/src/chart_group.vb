@@ -1,4 +1,4 @@
-' Written for issue 17 from its caller rp_modify_chart and 009's getchartgroup/savechartgroup:
+' Written from its caller rp_modify_chart and 009's getchartgroup/savechartgroup:
 ' one category or series group of a chart. ob = [level, name, group expression, sort expression,
 ' sort direction, filters].
 Public Class chart_group

@@ -1,4 +1,4 @@
-' Written for issue 17 from its caller rp_modify_chart and 009's chart reader/writer: one value
+' Written from its caller rp_modify_chart and 009's chart reader/writer: one value
 ' series of a chart. ob = [name, Y expression, tooltip, legend text, action list].
 Public Class chart_value
     Inherits UserControl

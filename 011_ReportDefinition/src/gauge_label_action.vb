@@ -1,4 +1,4 @@
-' Written for issue 17 from its callers (rp_modify_chart, rp_modify_gaugepanel): a label cell
+' Written from its callers (rp_modify_chart, rp_modify_gaugepanel): a label cell
 ' holding the label's value expression (TextBox1) and its drill-through list (listobject,
 ' [x, y, reportPath, name1, value1, ...]) edited with addaction1.
 Public Class gauge_label_action

@@ -1,4 +1,4 @@
-' Written for issue 17 from its callers (rp_variable, rp_modify_parameters) and its siblings
+' Written from its callers (rp_variable, rp_modify_parameters) and its siblings
 ' rp_addcbvalues / 014 rp_addcolumnsvalues: a value box with an expression button.
 Public Class rp_addvalues
     Inherits UserControl

@@ -1,4 +1,4 @@
-' Written for issue 17: the handlers of rp_modify_gaugepanel's events that the first commit left
+' The handlers of rp_modify_gaugepanel's events that the first commit left
 ' unjoined. Each "编辑" button edits the expression of the box beside it (as rp_addcbvalues does);
 ' the others follow rp_modify_chart's handlers of the same names.
 Partial Public Class rp_modify_gaugepanel

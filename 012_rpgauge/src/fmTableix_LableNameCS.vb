@@ -1,4 +1,4 @@
-' Written for issue 17 from its caller (TableOperationEditor) and its sibling 004 fmTableix_LableName:
+' Written from its caller (TableOperationEditor) and its sibling 004 fmTableix_LableName:
 ' the drill-through (action) dialog of a gauge or text box. ob = [x, y, reportPath, name1, value1, ...];
 ' object1 holds the result after OK.
 Public Class fmTableix_LableNameCS
