@@ -4,7 +4,7 @@
 ' Name = the row's fid, Tag = the link row's fid (or forder / fsource / findustryid).
 Partial Public Class frmmain
 
-    ''' <summary>The list view loader the code calls as method.initlistview (frmmain.12.vb).</summary>
+    ''' <summary>The list view loader the code calls as method.initlistview (frmmain.Dimensions.vb).</summary>
     Private ReadOnly Property method As frmmain
         Get
             Return Me
