@@ -425,7 +425,7 @@ Public Class SqlSession
                     ElseIf ToNumber(v, n) Then
                         If type = WireType.Numeric Then
                             Try
-                                values(r) = CDec(If(TypeOf n Is Long, CDec(CLng(n)), CDec(CDbl(n))))
+                                values(r) = If(TypeOf n Is Long, CDec(CLng(n)), CDec(CDbl(n)))
                             Catch
                                 Return False
                             End Try
@@ -634,8 +634,7 @@ Public Class SqlSession
             If Not vars.ContainsKey(name) Then Throw New SqlErr(137, "Must declare the scalar variable """ & t(1).Text & """.")
             Dim expr = t.Skip(3).ToList()
             If t(2).IsOp("+=") OrElse t(2).IsOp("-=") Then
-                Dim e As New List(Of Tok) From {t(1), Tok.O(t(2).Text.Substring(0, 1)), Tok.G(expr)}
-                expr = e
+                expr = New List(Of Tok) From {t(1), Tok.O(t(2).Text.Substring(0, 1)), Tok.G(expr)}
             ElseIf Not t(2).IsOp("=") Then
                 Throw New SqlErr(102, "Incorrect syntax near '" & t(2).Text & "'.")
             End If
@@ -1113,10 +1112,10 @@ Public Class SqlSession
         If d.Identity Then
             d.Sql = QuoteName(d.Name) & " INTEGER PRIMARY KEY AUTOINCREMENT"
         Else
-            Dim x1, l, p, s As Integer
-            If d.TypeText <> "" AndAlso Not TypeInfo(d.TypeText, x1, l, p, s) Then Throw New SqlErr(2715, "Column, parameter, or variable #1: Cannot find data type " & d.TypeText & ".")
-            Dim isText = x1 = 175 OrElse x1 = 167 OrElse x1 = 239 OrElse x1 = 231 OrElse x1 = 35 OrElse x1 = 99
-            Dim coll = If(isText, " COLLATE SSCI", If(x1 = 61 OrElse x1 = 58, " COLLATE SSDT", ""))
+            Dim xtype, l, p, s As Integer
+            If d.TypeText <> "" AndAlso Not TypeInfo(d.TypeText, xtype, l, p, s) Then Throw New SqlErr(2715, "Column, parameter, or variable #1: Cannot find data type " & d.TypeText & ".")
+            Dim isText = xtype = 175 OrElse xtype = 167 OrElse xtype = 239 OrElse xtype = 231 OrElse xtype = 35 OrElse xtype = 99
+            Dim coll = If(isText, " COLLATE SSCI", If(xtype = 61 OrElse xtype = 58, " COLLATE SSDT", ""))
             d.Sql = QuoteName(d.Name) & " " & d.TypeText.Replace("(max)", "(-1)") & coll & If(opts.Count > 0, " " & String.Join(" ", opts), "")
         End If
         Return d
@@ -1206,8 +1205,7 @@ Public Class SqlSession
             Case "index"
                 Dim onAt = t.FindIndex(Function(x) x.IsW("on"))
                 Dim ix = If(onAt > 0, t.GetRange(2, onAt - 2), t.Skip(2).ToList())
-                Dim nm = ix(ix.Count - 1)
-                NonQuery("DROP INDEX " & tr.Sql(New List(Of Tok) From {nm}), tr)
+                NonQuery("DROP INDEX " & tr.Sql(New List(Of Tok) From {ix(ix.Count - 1)}), tr)
             Case Else
                 Throw New SqlErr(40000, "DROP " & t(1).Text.ToUpperInvariant() & " is not supported by the SQL Server stand-in.")
         End Select

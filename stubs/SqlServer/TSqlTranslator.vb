@@ -139,8 +139,7 @@ Public Module Lexer
             End If
         End While
         Dim pos = 0
-        Dim result = Nest(flat, pos, False)
-        Return result
+        Return Nest(flat, pos, False)
     End Function
 
     Private Function Nest(flat As List(Of Tok), ByRef pos As Integer, inner As Boolean) As List(Of Tok)
@@ -327,11 +326,11 @@ End Module
 ' Translates token lists into SQLite SQL for one statement. UsedVars collects the @variables
 ' the text refers to, so that the executor can bind them as parameters.
 Public Class Translator
-    Private ReadOnly s As SqlSession
+    Private ReadOnly session As SqlSession
     Public ReadOnly UsedVars As New HashSet(Of String)(StringComparer.OrdinalIgnoreCase)
 
     Public Sub New(session As SqlSession)
-        s = session
+        Me.session = session
     End Sub
 
     Private Shared ReadOnly SysNames As New HashSet(Of String)(StringComparer.OrdinalIgnoreCase) From {
@@ -362,7 +361,7 @@ Public Class Translator
                 Case TK.Num, TK.Op, TK.Raw : sb.Append(t.Text)
                 Case TK.Var
                     Dim name = t.Text.Substring(1)
-                    If Not s.HasVar(name) Then Throw New SqlErr(137, "Must declare the scalar variable """ & t.Text & """.")
+                    If Not session.HasVar(name) Then Throw New SqlErr(137, "Must declare the scalar variable """ & t.Text & """.")
                     UsedVars.Add(name)
                     sb.Append("@" & name)
                 Case TK.Group
@@ -415,10 +414,10 @@ Public Class Translator
 
     Private Function DbRef(db As String, obj As Tok) As List(Of Tok)
         Dim r As New List(Of Tok)
-        If String.Equals(db, s.DatabaseName, StringComparison.OrdinalIgnoreCase) OrElse SysNames.Contains(obj.Text) Then
+        If String.Equals(db, session.DatabaseName, StringComparison.OrdinalIgnoreCase) OrElse SysNames.Contains(obj.Text) Then
             r.Add(obj)
         Else
-            r.Add(New Tok(TK.QName, s.Attach(db)))
+            r.Add(New Tok(TK.QName, session.Attach(db)))
             r.Add(Tok.O("."))
             r.Add(obj)
         End If
@@ -436,7 +435,7 @@ Public Class Translator
             Dim t = l(i)
             Dim g = If(i + 1 < l.Count AndAlso l(i + 1).Kind = TK.Group, l(i + 1), Nothing)
             If t.Kind = TK.Var AndAlso t.Text.StartsWith("@@") Then
-                r.Add(Tok.Raw(s.GlobalVar(t.Text.Substring(2))))
+                r.Add(Tok.Raw(session.GlobalVar(t.Text.Substring(2))))
                 i += 1 : Continue While
             End If
             If t.IsW("current_timestamp") Then
@@ -507,13 +506,13 @@ Public Class Translator
                         i += 2 : Continue While
                     End If
                 Case "db_name"
-                    r.Add(Tok.S(s.DatabaseName)) : i += 2 : Continue While
+                    r.Add(Tok.S(session.DatabaseName)) : i += 2 : Continue While
                 Case "user_name", "suser_sname", "suser_name", "current_user"
                     r.Add(Tok.S("dbo")) : i += 2 : Continue While
                 Case "host_name"
                     r.Add(Tok.S(Environment.MachineName)) : i += 2 : Continue While
                 Case "scope_identity", "ident_current"
-                    r.Add(Tok.Raw(s.GlobalVar("identity"))) : i += 2 : Continue While
+                    r.Add(Tok.Raw(session.GlobalVar("identity"))) : i += 2 : Continue While
             End Select
             r.Add(If(repl, t))
             i += 1

@@ -465,7 +465,7 @@ Public Class TdsSession
             Case &H32 : p += 1 : Return m(p - 1) <> 0
             Case &H3E : p += 8 : Return BitConverter.ToDouble(m, p - 8)
             Case &H3B : p += 4 : Return CDbl(BitConverter.ToSingle(m, p - 4))
-            Case &H3D : Dim d = ReadDateTime(m, p) : Return d
+            Case &H3D : Return ReadDateTime(m, p)
             Case &H26, &H68, &H6D, &H6F, &H6E, &H24 ' nullable fixed types: maxlen then len
                 p += 1
                 Dim l = m(p) : p += 1
