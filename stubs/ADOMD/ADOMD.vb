@@ -10,12 +10,12 @@ Imports Net = Microsoft.AnalysisServices.AdomdClient
 Public Class ComCollection(Of T)
     Implements IEnumerable
     Friend ReadOnly Items As New List(Of T)
-    Private ReadOnly _name As Func(Of T, String, Boolean)
-    Friend Sub New(ByVal items As IEnumerable, ByVal wrap As Func(Of Object, T), ByVal name As Func(Of T, String, Boolean))
+    Private ReadOnly _matchesName As Func(Of T, String, Boolean)
+    Friend Sub New(ByVal items As IEnumerable, ByVal wrap As Func(Of Object, T), ByVal matchesName As Func(Of T, String, Boolean))
         For Each o As Object In items
             Me.Items.Add(wrap(o))
         Next
-        _name = name
+        _matchesName = matchesName
     End Sub
     Public ReadOnly Property Count As Integer
         Get
@@ -26,7 +26,7 @@ Public Class ComCollection(Of T)
         Get
             If TypeOf index Is String Then
                 For Each i As T In Items
-                    If _name(i, CStr(index)) Then Return i
+                    If _matchesName(i, CStr(index)) Then Return i
                 Next
                 Throw New ArgumentException("Item cannot be found in the collection: " & CStr(index))
             End If

@@ -407,11 +407,11 @@ Public Class Level
                 For Each row As Object() In ParentHierarchy.Source.Members(Me, parentKey)
                     Dim keys(row.Length - 2) As Object
                     Array.Copy(row, keys, keys.Length)
-                    Dim un As String = prefix & "."
+                    Dim memberUniqueName As String = prefix & "."
                     For Each k As Object In keys
-                        un &= "&[" & Convert.ToString(k, Globalization.CultureInfo.InvariantCulture) & "]"
+                        memberUniqueName &= "&[" & Convert.ToString(k, Globalization.CultureInfo.InvariantCulture) & "]"
                     Next
-                    list.Add(New Member(Me, Convert.ToString(row(row.Length - 1), Globalization.CultureInfo.InvariantCulture), un, keys))
+                    list.Add(New Member(Me, Convert.ToString(row(row.Length - 1), Globalization.CultureInfo.InvariantCulture), memberUniqueName, keys))
                 Next
         End Select
         Return list

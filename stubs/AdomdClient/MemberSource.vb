@@ -105,8 +105,7 @@ Friend Class MemberSource
             If r.ParentTable.TableName = pt AndAlso r.ChildTable.TableName = ct Then
                 Dim l As New List(Of String)
                 For Each c As DataColumn In r.ChildColumns
-                    Dim x As New AMO.DataItem(ct, c.ColumnName)
-                    l.Add(Column(x))
+                    l.Add(Column(New AMO.DataItem(ct, c.ColumnName)))
                 Next
                 Return l
             End If
@@ -114,13 +113,13 @@ Friend Class MemberSource
         Throw New AdomdException("The data source view '" & View.Name & "' has no relation from table '" & pt & "' to table '" & ct & "'.")
     End Function
 
-    Private Function ParentChildColumns(ByVal level As Level, ByRef pcol As String, ByRef kid As String, ByRef nameCol As String) As String
+    Private Function ParentChildColumns(ByVal level As Level, ByRef pcol As String, ByRef keyCol As String, ByRef nameCol As String) As String
         Dim keyAttr As AMO.DimensionAttribute = _dim.KeyAttribute
         If keyAttr Is Nothing Then Throw New AdomdException("The dimension '" & _dim.Name & "' has no key attribute.")
         If TableOf(keyAttr) <> TableOf(level.Attribute) Then Throw New AdomdException("The parent attribute '" & level.Attribute.Name & "' and the key attribute are in different tables.")
         pcol = KeyColumns(level.Attribute)(0)
-        kid = KeyColumns(keyAttr)(0)
-        nameCol = If(keyAttr.NameColumn Is Nothing, kid, Column(keyAttr.NameColumn))
+        keyCol = KeyColumns(keyAttr)(0)
+        nameCol = If(keyAttr.NameColumn Is Nothing, keyCol, Column(keyAttr.NameColumn))
         Return FromClause(TableOf(keyAttr))
     End Function
 
@@ -129,13 +128,13 @@ Friend Class MemberSource
         Dim sql As New StringBuilder()
         Dim params As New List(Of Object)
         If level.Kind = LevelKind.ParentChild Then
-            Dim pcol As String = Nothing, kid As String = Nothing, nameCol As String = Nothing
-            Dim from As String = ParentChildColumns(level, pcol, kid, nameCol)
-            sql.Append("SELECT DISTINCT " & kid & " AS k0, " & nameCol & " AS n FROM " & from & " WHERE " & kid & " IS NOT NULL AND ")
+            Dim pcol As String = Nothing, keyCol As String = Nothing, nameCol As String = Nothing
+            Dim from As String = ParentChildColumns(level, pcol, keyCol, nameCol)
+            sql.Append("SELECT DISTINCT " & keyCol & " AS k0, " & nameCol & " AS n FROM " & from & " WHERE " & keyCol & " IS NOT NULL AND ")
             If parentKey Is Nothing Then
-                sql.Append("(" & pcol & " IS NULL OR " & pcol & " = " & kid & ")")
+                sql.Append("(" & pcol & " IS NULL OR " & pcol & " = " & keyCol & ")")
             Else
-                sql.Append(pcol & " = @p0 AND " & pcol & " <> " & kid)
+                sql.Append(pcol & " = @p0 AND " & pcol & " <> " & keyCol)
                 params.Add(parentKey(0))
             End If
             sql.Append(" ORDER BY n")
@@ -165,9 +164,9 @@ Friend Class MemberSource
     Friend Function ChildCounts(ByVal childLevel As Level) As Dictionary(Of String, Integer)
         Dim inner As String, groupCols As Integer
         If childLevel.Kind = LevelKind.ParentChild Then
-            Dim pcol As String = Nothing, kid As String = Nothing, nameCol As String = Nothing
-            Dim from As String = ParentChildColumns(childLevel, pcol, kid, nameCol)
-            inner = "SELECT DISTINCT " & pcol & " AS f0, " & kid & " AS c0 FROM " & from & " WHERE " & pcol & " IS NOT NULL AND " & pcol & " <> " & kid
+            Dim pcol As String = Nothing, keyCol As String = Nothing, nameCol As String = Nothing
+            Dim from As String = ParentChildColumns(childLevel, pcol, keyCol, nameCol)
+            inner = "SELECT DISTINCT " & pcol & " AS f0, " & keyCol & " AS c0 FROM " & from & " WHERE " & pcol & " IS NOT NULL AND " & pcol & " <> " & keyCol
             groupCols = 1
         Else
             Dim a As AMO.DimensionAttribute = childLevel.Attribute

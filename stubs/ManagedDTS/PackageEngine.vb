@@ -29,16 +29,16 @@ Namespace Global.Microsoft.SqlServer.Dts.Runtime
         End Function
 
         Function Open(cm As ConnectionManager) As IDbConnection
-            Dim cn = If(cm.CreationName, "")
+            Dim creationName = If(cm.CreationName, "")
             Dim c As IDbConnection
-            If cn.StartsWith("ADO.NET:", StringComparison.OrdinalIgnoreCase) Then
-                Dim t = Type.GetType(cn.Substring(8), False)
-                If t Is Nothing Then Throw New NotSupportedException("The ADO.NET connection type """ & cn.Substring(8) & """ cannot be loaded.")
+            If creationName.StartsWith("ADO.NET:", StringComparison.OrdinalIgnoreCase) Then
+                Dim t = Type.GetType(creationName.Substring(8), False)
+                If t Is Nothing Then Throw New NotSupportedException("The ADO.NET connection type """ & creationName.Substring(8) & """ cannot be loaded.")
                 c = CType(Activator.CreateInstance(t), IDbConnection)
                 c.ConnectionString = cm.ConnectionString
-            ElseIf cn.StartsWith("ODBC", StringComparison.OrdinalIgnoreCase) Then
+            ElseIf creationName.StartsWith("ODBC", StringComparison.OrdinalIgnoreCase) Then
                 c = New Odbc.OdbcConnection(cm.ConnectionString)
-            ElseIf cn.StartsWith("OLEDB", StringComparison.OrdinalIgnoreCase) Then
+            ElseIf creationName.StartsWith("OLEDB", StringComparison.OrdinalIgnoreCase) Then
                 Dim b As New DbConnectionStringBuilder()
                 b.ConnectionString = cm.ConnectionString
                 Dim provider = If(b.ContainsKey("provider"), CStr(b("provider")), "")
@@ -48,7 +48,7 @@ Namespace Global.Microsoft.SqlServer.Dts.Runtime
                 End If
                 c = New SqlClient.SqlConnection(SqlClientString(cm.ConnectionString))
             Else
-                Throw New NotSupportedException("A """ & cn & """ connection manager is not a database connection.")
+                Throw New NotSupportedException("A """ & creationName & """ connection manager is not a database connection.")
             End If
             c.Open()
             Return c

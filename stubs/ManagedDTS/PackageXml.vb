@@ -52,7 +52,7 @@ Namespace Global.Microsoft.SqlServer.Dts.Runtime
             Return New XElement(tag, New XAttribute("Name", name), New XAttribute("DataType", TypeOfValue(v)), New XAttribute("Value", TextOf(v)))
         End Function
 
-        Private Function A(e As XElement, name As String, Optional def As String = "") As String
+        Private Function Attr(e As XElement, name As String, Optional def As String = "") As String
             Dim x = e.Attribute(name)
             Return If(x Is Nothing, def, x.Value)
         End Function
@@ -170,11 +170,11 @@ Namespace Global.Microsoft.SqlServer.Dts.Runtime
             End Using
             If root Is Nothing OrElse root.Name.LocalName <> "Package" Then Throw New FormatException("""" & fileName & """ is not a package file of this stand-in.")
             Dim pkg As New Package()
-            pkg.ID = A(root, "ID", pkg.ID)
-            pkg.Name = A(root, "Name")
-            pkg.PackageType = CType([Enum].Parse(GetType(DTSPackageType), A(root, "PackageType", "Default")), DTSPackageType)
-            pkg.ProtectionLevel = CType([Enum].Parse(GetType(DTSProtectionLevel), A(root, "ProtectionLevel", "DontSaveSensitive")), DTSProtectionLevel)
-            Dim check = A(root, "PasswordCheck")
+            pkg.ID = Attr(root, "ID", pkg.ID)
+            pkg.Name = Attr(root, "Name")
+            pkg.PackageType = CType([Enum].Parse(GetType(DTSPackageType), Attr(root, "PackageType", "Default")), DTSPackageType)
+            pkg.ProtectionLevel = CType([Enum].Parse(GetType(DTSProtectionLevel), Attr(root, "ProtectionLevel", "DontSaveSensitive")), DTSProtectionLevel)
+            Dim check = Attr(root, "PasswordCheck")
             If check <> "" Then
                 If check <> PasswordCheck(pkg, If(password, "")) Then
                     Throw New UnauthorizedAccessException("Failed to load package """ & fileName & """: it is protected with a password, and the password was not given or is not correct.")
@@ -183,34 +183,34 @@ Namespace Global.Microsoft.SqlServer.Dts.Runtime
             End If
 
             For Each e In root.Element("Connections").Elements("ConnectionManager")
-                Dim c As New ConnectionManager(A(e, "CreationName"))
-                c.Name = A(e, "Name") : c.ID = A(e, "ID") : c.ConnectionString = A(e, "ConnectionString")
+                Dim c As New ConnectionManager(Attr(e, "CreationName"))
+                c.Name = Attr(e, "Name") : c.ID = Attr(e, "ID") : c.ConnectionString = Attr(e, "ConnectionString")
                 pkg.Connections.List.Add(c)
             Next
 
             For Each e In root.Element("Variables").Elements("Variable")
-                pkg.Variables.List.Add(New Variable With {.Name = A(e, "Name"), .[Namespace] = A(e, "Namespace"), .ID = A(e, "ID"),
-                    .[ReadOnly] = Boolean.Parse(A(e, "ReadOnly", "False")),
-                    .Value = ValueOf(A(e, "DataType", "String"), A(e, "Value"))})
+                pkg.Variables.List.Add(New Variable With {.Name = Attr(e, "Name"), .[Namespace] = Attr(e, "Namespace"), .ID = Attr(e, "ID"),
+                    .[ReadOnly] = Boolean.Parse(Attr(e, "ReadOnly", "False")),
+                    .Value = ValueOf(Attr(e, "DataType", "String"), Attr(e, "Value"))})
             Next
 
             For Each e In root.Element("Executables").Elements("Executable")
-                Dim t = pkg.Executables.AddHost(A(e, "CreationName"), A(e, "ID"))
-                t.Name = A(e, "Name")
-                t.Description = A(e, "Description")
+                Dim t = pkg.Executables.AddHost(Attr(e, "CreationName"), Attr(e, "ID"))
+                t.Name = Attr(e, "Name")
+                t.Description = Attr(e, "Description")
                 Dim props = DtsProperties.SimpleProperties(t.InnerObject)
                 For Each pe In e.Elements("Property")
                     For Each p In props
-                        If p.Name = A(pe, "Name") Then p.SetValue(t.InnerObject, DtsProperty.ConvertTo(A(pe, "Value"), p.PropertyType), Nothing)
+                        If p.Name = Attr(pe, "Name") Then p.SetValue(t.InnerObject, DtsProperty.ConvertTo(Attr(pe, "Value"), p.PropertyType), Nothing)
                     Next
                 Next
                 Dim sqlTask = TryCast(t.InnerObject, ExecuteSQLTask)
                 If sqlTask IsNot Nothing Then
                     For Each be In e.Elements("ParameterBinding")
                         Dim b = sqlTask.ParameterBindings.Add()
-                        b.DtsVariableName = A(be, "DtsVariableName")
-                        b.DataType = Integer.Parse(A(be, "DataType", "0"), Inv)
-                        b.ParameterName = A(be, "ParameterName")
+                        b.DtsVariableName = Attr(be, "DtsVariableName")
+                        b.DataType = Integer.Parse(Attr(be, "DataType", "0"), Inv)
+                        b.ParameterName = Attr(be, "ParameterName")
                     Next
                 End If
                 Dim pipe = TryCast(t.InnerObject, MainPipe)
@@ -218,50 +218,50 @@ Namespace Global.Microsoft.SqlServer.Dts.Runtime
             Next
 
             For Each e In root.Element("PrecedenceConstraints").Elements("PrecedenceConstraint")
-                Dim c = pkg.PrecedenceConstraints.Add(pkg.Executables(A(e, "From")), pkg.Executables(A(e, "To")))
-                c.Name = A(e, "Name", c.Name)
-                c.Value = CType([Enum].Parse(GetType(DTSExecResult), A(e, "Value", "Success")), DTSExecResult)
+                Dim c = pkg.PrecedenceConstraints.Add(pkg.Executables(Attr(e, "From")), pkg.Executables(Attr(e, "To")))
+                c.Name = Attr(e, "Name", c.Name)
+                c.Value = CType([Enum].Parse(GetType(DTSExecResult), Attr(e, "Value", "Success")), DTSExecResult)
             Next
             Return pkg
         End Function
 
         Private Function IntAttr(e As XElement, name As String) As Integer
-            Return Integer.Parse(A(e, name, "0"), Inv)
+            Return Integer.Parse(Attr(e, name, "0"), Inv)
         End Function
 
         Private Sub LoadPipe(pkg As Package, pipe As MainPipe, pe As XElement)
             For Each ce In pe.Elements("Component")
                 Dim c = pipe.ComponentMetaDataCollection.AddWithId(IntAttr(ce, "ID"))
-                c.Name = A(ce, "Name") : c.ComponentClassID = A(ce, "ComponentClassID")
-                c.ValidateExternalMetadata = Boolean.Parse(A(ce, "ValidateExternalMetadata", "True"))
+                c.Name = Attr(ce, "Name") : c.ComponentClassID = Attr(ce, "ComponentClassID")
+                c.ValidateExternalMetadata = Boolean.Parse(Attr(ce, "ValidateExternalMetadata", "True"))
                 For Each p In ce.Elements("Property")
-                    c.CustomPropertyCollection.SetValue(A(p, "Name"), ValueOf(A(p, "DataType", "String"), A(p, "Value")))
+                    c.CustomPropertyCollection.SetValue(Attr(p, "Name"), ValueOf(Attr(p, "DataType", "String"), Attr(p, "Value")))
                 Next
                 For Each r In ce.Elements("RuntimeConnection")
-                    Dim rc = c.RuntimeConnectionCollection.Add(A(r, "Name"))
-                    rc.ConnectionManagerID = A(r, "ConnectionManagerID")
+                    Dim rc = c.RuntimeConnectionCollection.Add(Attr(r, "Name"))
+                    rc.ConnectionManagerID = Attr(r, "ConnectionManagerID")
                     rc.ConnectionManager = pkg.FindConnection(rc.ConnectionManagerID)
                 Next
                 For Each ie In ce.Elements("Input")
-                    Dim inp As New IDTSInput100 With {.ID = IntAttr(ie, "ID"), .Name = A(ie, "Name")}
+                    Dim inp As New IDTSInput100 With {.ID = IntAttr(ie, "ID"), .Name = Attr(ie, "Name")}
                     pipe.SeenId(inp.ID)
                     For Each x In ie.Elements("ExternalColumn")
-                        inp.ExternalMetadataColumnCollection.Add(New IDTSExternalMetadataColumn100 With {.ID = IntAttr(x, "ID"), .Name = A(x, "Name"), .DataType = A(x, "DataType")})
+                        inp.ExternalMetadataColumnCollection.Add(New IDTSExternalMetadataColumn100 With {.ID = IntAttr(x, "ID"), .Name = Attr(x, "Name"), .DataType = Attr(x, "DataType")})
                         pipe.SeenId(IntAttr(x, "ID"))
                     Next
                     For Each x In ie.Elements("InputColumn")
-                        inp.InputColumnCollection.Add(New IDTSInputColumn100 With {.ID = IntAttr(x, "ID"), .LineageID = IntAttr(x, "LineageID"), .Name = A(x, "Name"),
-                            .UsageType = CType([Enum].Parse(GetType(DTSUsageType), A(x, "UsageType", "UT_READONLY")), DTSUsageType),
+                        inp.InputColumnCollection.Add(New IDTSInputColumn100 With {.ID = IntAttr(x, "ID"), .LineageID = IntAttr(x, "LineageID"), .Name = Attr(x, "Name"),
+                            .UsageType = CType([Enum].Parse(GetType(DTSUsageType), Attr(x, "UsageType", "UT_READONLY")), DTSUsageType),
                             .ExternalMetadataColumnID = IntAttr(x, "ExternalMetadataColumnID")})
                         pipe.SeenId(IntAttr(x, "ID"))
                     Next
                     c.InputCollection.Add(inp)
                 Next
                 For Each oe In ce.Elements("Output")
-                    Dim o As New IDTSOutput100 With {.ID = IntAttr(oe, "ID"), .Name = A(oe, "Name")}
+                    Dim o As New IDTSOutput100 With {.ID = IntAttr(oe, "ID"), .Name = Attr(oe, "Name")}
                     pipe.SeenId(o.ID)
                     For Each x In oe.Elements("OutputColumn")
-                        o.OutputColumnCollection.Add(New IDTSOutputColumn100 With {.ID = IntAttr(x, "ID"), .LineageID = IntAttr(x, "LineageID"), .Name = A(x, "Name"), .DataType = A(x, "DataType")})
+                        o.OutputColumnCollection.Add(New IDTSOutputColumn100 With {.ID = IntAttr(x, "ID"), .LineageID = IntAttr(x, "LineageID"), .Name = Attr(x, "Name"), .DataType = Attr(x, "DataType")})
                         pipe.SeenId(IntAttr(x, "ID"))
                     Next
                     c.OutputCollection.Add(o)
@@ -269,7 +269,7 @@ Namespace Global.Microsoft.SqlServer.Dts.Runtime
             Next
             For Each p In pe.Elements("Path")
                 Dim path = pipe.PathCollection.AddWithId(IntAttr(p, "ID"))
-                path.Name = A(p, "Name")
+                path.Name = Attr(p, "Name")
                 Dim o = pipe.FindOutput(IntAttr(p, "StartID"))
                 Dim inp = pipe.FindInput(IntAttr(p, "EndID"))
                 If o Is Nothing OrElse inp Is Nothing Then Throw New FormatException("Path """ & path.Name & """ names an output or input that is not in the data flow.")

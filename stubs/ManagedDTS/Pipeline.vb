@@ -383,7 +383,7 @@ Namespace Global.Microsoft.SqlServer.Dts.Pipeline.Wrapper
             Me.comp = comp
         End Sub
 
-        Private ReadOnly Property C As IDTSComponentMetaData100
+        Private ReadOnly Property BoundComponent As IDTSComponentMetaData100
             Get
                 If comp Is Nothing Then Throw New InvalidOperationException("The component wrapper is not bound to a component; use Instantiate().")
                 Return comp
@@ -391,7 +391,7 @@ Namespace Global.Microsoft.SqlServer.Dts.Pipeline.Wrapper
         End Property
 
         Public Sub ProvideComponentProperties()
-            Dim m = C
+            Dim m = BoundComponent
             Dim kind = m.Kind
             m.CustomPropertyCollection.List.Clear()
             m.RuntimeConnectionCollection.List.Clear()
@@ -420,20 +420,20 @@ Namespace Global.Microsoft.SqlServer.Dts.Pipeline.Wrapper
 
         Public Function SetComponentProperty(propertyName As String, propertyValue As Object) As IDTSCustomProperty100
             If TypeOf propertyValue Is DBNull Then propertyValue = Nothing
-            Return C.CustomPropertyCollection.SetValue(propertyName, propertyValue)
+            Return BoundComponent.CustomPropertyCollection.SetValue(propertyName, propertyValue)
         End Function
 
         Public Sub AcquireConnections(transaction As Object)
             ReleaseConnections()
-            If C.RuntimeConnectionCollection.Count = 0 Then Return
-            Dim rc = C.RuntimeConnectionCollection(0)
+            If BoundComponent.RuntimeConnectionCollection.Count = 0 Then Return
+            Dim rc = BoundComponent.RuntimeConnectionCollection(0)
             Dim cm = rc.ConnectionManager
-            If cm Is Nothing AndAlso C.Pipe.Package IsNot Nothing Then cm = C.Pipe.Package.FindConnection(rc.ConnectionManagerID)
-            If cm Is Nothing Then Throw New InvalidOperationException("Component """ & C.Name & """: the runtime connection """ & rc.Name & """ has no connection manager.")
+            If cm Is Nothing AndAlso BoundComponent.Pipe.Package IsNot Nothing Then cm = BoundComponent.Pipe.Package.FindConnection(rc.ConnectionManagerID)
+            If cm Is Nothing Then Throw New InvalidOperationException("Component """ & BoundComponent.Name & """: the runtime connection """ & rc.Name & """ has no connection manager.")
             Try
                 conn = DataAccess.Open(cm)
             Catch ex As Exception
-                Throw New InvalidOperationException("Component """ & C.Name & """: connection manager """ & cm.Name & """ could not be opened: " & ex.Message, ex)
+                Throw New InvalidOperationException("Component """ & BoundComponent.Name & """: connection manager """ & cm.Name & """ could not be opened: " & ex.Message, ex)
             End Try
         End Sub
 
@@ -443,21 +443,21 @@ Namespace Global.Microsoft.SqlServer.Dts.Pipeline.Wrapper
         End Sub
 
         Private Function Prop(name As String) As String
-            Dim p = C.CustomPropertyCollection.Find(name)
+            Dim p = BoundComponent.CustomPropertyCollection.Find(name)
             If p Is Nothing OrElse p.Value Is Nothing Then Return ""
             Return CStr(p.Value)
         End Function
 
         Private Function VariableValue(qualifiedName As String) As String
             Dim v As Variable = Nothing
-            If C.Pipe.Package IsNot Nothing Then v = C.Pipe.Package.Variables.Find(qualifiedName)
-            If v Is Nothing Then Throw New InvalidOperationException("Component """ & C.Name & """: variable """ & qualifiedName & """ not found.")
+            If BoundComponent.Pipe.Package IsNot Nothing Then v = BoundComponent.Pipe.Package.Variables.Find(qualifiedName)
+            If v Is Nothing Then Throw New InvalidOperationException("Component """ & BoundComponent.Name & """: variable """ & qualifiedName & """ not found.")
             Return CStr(v.Value)
         End Function
 
         ''' <summary>Reads the column list from the database: output columns of a source, external columns of a destination.</summary>
         Public Sub ReinitializeMetaData()
-            Dim m = C
+            Dim m = BoundComponent
             If conn Is Nothing Then Throw New InvalidOperationException("Component """ & m.Name & """: connections are not acquired.")
             Dim mode = If(Prop("AccessMode") = "", 0, CInt(Prop("AccessMode")))
             Dim sql As String
@@ -497,10 +497,10 @@ Namespace Global.Microsoft.SqlServer.Dts.Pipeline.Wrapper
         End Sub
 
         Private Function InputById(inputID As Integer) As IDTSInput100
-            For Each i In C.InputCollection
+            For Each i In BoundComponent.InputCollection
                 If i.ID = inputID Then Return i
             Next
-            Throw New ArgumentException("Component """ & C.Name & """ has no input with ID " & inputID & ".")
+            Throw New ArgumentException("Component """ & BoundComponent.Name & """ has no input with ID " & inputID & ".")
         End Function
 
         Public Function SetUsageType(inputID As Integer, virtualInput As IDTSVirtualInput100, lineageID As Integer, usageType As DTSUsageType) As IDTSInputColumn100
@@ -518,7 +518,7 @@ Namespace Global.Microsoft.SqlServer.Dts.Pipeline.Wrapper
             For Each vc In virtualInput.VirtualInputColumnCollection
                 If vc.LineageID = lineageID Then
                     If usageType = DTSUsageType.UT_IGNORED Then Return Nothing
-                    Dim ic As New IDTSInputColumn100 With {.ID = C.Pipe.TakeId(), .LineageID = lineageID, .Name = vc.Name, .UsageType = usageType}
+                    Dim ic As New IDTSInputColumn100 With {.ID = BoundComponent.Pipe.TakeId(), .LineageID = lineageID, .Name = vc.Name, .UsageType = usageType}
                     input.InputColumnCollection.Add(ic)
                     Return ic
                 End If
