@@ -209,25 +209,25 @@ Namespace Global.AxMSHierarchicalFlexGridLib
         End Function
 
         Private Sub Changed()
-            Dim data As Integer = Math.Max(0, Rows - 1)
-            Dim fit As Integer = VisibleDataRows()
-            _vs.Visible = data > fit
+            Dim dataRows As Integer = Math.Max(0, Rows - 1)
+            Dim rowsFit As Integer = VisibleDataRows()
+            _vs.Visible = dataRows > rowsFit
             If _vs.Visible Then
                 _vs.Minimum = 0
-                _vs.LargeChange = fit
-                _vs.Maximum = data - 1
-                If _vs.Value > data - fit Then _vs.Value = data - fit
+                _vs.LargeChange = rowsFit
+                _vs.Maximum = dataRows - 1
+                If _vs.Value > dataRows - rowsFit Then _vs.Value = dataRows - rowsFit
             End If
             Invalidate()
         End Sub
 
         Private Sub ScrollToRow(ByVal r As Integer)
             If Not _vs.Visible OrElse r < 1 Then Return
-            Dim fit As Integer = VisibleDataRows()
+            Dim rowsFit As Integer = VisibleDataRows()
             If r < TopRow Then
                 _vs.Value = r - 1
-            ElseIf r >= TopRow + fit Then
-                _vs.Value = Math.Min(r - fit, _vs.Maximum - _vs.LargeChange + 1)
+            ElseIf r >= TopRow + rowsFit Then
+                _vs.Value = Math.Min(r - rowsFit, _vs.Maximum - _vs.LargeChange + 1)
             End If
         End Sub
 
