@@ -65,11 +65,11 @@ Public Class Form8
     ''' <summary>A line from the middle of each relation's source table to the middle of its destination table.</summary>
     Private Sub DrawLinks(ByVal sender As Object, ByVal e As PaintEventArgs)
         For Each link As Integer() In links
-            Dim a As Control() = panelTables.Controls.Find("ListView_" & link(0), False)
-            Dim b As Control() = panelTables.Controls.Find("ListView_" & link(1), False)
-            If a.Length = 0 OrElse b.Length = 0 Then Continue For
-            Dim p1 As New Point(a(0).Left + a(0).Width \ 2, a(0).Top + a(0).Height \ 2)
-            Dim p2 As New Point(b(0).Left + b(0).Width \ 2, b(0).Top + b(0).Height \ 2)
+            Dim source As Control() = panelTables.Controls.Find("ListView_" & link(0), False)
+            Dim dest As Control() = panelTables.Controls.Find("ListView_" & link(1), False)
+            If source.Length = 0 OrElse dest.Length = 0 Then Continue For
+            Dim p1 As New Point(source(0).Left + source(0).Width \ 2, source(0).Top + source(0).Height \ 2)
+            Dim p2 As New Point(dest(0).Left + dest(0).Width \ 2, dest(0).Top + dest(0).Height \ 2)
             Using pen As New Pen(Color.Blue, 2)
                 pen.EndCap = Drawing2D.LineCap.ArrowAnchor
                 e.Graphics.DrawLine(pen, p1, p2)

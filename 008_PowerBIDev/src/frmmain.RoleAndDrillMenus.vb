@@ -167,14 +167,14 @@ Partial Public Class frmmain
             powerbi = CreateObject("dllpowerbidev2008.ComClasstoOlap")
         End If
 
-        Dim fname, fdesc As String
+        Dim fname, fserver As String
 
         strsql = "select fname from t_olap where fid=" & olapid
         fname = getsqlvalue(strsql, conndw, "string")
-        fdesc = paramtable("select fserver from t_olap where fid=@p1", olapid).Rows(0)(0).ToString()
+        fserver = paramtable("select fserver from t_olap where fid=@p1", olapid).Rows(0)(0).ToString()
         Me.Cursor = Cursors.WaitCursor
         ' oldrolename is passed so the OLAP side can locate the role under its previous name.
-        errcode = powerbi.updaterole(fname, fdesc, olapid, conndw, 1, oldrolename, roleid)
+        errcode = powerbi.updaterole(fname, fserver, olapid, conndw, 1, oldrolename, roleid)
         Me.Cursor = Cursors.Default
 
         If errcode <> "" Then

@@ -172,7 +172,7 @@ Partial Public Class frmmain
             End If
             tip = "它会删除当前DTS变量信息，继续吗？"
         End If
-        If pub.TipMsg(tip, pub.Tips.询问1) <> 1 Then Return
+        If pub.TipMsg(tip, pub.Tips.询问1) <> DialogResult.OK Then Return
         errcode = paramtrans(Sub(run)
                                  If themevarid = 0 Then
                                      run("delete from t_themevars where fthemeid=@p1 and fvarid not in (" & inuse & ")", New Object() {themeid})

@@ -22,7 +22,7 @@ Public Class rp_gauge
     End Sub
 
     ''' <summary>The expression editors browse the report tree for the gauge's dataset.</summary>
-    Private Function Tips(value As String) As String
+    Private Function PrepareTipsEditor(value As String) As String
         If modify_object IsNot Nothing Then GaugepanelTipsEditor.treenode = modify_object.reportnode
         GaugepanelTipsEditor.datasetname = 数据集
         Return value
@@ -33,7 +33,7 @@ Public Class rp_gauge
     Private _提示 As String
     <Category("A仪表盘常规"), Editor(GetType(GaugepanelTipsEditor), GetType(UITypeEditor))> Public Property 提示 As String
         Get
-            Return Tips(_提示)
+            Return PrepareTipsEditor(_提示)
         End Get
         Set(value As String)
             _提示 = value
@@ -63,7 +63,7 @@ Public Class rp_gauge
     Private _最小值, _最大值 As String
     <Category("C-1仪表面版(刻度)"), Editor(GetType(GaugepanelTipsEditor), GetType(UITypeEditor))> Public Property 最小值 As String
         Get
-            Return Tips(_最小值)
+            Return PrepareTipsEditor(_最小值)
         End Get
         Set(value As String)
             _最小值 = value
@@ -71,7 +71,7 @@ Public Class rp_gauge
     End Property
     <Category("C-1仪表面版(刻度)"), Editor(GetType(GaugepanelTipsEditor), GetType(UITypeEditor))> Public Property 最大值 As String
         Get
-            Return Tips(_最大值)
+            Return PrepareTipsEditor(_最大值)
         End Get
         Set(value As String)
             _最大值 = value
@@ -98,7 +98,7 @@ Public Class rp_gauge
     Private _编辑填充_红, _提示_红 As String
     <Category("C-3仪表面版(范围-红)"), Editor(GetType(GaugepanelTipsEditor), GetType(UITypeEditor))> Public Property 编辑填充_红 As String
         Get
-            Return Tips(_编辑填充_红)
+            Return PrepareTipsEditor(_编辑填充_红)
         End Get
         Set(value As String)
             _编辑填充_红 = value
@@ -106,7 +106,7 @@ Public Class rp_gauge
     End Property
     <Category("C-3仪表面版(范围-红)"), Editor(GetType(GaugepanelTipsEditor), GetType(UITypeEditor))> Public Property 提示_红 As String
         Get
-            Return Tips(_提示_红)
+            Return PrepareTipsEditor(_提示_红)
         End Get
         Set(value As String)
             _提示_红 = value
@@ -118,7 +118,7 @@ Public Class rp_gauge
     Private _编辑填充_黄, _提示_黄 As String
     <Category("C-4仪表面版(范围-黄)"), Editor(GetType(GaugepanelTipsEditor), GetType(UITypeEditor))> Public Property 编辑填充_黄 As String
         Get
-            Return Tips(_编辑填充_黄)
+            Return PrepareTipsEditor(_编辑填充_黄)
         End Get
         Set(value As String)
             _编辑填充_黄 = value
@@ -126,7 +126,7 @@ Public Class rp_gauge
     End Property
     <Category("C-4仪表面版(范围-黄)"), Editor(GetType(GaugepanelTipsEditor), GetType(UITypeEditor))> Public Property 提示_黄 As String
         Get
-            Return Tips(_提示_黄)
+            Return PrepareTipsEditor(_提示_黄)
         End Get
         Set(value As String)
             _提示_黄 = value
@@ -139,7 +139,7 @@ Public Class rp_gauge
     Private _编辑填充_绿, _提示_绿 As String
     <Category("C-5仪表面版(范围-绿)"), Editor(GetType(GaugepanelTipsEditor), GetType(UITypeEditor))> Public Property 编辑填充_绿 As String
         Get
-            Return Tips(_编辑填充_绿)
+            Return PrepareTipsEditor(_编辑填充_绿)
         End Get
         Set(value As String)
             _编辑填充_绿 = value
@@ -147,7 +147,7 @@ Public Class rp_gauge
     End Property
     <Category("C-5仪表面版(范围-绿)"), Editor(GetType(GaugepanelTipsEditor), GetType(UITypeEditor))> Public Property 提示_绿 As String
         Get
-            Return Tips(_提示_绿)
+            Return PrepareTipsEditor(_提示_绿)
         End Get
         Set(value As String)
             _提示_绿 = value
@@ -159,7 +159,7 @@ Public Class rp_gauge
     Private _值, _指针提示 As String
     <Category("C-6仪表面版(指针)"), Editor(GetType(GaugepanelTipsEditor), GetType(UITypeEditor))> Public Property 值 As String
         Get
-            Return Tips(_值)
+            Return PrepareTipsEditor(_值)
         End Get
         Set(value As String)
             _值 = value
@@ -167,7 +167,7 @@ Public Class rp_gauge
     End Property
     <Category("C-6仪表面版(指针)"), Editor(GetType(GaugepanelTipsEditor), GetType(UITypeEditor))> Public Property 指针提示 As String
         Get
-            Return Tips(_指针提示)
+            Return PrepareTipsEditor(_指针提示)
         End Get
         Set(value As String)
             _指针提示 = value
