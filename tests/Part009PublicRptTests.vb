@@ -87,10 +87,10 @@ Public Class Part009PublicRptTests
                  L(L(label, "Sales", L())), L(L("0", "100"), ranges, L("needle", "=Sum(Fields!amount.Value)", Color.Blue, "value")))
     End Function
 
-    ' ------------------------------------------------------------------ job 1: catalog tree
+    ' ------------------------------------------------------------------ catalog tree
 
     <Fact>
-    Public Sub Job1_ConnectsAndLoadsTheCatalogAsATree()
+    Public Sub ConnectsAndLoadsTheCatalogAsATree()
         Dim publish As New PowerbiRptPublish()
         publish.CreateSampleDataSource("", "", "src", "/" & folder, "SQL", True, "Data Source=127.0.0.1", Nothing)
         Dim tree As New Windows.Forms.TreeView()
@@ -114,10 +114,10 @@ Public Class Part009PublicRptTests
         Assert.Empty(tree.Nodes(0).Nodes)
     End Sub
 
-    ' ------------------------------------------------------------------ job 2: load and publish
+    ' ------------------------------------------------------------------ load and publish
 
     <Fact>
-    Public Sub Job2_LoadsAReportAndPublishesItBackAsRdl()
+    Public Sub LoadsAReportAndPublishesItBackAsRdl()
         Dim loaded = PowerbiRptModify.LoadReportDefinition(PowerbiRptModify.public_rs2010, New Report(), path)
         Assert.Contains("<Report", CStr(loaded(0)))
         Dim report = WithData(CType(loaded(1), Report))
@@ -208,10 +208,10 @@ Public Class Part009PublicRptTests
         Assert.Equal(4, saved.Body.ReportItems.Count)
     End Sub
 
-    ' ------------------------------------------------------------------ job 3: data of a report
+    ' ------------------------------------------------------------------ data of a report
 
     <Fact>
-    Public Sub Job3_ReadsAddsChangesAndDeletesTheDataOfAReport()
+    Public Sub ReadsAddsChangesAndDeletesTheDataOfAReport()
         Dim report = WithData(Load())
         Using d As New Dialogs()
             ' datasets: fields and a between-filter; a renamed dataset follows into the table that uses it
@@ -283,10 +283,10 @@ Public Class Part009PublicRptTests
         Assert.Empty(Load().DataSources)
     End Sub
 
-    ' ------------------------------------------------------------------ job 4: body items
+    ' ------------------------------------------------------------------ body items
 
     <Fact>
-    Public Sub Job4_BuildsTableChartGaugeTextboxAndImage()
+    Public Sub BuildsTableChartGaugeTextboxAndImage()
         Dim report = WithData(Load())
         ' a table: value columns, a row group with its header, a total row
         Dim tablixName = web.generateobname(web.getobjectname(path, 2), 2)
@@ -430,10 +430,10 @@ Public Class Part009PublicRptTests
         Next
     End Sub
 
-    ' ------------------------------------------------------------------ job 5: shared data sources, folders
+    ' ------------------------------------------------------------------ shared data sources, folders
 
     <Fact>
-    Public Sub Job5_ManagesSharedDataSourcesAndFolders()
+    Public Sub ManagesSharedDataSourcesAndFolders()
         Dim publish As New PowerbiRptPublish()
         publish.CreateSampleDataSource("sa", "pw", "dw", "/" & folder, "SQL", False, "Data Source=127.0.0.1;Initial Catalog=dw", "warehouse")
         Assert.Equal(L("dw", "SQL", "Data Source=127.0.0.1;Initial Catalog=dw"), publish.GetDatasource("/" & folder & "/dw"), New ListComparer())

@@ -23,8 +23,8 @@ Public Class Part011DesignerTests
     Private ReadOnly folder As String = "/t011d_" & Guid.NewGuid().ToString("N").Substring(0, 6)
     Private ReadOnly path As String = folder & "/r"
     Private console As reportdesign
-    Private m As rp_modify
-    Private d As rp_design
+    Private modify As rp_modify
+    Private designer As rp_design
 
     ''' <summary>A report on the server with a data source and the dataset "sales" (region, amount),
     ''' a text box at 2 cm, 1 cm sized 4 cm × 1 cm, opened with 修改.</summary>
@@ -45,7 +45,7 @@ Public Class Part011DesignerTests
         console.catalogTreeView.SelectedNode = console.catalogTreeView.Nodes.Find(path, True)(0)
         Run(console, "catalogTreeView_MouseClick", Nothing, Nothing)
         Run(console, "修改ToolStripMenuItem_Click")
-        m = CType(Ctl(Of TabControl)(console, "TabControl2").SelectedTab.Controls(0), rp_modify)
+        modify = CType(Ctl(Of TabControl)(console, "TabControl2").SelectedTab.Controls(0), rp_modify)
         Application.DoEvents()
     End Sub
 
@@ -71,7 +71,7 @@ Public Class Part011DesignerTests
     End Function
 
     Public Sub Dispose() Implements IDisposable.Dispose
-        If d IsNot Nothing Then d.Dispose()
+        If designer IsNot Nothing Then designer.Dispose()
         console.Dispose()
         PowerbiRptModify.public_rs2005.DeleteItem(folder)
     End Sub
@@ -94,10 +94,10 @@ Public Class Part011DesignerTests
         Private Sub Tick(sender As Object, e As EventArgs)
             For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
                 If Not f.Modal OrElse Not f.Visible Then Continue For
-                Dim text = f.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
+                Dim textField = f.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
                 ' While `special` handles a form, only the message boxes it raises are answered.
-                If busy AndAlso text Is Nothing Then Continue For
-                Seen.Add(f.Text & ": " & If(text Is Nothing, "", CStr(text.GetValue(f))))
+                If busy AndAlso textField Is Nothing Then Continue For
+                Seen.Add(f.Text & ": " & If(textField Is Nothing, "", CStr(textField.GetValue(f))))
                 If busy OrElse special Is Nothing Then
                     f.DialogResult = DialogResult.OK
                     Continue For
@@ -130,17 +130,17 @@ Public Class Part011DesignerTests
 
     ''' <summary>设计 on the report's 主体 node: the designer as rp_modify opens it.</summary>
     Private Function Design() As rp_design
-        m.TreeView1.SelectedNode = m.TreeView1.Nodes(0).Nodes.Cast(Of TreeNode)().First(Function(x) x.Text = "主体")
+        modify.TreeView1.SelectedNode = modify.TreeView1.Nodes(0).Nodes.Cast(Of TreeNode)().First(Function(x) x.Text = "主体")
         Using New Modals()
-            Run(m, "tmdesign_Click")
+            Run(modify, "tmdesign_Click")
             Application.DoEvents()
         End Using
-        d = Application.OpenForms.OfType(Of rp_design)().Last()
-        Return d
+        designer = Application.OpenForms.OfType(Of rp_design)().Last()
+        Return designer
     End Function
 
     Private Function Surface() As DesignSurface
-        Return CType(Field(d, "_DesignManager"), DesignSurfaceManager).DesignSurfaces(0)
+        Return CType(Field(designer, "_DesignManager"), DesignSurfaceManager).DesignSurfaces(0)
     End Function
 
     ''' <summary>The components on the surface other than the body (the root), by name.</summary>
@@ -148,10 +148,10 @@ Public Class Part011DesignerTests
         Return Surface().ComponentContainer.Components.Cast(Of Control)().Skip(1).ToDictionary(Function(c) c.Name)
     End Function
 
-    ' ------------------------------------------------------------------ job 1
+    ' ------------------------------------------------------------------ opening the designer
 
     <Fact>
-    Public Sub Job1_OpensTheBodyItemsAsComponents()
+    Public Sub OpensTheBodyItemsAsComponents()
         Design()
         Dim c = Items()
         Dim box = Assert.IsType(Of rp_textbox.rp_textbox)(c("Textbox1"))
@@ -159,7 +159,7 @@ Public Class Part011DesignerTests
         Assert.Equal(New Drawing.Size(151, 38), box.Size)
         Assert.Equal("Textbox1", CType(box.Tag, ReportItem).Name)
     End Sub
-    ' ------------------------------------------------------------------ job 2
+    ' ------------------------------------------------------------------ the toolbox
 
     Private Shared Sub Choose(list As ListView, text As String)
         list.SelectedItems.Clear()
@@ -189,7 +189,7 @@ Public Class Part011DesignerTests
                                   Return True
                               End Function)
         Using dlg
-            Dim box = CType(Field(d, "ToolBox1"), ToolStrip)
+            Dim box = CType(Field(designer, "ToolBox1"), ToolStrip)
             Run(box, "OnItemClicked", New ToolStripItemClickedEventArgs(box.Items.Cast(Of ToolStripItem)().First(Function(x) x.Text = kind)))
             Application.DoEvents()
         End Using
@@ -220,13 +220,13 @@ Public Class Part011DesignerTests
 
     Private Function Save() As String
         Using dlg As New Modals()
-            Run(d, "保存SToolStripButton_Click", Nothing, EventArgs.Empty)
+            Run(designer, "保存SToolStripButton_Click", Nothing, EventArgs.Empty)
             Return dlg.All
         End Using
     End Function
 
     <Fact>
-    Public Sub Job2_DropsEachKindFromTheToolbox()
+    Public Sub DropsEachKindFromTheToolbox()
         Design()
         Assert.DoesNotContain("failed", Drop("表", AddressOf Table))
         Assert.DoesNotContain("failed", Drop("仪表", AddressOf Gauge))
@@ -234,11 +234,11 @@ Public Class Part011DesignerTests
         Drop("文本框")
         Drop("图像")
         Dim c = Items()
-        Dim names = d.report1.Body.ReportItems.Select(Function(x) x.Name).ToArray()
+        Dim names = designer.report1.Body.ReportItems.Select(Function(x) x.Name).ToArray()
         Assert.Equal(names, c.Keys.ToArray())
         Assert.IsType(Of rp_tablix.rp_tablix)(c("Tablix1"))
         Assert.IsType(Of rp_gauge.rp_gauge)(c("GaugePanel1"))
-        Assert.Equal({"Textbox", "Tablix", "GaugePanel", "Textbox", "Image"}, d.report1.Body.ReportItems.Select(Function(x) x.GetType().Name).ToArray())
+        Assert.Equal({"Textbox", "Tablix", "GaugePanel", "Textbox", "Image"}, designer.report1.Body.ReportItems.Select(Function(x) x.GetType().Name).ToArray())
         Assert.All(c.Values, Sub(x) Assert.Equal(x.Name, CType(x.Tag, ReportItem).Name))
         ' Saved with an image chosen for the image item and colours for the new text box (a text
         ' box without a style has none, and saving it needs them), then opened again.
@@ -247,14 +247,14 @@ Public Class Part011DesignerTests
         CType(c(names(3)), rp_textbox.rp_textbox).背景颜色 = Drawing.Color.White
         ' Unregistered, a report holds four body items: the first text box goes.
         Pick(c("Textbox1"))
-        Run(d, "删除ToolStripButton2_Click", Nothing, EventArgs.Empty)
+        Run(designer, "删除ToolStripButton2_Click", Nothing, EventArgs.Empty)
         Assert.Contains("保存成功", Save())
         Assert.Equal(names.Skip(1), Server().Body.ReportItems.Select(Function(x) x.Name))
-        d.Dispose()
+        designer.Dispose()
         Design()
         Assert.Equal({"rp_tablix", "rp_gauge", "rp_textbox", "rp_image"}, Items().Values.Select(Function(x) x.GetType().Name))
     End Sub
-    ' ------------------------------------------------------------------ job 3
+    ' ------------------------------------------------------------------ property editors
 
     ''' <summary>Edits a property in its editor as the property grid does: the grid reads the value
     ''' (its getter hands the context to the editor), the editor's expression dialog gets `text`.</summary>
@@ -274,14 +274,14 @@ Public Class Part011DesignerTests
     End Sub
 
     <Fact>
-    Public Sub Job3_EditsPropertiesInThePartsEditors()
+    Public Sub EditsPropertiesInThePartsEditors()
         Design()
         Drop("仪表", AddressOf Gauge)
         Dim c = Items()
         Dim meter = c.Values.OfType(Of rp_gauge.rp_gauge)().Single()
         ' The selected component is the property editor's object.
         CType(Surface().GetService(GetType(ISelectionService)), ISelectionService).SetSelectedComponents({meter})
-        Dim pe = CType(Field(d, "PropertyEditor1"), Global.EasyIDE.Controls.PropertyEditor)
+        Dim pe = CType(Field(designer, "PropertyEditor1"), Global.EasyIDE.Controls.PropertyEditor)
         Assert.Same(meter, pe._propertyGrid.SelectedObject)
         Assert.Equal("sales", meter.数据集)
         Edit(meter, "最大值", "200")
@@ -295,14 +295,14 @@ Public Class Part011DesignerTests
         Assert.Equal("=First(Fields!region.Value)", r.Body.ReportItems.OfType(Of Microsoft.ReportingServices.RdlObjectModel.Textbox)().Single().Paragraphs(0).TextRuns(0).Value.Expression)
     End Sub
 
-    ' ------------------------------------------------------------------ job 4
+    ' ------------------------------------------------------------------ moving, cutting, deleting, saving
 
     Private Sub Pick(component As Object)
         CType(Surface().GetService(GetType(ISelectionService)), ISelectionService).SetSelectedComponents({component})
     End Sub
 
     <Fact>
-    Public Sub Job4_MovesResizesCutsDeletesAndSaves()
+    Public Sub MovesResizesCutsDeletesAndSaves()
         Design()
         Drop("文本框")
         Dim box = Items()("Textbox1")
@@ -312,16 +312,16 @@ Public Class Part011DesignerTests
         TypeDescriptor.GetProperties(box)("Size").SetValue(box, New Drawing.Size(378, 189))
         ' Copy and paste find no serialization service (none is registered): nothing is pasted.
         Pick(box)
-        Run(d, "Copy_Click", Nothing, EventArgs.Empty)
-        Run(d, "Paste_Click", Nothing, EventArgs.Empty)
+        Run(designer, "Copy_Click", Nothing, EventArgs.Empty)
+        Run(designer, "Paste_Click", Nothing, EventArgs.Empty)
         Assert.Equal(2, Items().Count)
         ' Cut and delete remove components.
         Pick(dropped)
-        Run(d, "Cut_Click", Nothing, EventArgs.Empty)
+        Run(designer, "Cut_Click", Nothing, EventArgs.Empty)
         Assert.Equal(1, Items().Count)
         Drop("图像")
         Pick(Items().Values.Last())
-        Run(d, "删除ToolStripButton2_Click", Nothing, EventArgs.Empty)
+        Run(designer, "删除ToolStripButton2_Click", Nothing, EventArgs.Empty)
         Assert.Equal({"Textbox1"}, Items().Keys.ToArray())
         Assert.Contains("保存成功", Save())
         Dim item = Server().Body.ReportItems.Single()

@@ -25,7 +25,7 @@ Public Class Part011EditingTests
     Private ReadOnly folder As String = "/t011e_" & Guid.NewGuid().ToString("N").Substring(0, 6)
     Private ReadOnly path As String = folder & "/r"
     Private console As reportdesign
-    Private m As rp_modify
+    Private modify As rp_modify
 
     ''' <summary>The console as 连接 leaves it, a report of its own on the server, opened with 修改.</summary>
     Public Sub New()
@@ -34,7 +34,7 @@ Public Class Part011EditingTests
         Run(console, "catalogTreeView_MouseClick", Nothing, Nothing)
         Run(console, "ContextMenuStrip1_Click") ' the click on the menu shows the editing side
         Run(console, "修改ToolStripMenuItem_Click")
-        m = CType(Ctl(Of TabControl)(console, "TabControl2").SelectedTab.Controls(0), rp_modify)
+        modify = CType(Ctl(Of TabControl)(console, "TabControl2").SelectedTab.Controls(0), rp_modify)
         Application.DoEvents()
     End Sub
 
@@ -48,31 +48,31 @@ Public Class Part011EditingTests
 
     ''' <summary>Selects a node of rp_modify's report tree (by its path of texts) as a click does.</summary>
     Private Function Pick(ParamArray texts As String()) As TreeNode
-        Dim nodes = m.TreeView1.Nodes(0).Nodes
+        Dim nodes = modify.TreeView1.Nodes(0).Nodes
         Dim n As TreeNode = Nothing
         For Each t In texts
             n = nodes.Cast(Of TreeNode)().First(Function(x) x.Text = t)
             nodes = n.Nodes
         Next
-        m.TreeView1.SelectedNode = n
+        modify.TreeView1.SelectedNode = n
         Return n
     End Function
 
     ''' <summary>Double-clicks a node of the report tree; the editor opened is the tab's control.</summary>
     Private Function Open(ParamArray texts As String()) As Object
         Pick(texts)
-        Run(m, "TreeView1_NodeMouseClick", Nothing, Nothing)
+        Run(modify, "TreeView1_NodeMouseClick", Nothing, Nothing)
         Application.DoEvents()
-        Dim tab = Ctl(Of TabControl)(m, "tabcontrol").SelectedTab
+        Dim tab = Ctl(Of TabControl)(modify, "tabcontrol").SelectedTab
         Return If(tab Is Nothing, Nothing, tab.Controls(0))
     End Function
 
     ''' <summary>增加 on a category of the report tree.</summary>
     Private Function Add(category As String) As Object
         Pick(category)
-        Run(m, "tmadd_Click")
+        Run(modify, "tmadd_Click")
         Application.DoEvents()
-        Return Ctl(Of TabControl)(m, "tabcontrol").SelectedTab.Controls(0)
+        Return Ctl(Of TabControl)(modify, "tabcontrol").SelectedTab.Controls(0)
     End Function
 
     ''' <summary>An editor's own 确定 (ToolStripButton3) clicked while the focus is in `typed`, as after
@@ -128,10 +128,10 @@ Public Class Part011EditingTests
         End Using
     End Sub
 
-    ' ------------------------------------------------------------------ job 1: data
+    ' ------------------------------------------------------------------ data
 
     <Fact>
-    Public Sub Job1_EditsDataSourcesAndDatasetsWithPreview()
+    Public Sub EditsDataSourcesAndDatasetsWithPreview()
         AddSourceAndDataset()
         Dim r = Server()
         Assert.Equal("dw", r.DataSources(0).Name)
@@ -151,20 +151,20 @@ Public Class Part011EditingTests
         Assert.Equal(1, Server().DataSources.Count)
 
         ' 删除: refused for the data source while the dataset uses it; the dataset goes.
-        Ctl(Of TabControl)(m, "tabcontrol").TabPages.Clear()
+        Ctl(Of TabControl)(modify, "tabcontrol").TabPages.Clear()
         Pick("数据源", "dw")
         Using d As New Modals()
-            Run(m, "tmdel_Click")
+            Run(modify, "tmdel_Click")
             Assert.Contains("数据集中有引用此数据源", d.All)
         End Using
         Pick("数据集", "sales")
-        Run(m, "tmdel_Click")
+        Run(modify, "tmdel_Click")
         r = Server()
         Assert.Equal(1, r.DataSources.Count)
         Assert.Equal(0, r.DataSets.Count)
     End Sub
     <Fact>
-    Public Sub Job1_EditsParametersCodeAndVariables()
+    Public Sub EditsParametersCodeAndVariables()
         AddSourceAndDataset()
         ' A parameter with a specified available value and default value.
         Dim p = Add("参数")
@@ -216,14 +216,14 @@ Public Class Part011EditingTests
         Assert.Matches("<Variable Name=""rate"">\s*<Value>=2</Value>", text)
 
         ' 删除 a parameter.
-        Ctl(Of TabControl)(m, "tabcontrol").TabPages.Clear()
+        Ctl(Of TabControl)(modify, "tabcontrol").TabPages.Clear()
         Pick("参数", "region")
-        Run(m, "tmdel_Click")
+        Run(modify, "tmdel_Click")
         Assert.DoesNotContain("ReportParameter", Xml())
     End Sub
 
     <Fact>
-    Public Sub Job1_UsesASharedSourceAndTheQueryBuilder()
+    Public Sub UsesASharedSourceAndTheQueryBuilder()
         ' The console's 读取元数据数据源 publishes the dw's t_connstr rows as shared data sources.
         Dw.Value.Run("delete from t_connstr")
         Using cn As New SqlClient.SqlConnection(Conn()), cmd As New SqlClient.SqlCommand("insert into t_connstr (fname, fdesc, fconnstr, ftype) values ('dwsql', 'dw', @c, '1')", cn)
@@ -272,7 +272,7 @@ Public Class Part011EditingTests
         Assert.Equal({"city"}, Server().DataSets(0).Fields.Select(Function(f) f.Name).ToArray())
     End Sub
 
-    ' ------------------------------------------------------------------ job 2: the body wizard
+    ' ------------------------------------------------------------------ the body wizard
 
     ''' <summary>增加 on 主体: the wizard is driven page by page with its Next button; `fill` sets up
     ''' the page just shown (its number: 1 type, 2 dataset, then the kind's pages).</summary>
@@ -294,7 +294,7 @@ Public Class Part011EditingTests
                             End Function)
         Using d
             Pick("主体")
-            Run(m, "tmadd_Click")
+            Run(modify, "tmadd_Click")
         End Using
         Return d.All
     End Function
@@ -305,7 +305,7 @@ Public Class Part011EditingTests
     End Sub
 
     <Fact>
-    Public Sub Job2_AddsAGaugeATableAndAChartWithTheWizard()
+    Public Sub AddsAGaugeATableAndAChartWithTheWizard()
         AddSourceAndDataset()
         ' A gauge from sample.rdl: type, dataset, value field and label.
         Dim seen = Wizard(Sub(nav, page)
@@ -370,7 +370,7 @@ Public Class Part011EditingTests
         Assert.Contains("<ChartSeries Name=", text)
         Assert.Equal(3, Server().Body.ReportItems.Count)
     End Sub
-    ' ------------------------------------------------------------------ job 3: the body item editors
+    ' ------------------------------------------------------------------ the body item editors
 
     ''' <summary>The wizard's gauge on the dataset "sales".</summary>
     Private Sub AddGauge()
@@ -397,7 +397,7 @@ Public Class Part011EditingTests
     End Function
 
     <Fact>
-    Public Sub Job3_EditsAGaugePanelInItsEditor()
+    Public Sub EditsAGaugePanelInItsEditor()
         AddSourceAndDataset()
         AddGauge()
         Dim name = Server().Body.ReportItems(0).Name
@@ -413,7 +413,7 @@ Public Class Part011EditingTests
         Assert.Equal("=Sum(Fields!amount.Value) & "" sold""", Box(g, "gaugeprompt").Text)
         Confirm(g, Box(g, "gaugeprompt"))
         Assert.True(console.Visible)
-        Assert.Equal(0, Ctl(Of TabControl)(m, "tabcontrol").TabCount)
+        Assert.Equal(0, Ctl(Of TabControl)(modify, "tabcontrol").TabCount)
         Dim text = Xml()
         Assert.Contains("<MaximumValue>", text)
         Assert.Contains("<ScaleRange Name=""top"">", text)
@@ -444,7 +444,7 @@ Public Class Part011EditingTests
     End Sub
 
     <Fact>
-    Public Sub Job3_EditsAChartInItsEditor()
+    Public Sub EditsAChartInItsEditor()
         AddSourceAndDataset()
         AddChart()
         Dim name = Server().Body.ReportItems(0).Name
@@ -493,7 +493,7 @@ Public Class Part011EditingTests
     End Function
 
     <Fact>
-    Public Sub Job3_EditsATableInItsEditor()
+    Public Sub EditsATableInItsEditor()
         AddSourceAndDataset()
         AddTable()
         Dim name = Server().Body.ReportItems(0).Name
@@ -560,7 +560,7 @@ Public Class Part011EditingTests
     End Sub
 
     <Fact>
-    Public Sub Job3_AddsATotalToTheOutermostRowGroup()
+    Public Sub AddsATotalToTheOutermostRowGroup()
         AddSourceAndDataset()
         AddTable()
         Dim t = CType(Open("主体", "表" & Server().Body.ReportItems(0).Name), rp_modify_tablix)
@@ -577,7 +577,7 @@ Public Class Part011EditingTests
     End Sub
 
     <Fact>
-    Public Sub Job1_RewritesADatasetQueryToFewerFields()
+    Public Sub RewritesADatasetQueryToFewerFields()
         AddSourceAndDataset()
         Dim dset = Open("数据集", "sales")
         Ctl(Of System.Windows.Forms.TextBox)(dset, "qureytxt").Text = "select city from sales"

@@ -27,8 +27,8 @@ Public Class Part011Tests
         Private Sub Tick(sender As Object, e As EventArgs)
             For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
                 If Not f.Modal OrElse Not f.Visible Then Continue For
-                Dim text = f.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
-                Seen.Add(f.Text & ": " & If(text Is Nothing, "", CStr(text.GetValue(f))))
+                Dim textField = f.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
+                Seen.Add(f.Text & ": " & If(textField Is Nothing, "", CStr(textField.GetValue(f))))
                 If special Is Nothing OrElse Not special(f) Then f.DialogResult = DialogResult.OK
             Next
         End Sub
@@ -110,7 +110,7 @@ Public Class Part011Tests
     ' ------------------------------------------------------------------ jobs
 
     <Fact>
-    Public Sub Job1_LoginConnectsToThisMachineAndReconnects()
+    Public Sub LoginConnectsToThisMachineAndReconnects()
         Dim w As New Warehouse("t011", False)
         Dim f As New load()
         f.Show()
@@ -144,7 +144,7 @@ Public Class Part011Tests
     End Sub
 
     <Fact>
-    Public Sub Job2_BrowsesTheCatalogAndRefreshes()
+    Public Sub BrowsesTheCatalogAndRefreshes()
         Dim w As New Warehouse("t011", False)
         Dim c = OpenConsole(w)
         Dim folder = Seed("browse")
@@ -161,7 +161,7 @@ Public Class Part011Tests
     End Sub
 
     <Fact>
-    Public Sub Job3_DownloadsDeletesShowsPropertiesAndMoves()
+    Public Sub DownloadsDeletesShowsPropertiesAndMoves()
         Dim w As New Warehouse("t011", False)
         Dim c = OpenConsole(w)
         Dim folder = Seed("items")
@@ -223,7 +223,7 @@ Public Class Part011Tests
     End Sub
 
     <Fact>
-    Public Sub Job4_CreatesTheMetadataDataSourcesFromTConnstr()
+    Public Sub CreatesTheMetadataDataSourcesFromTConnstr()
         Dim w As New Warehouse("t011", False)
         Dim conn = "Data Source=127.0.0.1;Initial Catalog=" & w.Name & ";User ID=sa;Password=x"
         ' t_connstr as initdw.sql makes it.
@@ -257,7 +257,7 @@ Public Class Part011Tests
     End Sub
 
     <Fact>
-    Public Sub Job5_CreatesEditsRenamesAndUploads()
+    Public Sub CreatesEditsRenamesAndUploads()
         Dim w As New Warehouse("t011", False)
         Dim c = OpenConsole(w)
         Dim folder = Seed("create")
@@ -359,7 +359,7 @@ Public Class Part011Tests
     End Sub
 
     <Fact>
-    Public Sub Job6_PreviewOpensTheReportServerPageOfTheReport()
+    Public Sub PreviewOpensTheReportServerPageOfTheReport()
         Dim w As New Warehouse("t011", False)
         Dim c = OpenConsole(w)
         Dim folder = Seed("view")
