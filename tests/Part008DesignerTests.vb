@@ -43,8 +43,8 @@ Public Class Part008DesignerTests
                     timer.Start()
                     Continue For
                 End If
-                Dim text = f.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
-                Seen.Add(f.Text & ": " & If(text Is Nothing, "", CStr(text.GetValue(f))))
+                Dim textField = f.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
+                Seen.Add(f.Text & ": " & If(textField Is Nothing, "", CStr(textField.GetValue(f))))
                 f.DialogResult = Answer
             Next
         End Sub

@@ -309,8 +309,7 @@ Public Class Part008OlapTests
             Assert.Equal("1", w.Value("select count(*) from t_cubemgfactkey a join t_cubemgreference b on a.fmgdimid=b.fid join t_cubemeasuregroup c on b.fmgid=c.fid where c.fcubeid=" & cube))
             ' generate a sum and a count measure from the fact field famount dropped on the measure sheet
             Pick(f, "ListView14", "famount")
-            Dim data As New DataObject(DataFormats.Text, "f_sales.famount")
-            Run(f, "PropertyGrid2_DragDrop", Ctl(Of PropertyGrid)(f, "PropertyGrid2"), New DragEventArgs(data, 0, 0, 0, DragDropEffects.Move, DragDropEffects.Move))
+            Run(f, "PropertyGrid2_DragDrop", Ctl(Of PropertyGrid)(f, "PropertyGrid2"), New DragEventArgs(New DataObject(DataFormats.Text, "f_sales.famount"), 0, 0, 0, DragDropEffects.Move, DragDropEffects.Move))
             SetProp(f, "my生成度量值", "汇总", True)
             SetProp(f, "my生成度量值", "计数", True)
             Using m As New T.Modals()

@@ -69,8 +69,8 @@ Public Class Part008TablesTests
                 ElseIf OnForm IsNot Nothing AndAlso f.GetType().Assembly Is GetType(frmmain).Assembly Then
                     OnForm(f)
                 Else
-                    Dim text = f.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
-                    Seen.Add(f.Text & ": " & If(text Is Nothing, "", CStr(text.GetValue(f))))
+                    Dim textField = f.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
+                    Seen.Add(f.Text & ": " & If(textField Is Nothing, "", CStr(textField.GetValue(f))))
                     f.DialogResult = Answer
                 End If
                 timer.Start()
@@ -237,7 +237,6 @@ Public Class Part008TablesTests
             ' famount: its row header clicked, Delete pressed
             Mouse(dgv, 5, dgv.GetRowDisplayRectangle(2, False).Y + 5)
             Key(dgv, Keys.Delete)
-            Dim dt As DataTable
             Using m As New Modals()
                 Run(f, "ToolBarTableField_Save_Click")
                 Assert.Contains("保存成功", m.All)
@@ -246,8 +245,7 @@ Public Class Part008TablesTests
             Assert.Equal("名称", w.Value("select fdesc from t_fields where fname='fname'"))
             Assert.Equal("20", w.Value("select flength from t_fields where fname='fcode'"))
             ' cancel: No drops the edits and reloads
-            dt = CType(Field(f, "dtable"), DataTable)
-            dt.Rows(0)("说明") = "x"
+            CType(Field(f, "dtable"), DataTable).Rows(0)("说明") = "x"
             Using m As New Modals(answer:=DialogResult.No)
                 Run(f, "ToolBarTableField_Cancle_Click")
                 Assert.Contains("是否保存", m.All)
@@ -278,8 +276,7 @@ Public Class Part008TablesTests
             dgv.CancelEdit()
             dgv.EndEdit()
             dgv.CurrentCell = dgv.Rows(2).Cells("小数位数")
-            Dim e = Validating(dgv, "长度", 2, "-1")
-            Assert.True(e.Cancel)
+            Assert.True(Validating(dgv, "长度", 2, "-1").Cancel)
             Assert.Equal("必须是正整数！", dgv.Rows(2).ErrorText)
             Validating(dgv, "小数位数", 2, "18")
             Assert.Equal("必须小于长度！", dgv.Rows(2).ErrorText)
@@ -391,8 +388,7 @@ Public Class Part008TablesTests
             Click(f, Find(f, "表数据源：src"), MouseButtons.Right)
             Using m As New Modals()
                 m.OnForm = Sub(form)
-                               Dim combo = Ctl(Of ComboBox)(form, "ComboBox37")
-                               combo.SelectedValue = CInt(other)
+                               Ctl(Of ComboBox)(form, "ComboBox37").SelectedValue = CInt(other)
                                Run(form, "ToolStripButton1_Click")
                            End Sub
                 Run(f, "menu替换数据源_click")
@@ -412,7 +408,7 @@ Public Class Part008TablesTests
         Dim w As New Warehouse("pb8tab")
         Dim f As frmmain = Nothing
         Try
-            Dim orders = WithOrders(w, f)
+            WithOrders(w, f)
             ' the metadata moved onto an empty destination database, then generated there
             Dim dest As New Warehouse("pb8dst", False)
             Dim destid = Source(w, "dest", dest.Conn)
@@ -538,7 +534,7 @@ Public Class Part008TablesTests
             Assert.NotEqual("0", src.Value("select count(*) from d_time"))
             Assert.Equal("d_time", Find(f, "表数据源：src").Nodes(0).Text)
             ' MySQL sources are refused
-            Dim my = Source(w, "my", "Server=127.0.0.1;Port=3306;Uid=root;Pwd=;Database=mysql;", 5)
+            Source(w, "my", "Server=127.0.0.1;Port=3306;Uid=root;Pwd=;Database=mysql;", 5)
             Refresh(f)
             Click(f, Find(f, "表数据源：my"), MouseButtons.Right)
             Using m As New Modals()

@@ -23,7 +23,7 @@ Public Class Part008TasksTests
         dest.Run("create table d_orders (fid int, fname nvarchar(50))")
         f = D.Start(w)
         Dim projid = w.Value("select max(fid) from t_project")
-        Dim srcid = D.Source(w, "src", src.Conn)
+        D.Source(w, "src", src.Conn)
         Dim destid = D.Source(w, "dest", dest.Conn)
         w.Run("insert into t_tables(fname,fdesc,fconnid,fprojid) values('d_orders','d_orders'," & destid & "," & projid & ")" & Chr(2) &
               "insert into t_fields(ftableid,fname,fdesc,fdatatype) select max(fid),'fid','fid','int' from t_tables" & Chr(2) &

@@ -32,9 +32,9 @@ Public Class Part008UsersReportsTests
         Private Sub Tick(sender As Object, e As EventArgs)
             For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
                 If Not f.Modal OrElse Not f.Visible OrElse busy.Contains(f) Then Continue For
-                Dim text = f.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
-                If text IsNot Nothing Then
-                    Seen.Add(f.Text & ": " & CStr(text.GetValue(f)))
+                Dim textField = f.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
+                If textField IsNot Nothing Then
+                    Seen.Add(f.Text & ": " & CStr(textField.GetValue(f)))
                     f.DialogResult = Answer
                 ElseIf sender Is boxes Then
                     Continue For

@@ -41,7 +41,7 @@ Public Class Part015MenuFormsTests
 
     <Fact>
     Public Sub EveryMenuItemOpensItsForm()
-        Dim w = Account("p015menus")
+        Account("p015menus")
         Dim main As New sysadminmain()
         Using d As New Dialogs()
             For Each item In Menus(main.MainMenu1.Items)
