@@ -91,6 +91,7 @@ Public Class PrintTests
         Dim page As New print()
         Assert.Equal("1,234,567.8", page.Comma("1234567.8"))
         Assert.Equal("999", page.Comma("999"))
+        Assert.Equal("-123,456.5", page.Comma("-123456.5"))
         Assert.Equal(0, page.Comma("abc"))
     End Sub
 End Class

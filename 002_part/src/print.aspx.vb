@@ -225,7 +225,7 @@ Partial Class print
             While i <= Len(sTemp)
                 strInteger = strInteger + Mid(sTemp, i, 3)
                 i = i + 3
-                If i <= Len(sTemp) Then strInteger = strInteger + ","
+                If i <= Len(sTemp) AndAlso Mid(sTemp, i) <> "-" Then strInteger = strInteger + ","
             End While
             Comma = StrReverse(strInteger) + strDecimal
         End If
