@@ -64,6 +64,7 @@ Public Class Part003SqlexecTests
         Assert.DoesNotContain(vbLf, coded)
         Assert.Contains("''a''", coded)
         Assert.Equal("create view v as" & vbCrLf & "select ''a'' as x" & vbCrLf, AppHelper.sqldecode(coded))
+        Assert.Equal("select 1" & vbCrLf, AppHelper.sqldecode(AppHelper.sqlcode("/* note */" & vbLf & "select 1")))
     End Sub
 
     <Fact>
@@ -86,6 +87,7 @@ Public Class Part003SqlexecTests
         Dim sql = "select * from t where d>=?begindate? and k=?kind? order by d"
         Assert.Equal("select * from t where d>='2024-01-01' and k='A''B' order by d", AppHelper.readsql(sql, 1, w.Conn, 7, 5))
         Assert.Equal("select * from t where d>=? and k=? order by d", AppHelper.readsql(sql, 2, w.Conn, 7, 5))
+        Assert.Equal("select 'a?' as q", AppHelper.readsql("select 'a?' as q", 1, w.Conn, 7, 5))
         Assert.Equal("begindate|1,kind|2", String.Join(",", AppHelper.GetTable(w.Conn, "select b.fname, a.forder from t_taskvar a join t_variables b on a.fvarid=b.fid where a.ftaskid=7 order by a.forder", 1).Rows.Cast(Of DataRow).Select(Function(r) r(0) & "|" & r(1))))
         Assert.Equal("2", w.Value("select count(*) from t_taskvar"))
         Using d As New Dialogs()

@@ -72,7 +72,10 @@ Public Class AppHelper
             sqlcode = sqlcode & " ) ON [PRIMARY]"
         Catch ex As Exception
             TipMsg(ex.Message.ToString)
+            sqlcode = ""
         Finally
+            If rs IsNot Nothing AndAlso rs.State = ObjectStateEnum.adStateOpen Then rs.Close()
+            If conn.State = ObjectStateEnum.adStateOpen Then conn.Close()
             rs = Nothing
             conn = Nothing
         End Try
@@ -103,7 +106,7 @@ Public Class AppHelper
             If mysql(i) Is Nothing Then GoTo ContinueLoop0
             If Left(mysql(i).Trim, 2) = "--" Then GoTo ContinueLoop0
             If Left(mysql(i).Trim, 2) = "/*" Then
-                comment = 1
+                If Len(mysql(i).Trim) < 4 OrElse Right(mysql(i).Trim, 2) <> "*/" Then comment = 1
             ElseIf Right(mysql(i).Trim, 2) = "*/" Then
                 comment = 0
             Else
@@ -138,6 +141,7 @@ ContinueLoop0:
         End If
         While i >= 0
             Dim j As Short = CShort(sql.IndexOf("?", (i + 1)))
+            If j < 0 Then readsql = readsql & sql.Substring(i) : Exit While
             Dim varName As String = sql.Substring(i + 1, (j - i) - 1)
 
             If type = 1 Then
@@ -189,6 +193,7 @@ ContinueLoop0:
 
         Dim myconn As New ADODB.Connection, myrecord As ADODB.Recordset, strsql As String
         myconn.Open(conndw)
+        Try
 
         Dim mysql() As String, sqlsegment As String, pCode As Short
         sqlsegment = ""
@@ -201,7 +206,7 @@ ContinueLoop0:
                 sqlsegment = sqlsegment & mysql(i) & vbLf
             ElseIf Left(mysql(i).Trim, 2) = "/*" Then
                 sqlsegment = sqlsegment & mysql(i) & vbLf
-                pCode = 1
+                If Len(mysql(i).Trim) < 4 OrElse Right(mysql(i).Trim, 2) <> "*/" Then pCode = 1
             ElseIf Right(mysql(i).Trim, 2) = "*/" Then
                 sqlsegment = sqlsegment & mysql(i) & vbLf
                 pCode = 0
@@ -216,7 +221,7 @@ ContinueLoop0:
                     Else
                         strsql = "select b.fvalue from t_taskvar a join t_variables b on a.fvarid=b.fid where a.ftaskid=" & taskid & " order by a.forder"
                     End If
-                    myrecord = myconn.Execute(strsql)
+                    If myrecord Is Nothing Then myrecord = myconn.Execute(strsql)
                     sqlsegment = sqlsegment & mysql(i).Substring(0, pos)
                 End If
                 While pos >= 0
@@ -251,8 +256,11 @@ ContinueLoop0:
             End If
 ContinueLoop0:
         Next
-        myconn.Close()
         readsql1 = sqlsegment
+        Finally
+            If myrecord IsNot Nothing AndAlso myrecord.State = ObjectStateEnum.adStateOpen Then myrecord.Close()
+            myconn.Close()
+        End Try
     End Function
 
 
@@ -289,7 +297,7 @@ ContinueLoop0:
 
     Public Shared Function Populate(ByVal sqlCommand As String, ByVal connectionString As String, ByVal needblankrow As Boolean) As DataTable
         Try
-            Dim myConnection As New SqlClient.SqlConnection(connectionString)
+            Using myConnection As New SqlClient.SqlConnection(connectionString)
             myConnection.Open()
             Dim myCommand As New SqlClient.SqlCommand(sqlCommand, myConnection)
             Dim myAdapter As New SqlClient.SqlDataAdapter
@@ -302,6 +310,7 @@ ContinueLoop0:
                 DBTable.Rows.Add(row)
             End If
             Return DBTable
+            End Using
         Catch ex As Exception
             TipMsg("SQL执行发生错误：" & ex.Message.ToString, Tips.错误)
             Return Nothing
@@ -325,6 +334,8 @@ ContinueLoop0:
         Catch ex As Exception
             TipMsg("SQL执行发生错误：" & ex.Message.ToString, Tips.错误)
             Return Nothing
+        Finally
+            myConnection.Close()
         End Try
     End Function
 
@@ -348,15 +359,18 @@ ContinueLoop0:
                 Dim dbname As String = dt.Rows(i).Item("InvariantName") & " " & dt.Rows(i).Item("AssemblyQualifiedName")
             Next
 
-            Dim provideConn As System.Data.IDbConnection = provideFactory.CreateConnection
+            Using provideConn As System.Data.IDbConnection = provideFactory.CreateConnection
             provideConn.ConnectionString = strConn
-            Dim provideCmd As System.Data.IDbCommand = provideConn.CreateCommand
+            Using provideCmd As System.Data.IDbCommand = provideConn.CreateCommand
             provideCmd.CommandType = CommandType.Text
             provideCmd.CommandText = Str
             provideConn.Open()
-            Dim provideRead As IDataReader = provideCmd.ExecuteReader()
+            Using provideRead As IDataReader = provideCmd.ExecuteReader()
             GetTable1.Load(provideRead)
             Return GetTable1
+            End Using
+            End Using
+            End Using
 
         Catch ex As Exception
             TipMsg(ex.Message, Tips.错误)
@@ -376,14 +390,14 @@ ContinueLoop0:
 
 
             Dim provideFactory As System.Data.Common.DbProviderFactory = System.Data.Common.DbProviderFactories.GetFactory(provideName)
-            Dim provideConn As System.Data.IDbConnection = provideFactory.CreateConnection
+            Using provideConn As System.Data.IDbConnection = provideFactory.CreateConnection
             provideConn.ConnectionString = strConn
-            Dim provideCmd As System.Data.IDbCommand = provideConn.CreateCommand
+            Using provideCmd As System.Data.IDbCommand = provideConn.CreateCommand
             provideCmd.CommandType = CommandType.Text
             provideCmd.CommandText = Str
 
             provideConn.Open()
-            Dim provideRead As IDataReader = provideCmd.ExecuteReader()
+            Using provideRead As IDataReader = provideCmd.ExecuteReader()
             Dim table As DataTable = provideRead.GetSchemaTable()
 
             Dim sql As String = "CREATE TABLE newtable ( " + vbCrLf
@@ -407,6 +421,9 @@ ContinueLoop0:
             Next
             sql = sql + " )"
             Return sql
+            End Using
+            End Using
+            End Using
         Catch ex As Exception
             TipMsg(ex.Message, Tips.错误)
             Return Nothing

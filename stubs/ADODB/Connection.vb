@@ -16,6 +16,11 @@ Namespace ADODB
         adParamInput = 1
     End Enum
 
+    Public Enum ObjectStateEnum
+        adStateClosed = 0
+        adStateOpen = 1
+    End Enum
+
     Friend Module AdoErrors
         ' The errors ADO raises for these cases, with its HRESULTs.
         Function NoCurrentRecord() As Exception
