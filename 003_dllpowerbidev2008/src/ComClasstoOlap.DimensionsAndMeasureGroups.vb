@@ -49,6 +49,8 @@ Partial Public Class ComClasstoOlap
             dsv.Schema.Relations.Add("FK_" & s_Table & "_" & s_Field & "_" & t_table & j.ToString, ffieldname_d, ffieldname_s, True)
         Catch exp As Exception
             AppHelper.TipMsg(exp.ToString, AppHelper.Tips.提示)
+        Finally
+            If conn.State <> ObjectStateEnum.adStateClosed Then conn.Close()
         End Try
     End Sub
 
@@ -300,6 +302,8 @@ Partial Public Class ComClasstoOlap
             Loop
         Catch exp As Exception
             AppHelper.TipMsg("CreateMeasureGroup发生错误：" + exp.ToString, AppHelper.Tips.提示)
+        Finally
+            If conn.State <> ObjectStateEnum.adStateClosed Then conn.Close()
         End Try
     End Sub
 
