@@ -43,6 +43,7 @@ Partial Public Class ComClasstoOlap
                 End If
                 rs.MoveNext()
             End While
+            rs.Close()
             '再生成mdx脚本
             mdxsql = "select * from t_cubecalcmember where ftype=2 and fcubeid=" & cubeid
             rs = conn.Execute(mdxsql)
@@ -55,20 +56,25 @@ Partial Public Class ComClasstoOlap
                 sql += rs.Fields("fformula").Value.ToString & ";" & vbCrLf
                 rs.MoveNext()
             End While
+            rs.Close()
             cmd = New Microsoft.AnalysisServices.Command()
-            mdxScript = cube1.MdxScripts.Add()
+            If cube1.MdxScripts.Count > 0 Then
+                mdxScript = cube1.MdxScripts(0)
+            Else
+                mdxScript = cube1.MdxScripts.Add()
+            End If
             cmd.Text = sql
             ' All generated statements go in as this one command, so any earlier command in the
-            ' new script is discarded.
+            ' script is discarded.
             mdxScript.Commands.Clear() '清除所有，确保添加定制的命令
             mdxScript.Commands.Add(cmd)
             If ismultilanguage = 1 Then
-                ' This reads every row of the cube whatever its ftype, so cell calculations also
-                ' get a [MEASURES] calculation property with the caption from fname_e.
-                mdxsql = "select fname,fname_e from t_cubecalcmember where fcubeid=" & cubeid
+                ' This reads the calculated members (ftype 1) of the cube, and each gets a
+                ' [MEASURES] calculation property with the caption from fname_e.
+                mdxsql = "select fname,fname_e from t_cubecalcmember where ftype=1 and fcubeid=" & cubeid
                 rs = conn.Execute(mdxsql)
                 ' Translations attach to the first script in the collection. That is the script
-                ' added above only when the cube had no script before this call.
+                ' that holds the commands above.
                 mdxScript = cube1.MdxScripts(0)
                 While Not rs.EOF
                     CalculationProperty = New Microsoft.AnalysisServices.CalculationProperty()
@@ -89,6 +95,8 @@ Partial Public Class ComClasstoOlap
             ' cube without a script. A failure in the translation loop leaves the script with some
             ' captions missing.
             AppHelper.TipMsg("mdxscript2calculate发生错误：" & ex.Message.ToString, AppHelper.Tips.错误)
+        Finally
+            If rs IsNot Nothing AndAlso rs.State = ADODB.ObjectStateEnum.adStateOpen Then rs.Close()
         End Try
 
         Exit Sub
@@ -119,7 +127,7 @@ Partial Public Class ComClasstoOlap
                 trans1.Caption = measurename_e
             End If
             ' Matching ignores case. An empty or unknown aggregate becomes Sum. Counts use
-            ' Integer; every other aggregate uses the same data type value, 131.
+            ' Integer; every other aggregate inherits the data type of its source column.
             Select Case aggfunction.ToLower
                 Case "distinctcount"
                     '唯一计数
@@ -127,25 +135,25 @@ Partial Public Class ComClasstoOlap
                     m1.DataType = Microsoft.AnalysisServices.MeasureDataType.Integer
                 Case "max"
                     m1.AggregateFunction = Microsoft.AnalysisServices.AggregationFunction.Max
-                    m1.DataType = CType(131, Microsoft.AnalysisServices.MeasureDataType)
+                    m1.DataType = Microsoft.AnalysisServices.MeasureDataType.Inherited
                 Case "firstnonempty"
                     '10第一个非空
                     m1.AggregateFunction = Microsoft.AnalysisServices.AggregationFunction.FirstNonEmpty
-                    m1.DataType = CType(131, Microsoft.AnalysisServices.MeasureDataType)
+                    m1.DataType = Microsoft.AnalysisServices.MeasureDataType.Inherited
                 Case "lastnonempty"
                     '11最后一个非空
                     m1.AggregateFunction = Microsoft.AnalysisServices.AggregationFunction.LastNonEmpty
-                    m1.DataType = CType(131, Microsoft.AnalysisServices.MeasureDataType)
+                    m1.DataType = Microsoft.AnalysisServices.MeasureDataType.Inherited
                     '最小
                 Case "min"
                     m1.AggregateFunction = Microsoft.AnalysisServices.AggregationFunction.Min
-                    m1.DataType = CType(131, Microsoft.AnalysisServices.MeasureDataType)
+                    m1.DataType = Microsoft.AnalysisServices.MeasureDataType.Inherited
                 Case "count"
                     m1.AggregateFunction = Microsoft.AnalysisServices.AggregationFunction.Count
                     m1.DataType = Microsoft.AnalysisServices.MeasureDataType.Integer
                 Case Else
                     m1.AggregateFunction = Microsoft.AnalysisServices.AggregationFunction.Sum
-                    m1.DataType = CType(131, Microsoft.AnalysisServices.MeasureDataType)
+                    m1.DataType = Microsoft.AnalysisServices.MeasureDataType.Inherited
             End Select
             ' If the table or column is missing, Source becomes Nothing, but the measure already
             ' added stays in the group.
@@ -249,6 +257,8 @@ Partial Public Class ComClasstoOlap
             End Select
         Catch ex As Exception
             AppHelper.TipMsg("DefineMeasureGroupDimension发生错误：" & ex.ToString, AppHelper.Tips.提示)
+        Finally
+            If rs IsNot Nothing AndAlso rs.State = ADODB.ObjectStateEnum.adStateOpen Then rs.Close()
         End Try
         Exit Sub
 

@@ -410,6 +410,7 @@ Public Enum MeasureDataType
     [Boolean] = 11
     BigInt = 20
     WChar = 130
+    Inherited = -1
 End Enum
 
 Public Enum CellPermissionAccess
