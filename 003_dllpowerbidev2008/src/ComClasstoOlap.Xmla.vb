@@ -90,10 +90,13 @@ Partial Public Class ComClasstoOlap
         ' filepath is joined directly to the name, so it must end with a path separator. olapname
         ' must name an existing database.
         xmlwrite = New XmlTextWriter(filepath & ol_db.Name & ".xmla", System.Text.Encoding.UTF8)
-        xmlwrite.Formatting = System.Xml.Formatting.Indented
-        xmlwrite.Indentation = 2
-        Scripter.WriteCreate(xmlwrite, ol_srv, ol_db, True, True)
-        xmlwrite.Close() '注意一定要关闭
+        Try
+            xmlwrite.Formatting = System.Xml.Formatting.Indented
+            xmlwrite.Indentation = 2
+            Scripter.WriteCreate(xmlwrite, ol_srv, ol_db, True, True)
+        Finally
+            xmlwrite.Close() '注意一定要关闭
+        End Try
 
 
     End Sub
