@@ -118,7 +118,7 @@ Partial Public Class ComClasstoOlap
         Try
             msserver = ServerConnect(servername)
             msdb = Nothing
-            If Not (msserver Is Nothing) And msserver.Connected = True Then msdb = msserver.Databases.FindByName(olapname)
+            If Not (msserver Is Nothing) AndAlso msserver.Connected = True Then msdb = msserver.Databases.FindByName(olapname)
             If msdb Is Nothing Then
                 errcode = "找不到OLAP数据库[" & olapname & "]！"
                 olap2metadata = errcode
@@ -270,6 +270,7 @@ Partial Public Class ComClasstoOlap
 
                         If tableid = 0 Then
                             errcode = "元数据中找不到对应表[" & msdatasourceviewtable.TableName.Replace("dbo_", "") & "]！"
+                            TipMsg(errcode, Tips.错误)
                         Else
 
 
@@ -506,7 +507,6 @@ Partial Public Class ComClasstoOlap
 
                             If fieldid = 0 Then
                                 errcode &= "找不到表[" & columbinding.TableID & "]的[" & columbinding.ColumnID & "]列！"
-                                Continue For
                             Else
                                 strsql = "insert into t_dimattrrollup(fdimattrid,fsourcetype,ffieldid,ftype)"
                                 strsql = strsql & " values(" & fdimattrid & "," & fsoursetype & "," & fieldid & ",1)"
@@ -652,6 +652,7 @@ Partial Public Class ComClasstoOlap
                     'measuregroup  cubemeasuregroup
                     For Each mgroupsy In mscube.MeasureGroups
                         mgroupnm = mgroupsy.Name
+                        bgroup1 = True
                         trans = mgroupsy.Translations.FindByLanguage(cbo_lang)
                         If Not (trans Is Nothing) Then mgroupcap = trans.Caption Else mgroupcap = mgroupnm
 
@@ -664,7 +665,7 @@ Partial Public Class ComClasstoOlap
                             olap2metadata = errcode
                             Exit Function
                         End If
-                        strsql = "select max(fid) from t_cubemeasuregroup"
+                        strsql = "select max(fid) from t_cubemeasuregroup where fcubeid=" & cubeid
                         mgroupID = sqlexec.getsqlvalue(strsql, conndw, "integer")
                         '创建度量值组与维度之间的关系
 
@@ -756,8 +757,8 @@ Partial Public Class ComClasstoOlap
                                 strsql = "select fid from t_dimattr where fname='" & Replace(attrnm, "'", "''") & "' and fdimid=" & dimid
                                 fdimattrid = sqlexec.getsqlvalue(strsql, conndw, "integer")
                                 '通过主键和外键关联
-                                dimeatr = ref.IntermediateCubeDimensionID
-                                strsql = "select fid from t_dim where fname='" & Replace(dimeatr, "'", "''") & "'"   'GranularityAttributeID 在IntermediateCubeDimensionID 维度中的唯一标识
+                                dimeatr = mscube.Dimensions.Find(ref.IntermediateCubeDimensionID).Dimension.Name
+                                strsql = "select fid from t_dim where fname='" & Replace(dimeatr, "'", "''") & "' and folapid=" & olapid   'GranularityAttributeID 在IntermediateCubeDimensionID 维度中的唯一标识
                                 dimeid = sqlexec.getsqlvalue(strsql, conndw, "integer")
                                 dimeattrnm = ref.IntermediateGranularityAttributeID
                                 strsql = "select fid from t_dimattr where fname='" & Replace(dimeattrnm, "'", "''") & "'  and fdimid=" & dimeid
@@ -800,7 +801,7 @@ Partial Public Class ComClasstoOlap
                                 'cell_factfieldid end
 
                                 aggfun = celsy.AggregateFunction.ToString
-                                If mscube.DefaultMeasure = celsy.Name Then bdefault = 1 Else bdefault = 0
+                                If mscube.DefaultMeasure = celsy.Name OrElse String.Equals(mscube.DefaultMeasure, "[Measures].[" & celsy.Name.Replace("]", "]]") & "]", StringComparison.OrdinalIgnoreCase) Then bdefault = 1 Else bdefault = 0
 
 
                                 strsql = "insert into t_cubemeasure(fcubeid,fmgid,ftableid,ffieldid,fname,fname_e,fdesc,fisdefault,faggfunction)"
@@ -860,6 +861,7 @@ Partial Public Class ComClasstoOlap
                                     ftype11 = 1
                                     ''CREATE MEMBER CURRENTCUBE.[MEASURES].[Measures 数值]
                                     indexf = cmdtxt.IndexOf("CURRENTCUBE.[MEASURES].")
+                                    If indexf < 0 Then Continue For
                                     fcalcname = cmdtxt.Substring(indexf + 24, cmdtxt.IndexOf("]", indexf + 24) - indexf - 24)
 
 
@@ -1112,6 +1114,7 @@ Partial Public Class ComClasstoOlap
             End If
         Catch ex As Exception
             TipMsg(ex.ToString, Tips.提示)
+            olap2metadata = ex.Message
         End Try
 
 
