@@ -88,7 +88,7 @@ Partial Public Class ComClasstoOlap
                 asserver = ServerConnect(servername)
                 db = Nothing
                 ' db stays Nothing unless the server connection reports Connected.
-                If Not (asserver Is Nothing) And asserver.Connected Then
+                If Not (asserver Is Nothing) AndAlso asserver.Connected Then
                     db = CreateDatabase(asserver, olapnamedest)
                 End If
 
@@ -140,6 +140,8 @@ Partial Public Class ComClasstoOlap
         Catch ex As Exception
             errcode = "createolap发生错误：" & ex.Message.ToString
             Return errcode
+        Finally
+            If conn.State <> ObjectStateEnum.adStateClosed Then conn.Close()
         End Try
     End Function
     ''' <summary>
@@ -154,7 +156,7 @@ Partial Public Class ComClasstoOlap
         Try
             asserver = ServerConnect(servername)
             assdb = Nothing
-            If Not (asserver Is Nothing) And asserver.Connected Then
+            If Not (asserver Is Nothing) AndAlso asserver.Connected Then
                 assdb = asserver.Databases.FindByName(dbname)
             End If
             If assdb Is Nothing Then
@@ -180,7 +182,7 @@ Partial Public Class ComClasstoOlap
         Dim assdb As Database
         asserver = ServerConnect(servername)
         assdb = Nothing
-        If Not (asserver Is Nothing) And asserver.Connected Then
+        If Not (asserver Is Nothing) AndAlso asserver.Connected Then
             assdb = asserver.Databases.FindByName(dbname)
         End If
         If assdb Is Nothing Then
@@ -243,9 +245,9 @@ Partial Public Class ComClasstoOlap
                 End If
                 role.Description = rs.Fields("fdesc").Value
                 ' fntuser is a comma-separated member list; "a,b" gives two members. Entries are
-                ' not trimmed, and an empty value splits into a single empty entry.
+                ' not trimmed, and empty entries are skipped.
                 zhi = rs.Fields("fntuser").Value.ToString
-                zhiarray = zhi.Split(New Char() {","c})
+                zhiarray = zhi.Split(New Char() {","c}, StringSplitOptions.RemoveEmptyEntries)
                 ' Members are cleared first so the role holds exactly the listed users.
                 role.Members.Clear()
                 For i = 0 To zhiarray.Length - 1
@@ -386,6 +388,9 @@ Partial Public Class ComClasstoOlap
                                     For Each cubt In cubedim.Attributes
                                         If cubt.Attribute.Name = attributename Then Exit For
                                     Next
+                                    If cubt Is Nothing OrElse cubt.Attribute.Name <> attributename Then
+                                        Throw New Exception("立方体维度[" & dimname & "]中找不到属性[" & attributename & "]")
+                                    End If
                                     'attribute permission
                                     attperm = dimperm.AttributePermissions.Find(cubt.AttributeID)
                                     If attperm Is Nothing Then
@@ -415,6 +420,8 @@ Partial Public Class ComClasstoOlap
         Catch ex As Exception
             errcode = "CreateRole发生错误：" & ex.Message.ToString
             Return errcode
+        Finally
+            If conndw1.State <> ObjectStateEnum.adStateClosed Then conndw1.Close()
         End Try
     End Function
 
