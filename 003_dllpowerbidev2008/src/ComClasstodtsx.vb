@@ -34,6 +34,7 @@ Public Class ComClasstodtsx
         Dim maxzhishutask As Integer = 3 '每个包最大的直属任务数
         Dim countzhishutask As Integer = 0 '目前的直属任务数
 
+        errcode = ""
         Try
             If pwd = "tmodgvlqwr" Then
                 '如果密码是tmodgvlqwr那将不检测。
@@ -141,6 +142,7 @@ Public Class ComClasstodtsx
                             sql &= "insert into t_par values('" & var.Name & "',?);" & vbCrLf
                             parbinding = par1.ParameterBindings.Add()
                             parbinding.DtsVariableName = "用户::" & var.Name
+                            dbtype = 129
                             If var.DataType = TypeCode.Char Or var.DataType = TypeCode.String Then
                                 dbtype = 129
                             End If
@@ -307,8 +309,8 @@ Public Class ComClasstodtsx
                                 Dim taskhost1 As TaskHost = dtsx.Executables.Add("Microsoft.DataTransformationServices.Tasks.DTSProcessingTask.ASExecuteDDLTask, Microsoft.SqlServer.ASTasks, Version=10.0.0.0, Culture=neutral, PublicKeyToken=89845dcd8080cc91")
                                 taskhost1.Name = rs2.Fields("fname").Value
                                 taskhost1.Description = rs2.Fields("fdesc").Value
-                                taskarray2index += 1
-                                taskarray2(taskarray2index) = rs2.Fields("fname").Value
+                                taskcomarrayindex += 1
+                                taskcomarray(taskcomarrayindex) = rs2.Fields("fname").Value
                                 taskhost1.Properties("ConnectionName").SetValue(taskhost1, rs2.Fields("fconnstr").Value)
                                 taskhost1.Properties("SourceType").SetValue(taskhost1, rs2.Fields("fsqlsource").Value)
                                 If rs2.Fields("fsqlsource").Value = 2 Then
@@ -330,8 +332,8 @@ Public Class ComClasstodtsx
                                 Dim taskhost1 As TaskHost = dtsx.Executables.Add("Microsoft.DataTransformationServices.Tasks.DTSProcessingTask.DTSProcessingTask, Microsoft.SqlServer.ASTasks, Version=10.0.0.0, Culture=neutral, PublicKeyToken=89845dcd8080cc91")
                                 taskhost1.Name = rs2.Fields("fname").Value
                                 taskhost1.Description = rs2.Fields("fdesc").Value
-                                taskarray2index += 1
-                                taskarray2(taskarray2index) = rs2.Fields("fname").Value
+                                taskcomarrayindex += 1
+                                taskcomarray(taskcomarrayindex) = rs2.Fields("fname").Value
 
                                 taskhost1.Properties("ConnectionName").SetValue(taskhost1, rs2.Fields("fconnstr").Value)
                                 taskhost1.Properties("ProcessingCommands").SetValue(taskhost1, AppHelper.sqldecode1(rs2.Fields("fsql").Value, Chr(3)))
@@ -708,6 +710,7 @@ Public Class ComClasstodtsx
             createdtsx = errcode
             Exit Try
         Finally
+            If conn.State <> ADODB.ObjectStateEnum.adStateClosed Then conn.Close()
             rs1 = Nothing
             conn = Nothing
         End Try
@@ -1115,11 +1118,11 @@ errinfo:
                     If tasktype.IndexOf("ExecuteSQLTask") > 0 Then
                         Dim parfsqlsource As Integer = CType(currtask.Properties("SqlStatementSourceType").GetValue(currtask), Integer)
                         Dim parstmt As String = currtask.Properties("SqlStatementSource").GetValue(currtask).ToString
-                        parstmt = AppHelper.sqlcode(parstmt, Chr(3))
                         If parfsqlsource = 2 Then '如果是文件连接。
                             sql = "select fconnstr from t_connstr where fname='" & sqlquote(parstmt) & "' and fprojid=" & projid
-                            parstmt = sqlexec.getsqlvalue(sql, conndw, "integer")
+                            parstmt = sqlexec.getsqlvalue(sql, conndw, "string")
                         End If
+                        parstmt = AppHelper.sqlcode(parstmt, Chr(3))
                         '设置数据库连接
                         sql = "select fid from t_connstr where fname='" & sqlquote(currtask.Properties("Connection").GetValue(currtask).ToString) & "' and fprojid=" & projid
                         Dim parfconnsourceid As Integer = sqlexec.getsqlvalue(sql, conndw, "integer")
