@@ -43,6 +43,7 @@ Public Class sqlexec
         Dim rs As New ADODB.Recordset
         Try
             conn.Open(connsource)
+            conn.Close()
             Return ""
         Catch ex As Exception
             Return (ex.Message)
@@ -112,6 +113,8 @@ Public Class sqlexec
             End If
 
         Finally
+            If (rs.State And ADODB.ObjectStateEnum.adStateOpen) <> 0 Then rs.Close()
+            If (conn.State And ADODB.ObjectStateEnum.adStateOpen) <> 0 Then conn.Close()
             conn = Nothing
         End Try
 
@@ -133,7 +136,7 @@ Public Class sqlexec
 
             Dim factory As System.Data.Common.DbProviderFactory = System.Data.Common.DbProviderFactories.GetFactory(providerstr)
 
-            Dim conn As System.Data.IDbConnection = factory.CreateConnection
+            Using conn As System.Data.IDbConnection = factory.CreateConnection
             conn.ConnectionString = connsource
             Dim cmd As System.Data.IDbCommand = conn.CreateCommand
             cmd.CommandType = CommandType.Text
@@ -151,6 +154,7 @@ Public Class sqlexec
                 hasrecord = "0"
             End If
             conn.Close()
+            End Using
 
         Catch ex As Exception
             Dim str As String = "发生错误：" + ex.Message.ToString
@@ -345,9 +349,9 @@ Public Class sqlexec
             sqlstr = sql + " where fname='" & name.Replace("'", "''") & "'"
         End If
 
-        ' Anything other than "0", including an error text, counts as taken. Each collision
+        ' Only "1" counts as taken; an error text returns the name as given. Each collision
         ' appends "_1", so if "Sales" and "Sales_1" both exist, the result is "Sales_1_1".
-        If hasrecord(sqlstr, conndw) = "0" Then
+        If hasrecord(sqlstr, conndw) <> "1" Then
             uniname = name
         Else
             name = name & "_1"
@@ -360,7 +364,7 @@ Public Class sqlexec
         ' quoted name is appended directly.
         sqlstr = sql + "'" & name.Replace("'", "''") & "'"
 
-        If hasrecord(sqlstr, conndw) = "0" Then
+        If hasrecord(sqlstr, conndw) <> "1" Then
             uniname1 = name
         Else
             name = name & "_1"
