@@ -8,11 +8,12 @@ Public Class AcharEditor
     ''' three items.
     ''' </summary>
     Public Overrides Function EditValue(ByVal context As ITypeDescriptorContext, ByVal provider As IServiceProvider, ByVal value As Object) As Object
-        Dim fm As New fmTableix_filter(mymodify_object, myMe, ob(1), Nothing, ob(0).item(2))
+        Using fm As New fmTableix_filter(mymodify_object, myMe, ob(1), Nothing, ob(0).item(2))
         fm.ShowDialog()
         If fm.DialogResult = Windows.Forms.DialogResult.OK Then
             ob(1) = fm.object1
         End If
+        End Using
         ' Grid text stays as is; the result goes to ob(1), and only on OK.
         Return value
     End Function
