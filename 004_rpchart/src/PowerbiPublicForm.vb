@@ -10,6 +10,7 @@ Public Class PowerbiPublicForm
         Else
             expr.Close()
         End If
+        expr.Dispose()
     End Sub
     '單位換算'
     Public Shared Function unitconvert(ByVal reportsize1 As Microsoft.ReportingServices.RdlObjectModel.ReportSize) As Integer
@@ -19,10 +20,10 @@ Public Class PowerbiPublicForm
             ' to 94.
             Return CInt(CInt(reportsize1.Value) / 10 * 567 / 15)
         ElseIf reportsize1.Type = Microsoft.ReportingServices.RdlObjectModel.SizeTypes.Centimeter Then
-            Return CInt(CInt(reportsize1.Value) * 567 / 15)
+            Return CInt(reportsize1.Value * 567 / 15)
         ElseIf reportsize1.Type = Microsoft.ReportingServices.RdlObjectModel.SizeTypes.Inch Then
             ' 1 inch gives 2.54 × 37.8 = 96.012, which becomes 96 pixels.
-            Return CInt(CInt(reportsize1.Value) * 2.54 * 567 / 15)
+            Return CInt(reportsize1.Value * 2.54 * 567 / 15)
         Else
             ' Any unit other than millimetres, centimetres or inches converts to 0.
             Return 0
@@ -198,9 +199,9 @@ Public Class PowerbiPublicForm
         For i As Integer = 0 To parameterlist.Count - 1 Step 1
             filename &= parameterlist(i).item(0).item(0) & ","
         Next
-        ' The trailing comma leaves an empty last element, so two parameters give {"a","b",""} and
-        ' none gives {""}. A name that contains a comma is split into pieces.
-        Return Split(filename, ",")
+        ' Empty entries are dropped, so two parameters give {"a","b"} and none gives an empty
+        ' array. A name that contains a comma is split into pieces.
+        Return filename.Split(New Char() {","c}, StringSplitOptions.RemoveEmptyEntries)
     End Function
     ' The region a tablix_detail edits (013): value cells, value headers, row headers.
     Public Enum modifytype
