@@ -26,6 +26,7 @@ Public Class ReportParametersEditor
         If pf.DialogResult = DialogResult.OK Then
             num_string = pf.reportpath
         End If
+        pf.Dispose()
 
         ' Only a confirmed, non-empty path replaces GlobalClass._参数, so the "参数名" drop-downs
         ' follow the chosen report. Cancel keeps both the value and the list.
