@@ -99,7 +99,7 @@ Public Class classChart
         End Set
     End Property
     Private _C类别组 As String = "(集合)"
-    <Category("图表序列组")>
+    <Category("C图表类别组")>
     <Editor(GetType(CharCategory), GetType(UITypeEditor))>
     Public Property C类别组() As String
         Get
