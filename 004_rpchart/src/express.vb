@@ -17,15 +17,17 @@ Public Class express
             Dim tvitem2 As New Windows.Forms.TreeNode
             Dim tvitem3 As New Windows.Forms.TreeNode
             Dim tvitem4 As New Windows.Forms.TreeNode
+            Dim tvitem5 As New Windows.Forms.TreeNode
             tvitem1.Text = "参数"
             tvitem2.Text = "字段"
             tvitem3.Text = "数据集"
             tvitem4.Text = "变量"
-            tvitem4.Text = "颜色"
+            tvitem5.Text = "颜色"
             tvtype.Nodes.Add(tvitem1)
             tvtype.Nodes.Add(tvitem2)
             tvtype.Nodes.Add(tvitem3)
             tvtype.Nodes.Add(tvitem4)
+            tvtype.Nodes.Add(tvitem5)
         Catch ex As Exception
             MsgBox(ex.Message, vbInformation, "温馨提示！")
         End Try
