@@ -46,6 +46,7 @@ Public Class fmTableix_LableName
 
     Private Sub fmTableix_LableName_Load(sender As System.Object, e As System.EventArgs) Handles MyBase.Load
         Try
+            ToolStripButton3.Enabled = True
             ComBoBoxBandingValue()
 
             '载入数据到PropertyGrid
@@ -95,6 +96,7 @@ Public Class fmTableix_LableName
             Me.PropertyGrid1.SelectedObject = my定义标签
 
         Catch ex As Exception
+            ToolStripButton3.Enabled = False
             MessageBox.Show("详细信息:" & ex.Message & "", "提示!")
         End Try
 
@@ -136,10 +138,12 @@ Public Class fmTableix_LableName
         Next
 
 
-        ' With no matching fields, the global value list keeps whatever it held before.
+        ' With no matching fields, the global value list is cleared.
         If myfields.Length > 0 Then
             myfields = myfields.Substring(0, myfields.Length - 1)
             GlobalClass._定义标签_值 = Split(myfields, ",")
+        Else
+            GlobalClass._定义标签_值 = New String() {}
         End If
 
 
@@ -150,7 +154,7 @@ Public Class fmTableix_LableName
             ' The clicked cell's row is selected first so the scan below finds it.
             Me.DataGridView1.Rows(Me.DataGridView1.CurrentCell.RowIndex).Selected = True
             If Me.DataGridView1.Rows(i).Selected = True Then
-                PropertyValue(i)
+                PropertyValue(DT.Rows.IndexOf(CType(Me.DataGridView1.Rows(i).DataBoundItem, DataRowView).Row))
 
             End If
         Next
@@ -254,6 +258,7 @@ Public Class fmTableix_LableName
     ''' <summary>
     ''' The result keeps the input layout: two leading items, the target report, then name/value
     ''' pairs in grid row order. With no jump at entry, the two leading items are Nothing.
+    ''' With the jump off, only the two leading items are returned.
     ''' </summary>
     Private Sub ToolStripButton3_Click(sender As System.Object, e As System.EventArgs) Handles ToolStripButton3.Click
         Dim mylist2 As List(Of Object) = New List(Of Object)
@@ -261,19 +266,20 @@ Public Class fmTableix_LableName
         If object1.count > 2 Then
             mylist2.Add(object1.item(0))
             mylist2.Add(object1.item(1))
-            mylist2.Add(my定义标签.指定报表)
 
         Else
             mylist2.Add(Nothing)
             mylist2.Add(Nothing)
-            mylist2.Add(my定义标签.指定报表)
         End If
 
-        For ii = 0 To DataGridView1.Rows.Count - 1
-            mylist2.Add(DataGridView1.Item("参数名", ii).Value.ToString)
-            mylist2.Add(DataGridView1.Item("值", ii).Value.ToString)
-          
-        Next
+        If my定义标签.转到报表 Then
+            mylist2.Add(my定义标签.指定报表)
+            For ii = 0 To DataGridView1.Rows.Count - 1
+                mylist2.Add(DataGridView1.Item("参数名", ii).Value.ToString)
+                mylist2.Add(DataGridView1.Item("值", ii).Value.ToString)
+
+            Next
+        End If
         ' Setting DialogResult closes the modal dialog, so the caller reads object1 only after OK.
         object1 = mylist2
         Me.DialogResult = Windows.Forms.DialogResult.OK
