@@ -109,14 +109,14 @@ Public Class fmTableix_filter
         object1.clear()
         list1 = New List(Of Object)
         For i As Integer = 0 To DataGridView1.Rows.Count - 1
-            list1.Clear()
+            list1 = New List(Of Object)
             list1.Add(DataGridView1.Item(0, i).Value.ToString())
+            list1.Add(DataGridView1.Item(1, i).Value.ToString())
             list1.Add(DataGridView1.Item(2, i).Value.ToString())
             list1.Add(DataGridView1.Item(3, i).Value.ToString())
             list1.Add(Nothing)
             list1.Add(DataGridView1.Item(4, i).Value.ToString())
             list1.Add(Nothing)
-            list1.Add(DataGridView1.Item(6, i).Value.ToString())
             Me.object1.add(list1)
         Next
     End Sub
@@ -213,7 +213,7 @@ Public Class fmTableix_filter
         Dim expressions As String = ""
         For i As Integer = 0 To rptfileds.Count - 1
             ' Only fields of this form's dataset are offered. If there are none, the global
-            ' expression list keeps its earlier value.
+            ' expression list is cleared.
             If rptfileds.Item(i).item(0).item(1) = datasetname1 Then
                 For t As Integer = 0 To (rptfileds.Item(i).item(1).count - 1)
                     cbexpress.Items.Add("=Fields!" + rptfileds.Item(i).item(1).item(t).item(0) + ".Value")
@@ -227,6 +227,8 @@ Public Class fmTableix_filter
             ' Drops the trailing comma so Split yields no empty last entry.
             expressions = expressions.Substring(0, expressions.Length - 1)
             GlobalClass._筛选器_表达式 = Split(expressions, ",")
+        Else
+            GlobalClass._筛选器_表达式 = New String() {}
         End If
 
         ' Keep Between first, because confirm checks SelectedIndex = 0 to decide whether to write
