@@ -111,10 +111,12 @@ Public Class ucCharB
             End If
 
         Next
-        ' With no matching fields, GlobalClass._图表值区域_值 keeps its previous value.
+        ' With no matching fields, GlobalClass._图表值区域_值 is cleared.
         If minname.Length > 0 Then
             minname = minname.Substring(0, minname.Length - 1)
             GlobalClass._图表值区域_值 = Split(minname, ",")
+        Else
+            GlobalClass._图表值区域_值 = New String() {}
         End If
 
     End Sub
@@ -173,7 +175,9 @@ Public Class ucCharB
     End Sub
 
     Private Sub ToolStripButton1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButton1.Click
-        DT = DataGridView1.DataSource
+        If DataGridView1.Rows.Count > 0 Then
+            DT = DataGridView1.DataSource
+        End If
 
         DT.Rows.Add()
         Me.my图表值区域.参数名 = ""
@@ -234,8 +238,8 @@ Public Class ucCharB
 
         ob.Clear()
         ob.Add(Me.my图表值区域.名称)
-        ob.Add(Me.my图表值区域.提示)
         ob.Add(Me.my图表值区域.表达式)
+        ob.Add(Me.my图表值区域.提示)
         ob.Add(Me.my图表值区域.图例名称)
         ob.Add(ls)
     End Sub
