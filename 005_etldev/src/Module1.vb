@@ -306,6 +306,7 @@ Module Module1
             rst1 = conn.Execute(sql)
             While Not rst1.EOF
                 stime = Now
+                Dim projstime As DateTime = stime
                 errcode1 = errcode1 & "解决方案：" & rst1.Fields("fname").Value & ",开始时间:" & stime & vbCrLf
                 errcode = ""
                 ' Only enabled themes of this project run, in forder order.
@@ -348,7 +349,7 @@ Module Module1
                     rst.MoveNext()
                 End While
                 etime = Now
-                diff = DateDiff(DateInterval.Second, stime, etime)
+                diff = DateDiff(DateInterval.Second, projstime, etime)
                 hdiff = Int(diff / 3600)
                 mdiff = Int((diff - hdiff * 3600) / 60)
                 sdiff = diff - hdiff * 3600 - mdiff * 60
