@@ -25,7 +25,7 @@ Module Mmodiasp
                 linedata = root.Path & "\" & allfiles.name
                 '把连接字符串替换掉。
                 textfile = fs.OpenTextFile(linedata, 1)
-                str = textfile.ReadAll
+                If textfile.AtEndOfStream Then str = "" Else str = textfile.ReadAll
                 ' Replace compares case-sensitively here, so values that differ only in case are
                 ' left as they are.
                 str = Replace(str, "=local", "=" & asserver)
@@ -56,9 +56,9 @@ Module Mmodiasp
                 linedata = root.Path & "\" & allfiles.name
                 textfile = fs.OpenTextFile(linedata, 1)
                 str = textfile.ReadAll
-                ' This replaces every "Password=" in the file, not only the empty ones.
+                ' This replaces only the empty "Password=;" entries in the file.
                 If InStr(str, "Password=;") <> 0 Then
-                    str = Replace(str, "Password=", "Password=" & destuserpass)
+                    str = Replace(str, "Password=;", "Password=" & destuserpass & ";")
                 End If
                 If InStr(str, "Password=PASSWORD_PLACEHOLDER;") <> 0 Then
                     str = Replace(str, "Password=PASSWORD_PLACEHOLDER", "Password=" & destuserpass)
@@ -140,7 +140,7 @@ Module Mmodiasp
                     '把连接字符串替换掉。
                     linedata = f1.path & "\" & allfiles.name
                     textfile = fs.OpenTextFile(linedata, 1)
-                    str = textfile.ReadAll
+                    If textfile.AtEndOfStream Then str = "" Else str = textfile.ReadAll
                     str = Replace(str, "=local", "=" & asserver)
                     str = Replace(str, "=devpc.example", "=" & asserver)
                     str = Replace(str, "=devsrv.example", "=" & asserver)
@@ -209,7 +209,7 @@ Module Mmodiasp
                 If allfiles.name = "budgetsel.aspx" Then
                     linedata = f1.path & "\" & allfiles.name
                     textfile = fs.OpenTextFile(linedata, 1)
-                    str = textfile.ReadAll
+                    If textfile.AtEndOfStream Then str = "" Else str = textfile.ReadAll
                     str = Replace(str, "=http://devsrv1.example;", "=http://" & asserver & ";")
                     str = Replace(str, "Initial Catalog=" & b_olapname & ";", "Initial Catalog=" & olapname & ";")
                     textfile.Close()
