@@ -20,6 +20,7 @@ Public Class Part006IisUpdateTests
         page("Powerbi/train/t.htm", "train")
         page("Powerbi2005/powerbi_default/default.inc", "<a href=""http://devserver.example/bi"">")
         page("Powerbi2005/powerbi_default/connvb.asp", "old")
+        page("Powerbi2005/powerbi_default/outlookbar.htm", "Password=;X;Password=YOUR_PASSWORD;")
         page("Powerbi2005/powerbi_default/rpt/r.aspx", "Data Source=devpc.example;Provider=MSOLAP.3;Initial Catalog=bramelin_uf_u8")
         page("Powerbi2005/powerbi_default/rpt/budget/connvb.aspx", "old")
         page("Powerbi2005/powerbi_default/rpt/budget/budgetsel.aspx", "url=http://devsrv1.example;")
@@ -49,6 +50,7 @@ Public Class Part006IisUpdateTests
         Assert.Equal("<a href=""http://iis1/bi"">", File.ReadAllText(Path.Combine(pages, "default.inc")))
         Assert.Contains("User ID=sa;Password=dp;Initial Catalog=bramelin_u8_dw;Data Source=127.0.0.1", File.ReadAllText(Path.Combine(pages, "connvb.asp")))
         Assert.Equal("Data Source=as1;Provider=MSOLAP.4;Initial Catalog=olap1", File.ReadAllText(Path.Combine(pages, "rpt", "r.aspx")))
+        Assert.Equal("Password=dp;X;Password=dp;", File.ReadAllText(Path.Combine(pages, "outlookbar.htm")))
         ' a folder two levels down lands inside rpt and is patched with it
         Assert.Contains("connstr As String = ""server=127.0.0.1;database=bramelin_u8_dw;uid=sa;pwd=dp""", File.ReadAllText(Path.Combine(pages, "rpt", "budget", "connvb.aspx")))
         Assert.Equal("url=http://as1;", File.ReadAllText(Path.Combine(pages, "rpt", "budget", "budgetsel.aspx")))

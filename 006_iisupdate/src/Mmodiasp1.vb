@@ -58,7 +58,7 @@ Module Mmodiasp1
                 msgg = fs.OpenTextFile(flogfile, 1)
                 tmps = msgg.ReadAll
                 If InStr(tmps, "Password=;") <> 0 Then
-                    tmps = Replace(tmps, "Password=", "Password=" & destuserpass)
+                    tmps = Replace(tmps, "Password=;", "Password=" & destuserpass & ";")
                 End If
 
                 If InStr(tmps, "Password=YOUR_PASSWORD;") <> 0 Then
