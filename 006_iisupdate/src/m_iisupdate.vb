@@ -212,7 +212,11 @@ Module M_iisupdate
             TipMsg(e.Message.ToString, Tips.提示)
             Exit Sub
         Finally
+            If Not rst Is Nothing Then
+                If rst.State = ADODB.ObjectStateEnum.adStateOpen Then rst.Close()
+            End If
             rst = Nothing
+            If objconn.State = ADODB.ObjectStateEnum.adStateOpen Then objconn.Close()
             objconn = Nothing
         End Try
     End Sub
