@@ -127,6 +127,7 @@ Module mpublic1
 
             Exit Function
         Finally
+            If conn.State <> ObjectStateEnum.adStateClosed Then conn.Close()
             conn = Nothing
         End Try
     End Function
@@ -160,6 +161,7 @@ Module mpublic1
 
             Exit Function
         Finally
+            If conn.State <> ObjectStateEnum.adStateClosed Then conn.Close()
             conn = Nothing
         End Try
     End Function
@@ -374,6 +376,7 @@ Module mpublic1
             Return False
         Finally
             rs1 = Nothing
+            If conn1 IsNot Nothing AndAlso conn1.State <> ObjectStateEnum.adStateClosed Then conn1.Close()
             conn1 = Nothing
         End Try
     End Function
@@ -425,7 +428,9 @@ Module mpublic1
             TipMsg("连接错误: " + ex.Message.ToString)
             Return False
         Finally
+            If rs1 IsNot Nothing AndAlso rs1.State <> ObjectStateEnum.adStateClosed Then rs1.Close()
             rs1 = Nothing
+            If conn1.State <> ObjectStateEnum.adStateClosed Then conn1.Close()
             conn1 = Nothing
         End Try
     End Function
@@ -460,7 +465,9 @@ Module mpublic1
             TipMsg("连接错误: " + ex.Message.ToString)
             Return False
         Finally
+            If rs1 IsNot Nothing AndAlso rs1.State <> ObjectStateEnum.adStateClosed Then rs1.Close()
             rs1 = Nothing
+            If conn1.State <> ObjectStateEnum.adStateClosed Then conn1.Close()
             conn1 = Nothing
         End Try
     End Function
@@ -496,7 +503,9 @@ Module mpublic1
             TipMsg("连接错误: " + ex.Message.ToString)
             Return False
         Finally
+            If rs1 IsNot Nothing AndAlso rs1.State <> ObjectStateEnum.adStateClosed Then rs1.Close()
             rs1 = Nothing
+            If conn1.State <> ObjectStateEnum.adStateClosed Then conn1.Close()
             conn1 = Nothing
         End Try
     End Function
