@@ -8,9 +8,10 @@ Public Class DTSXEditor
     Public Overrides Function EditValue(ByVal context As System.ComponentModel.ITypeDescriptorContext, ByVal provider As System.IServiceProvider, ByVal value As Object) As Object
 
         Dim dd As PowerBIDev.GenerationDTSX = New PowerBIDev.GenerationDTSX()
-        ' The dialog instance is reused, so Cancel returns the last chosen folder, or an empty
-        ' string before any choice.
-        MyFolderBrowserDialog.ShowDialog()
+        ' The dialog instance is reused; Cancel keeps the existing value.
+        If MyFolderBrowserDialog.ShowDialog() <> System.Windows.Forms.DialogResult.OK Then
+            Return value
+        End If
         dd.生成路径 = MyFolderBrowserDialog.SelectedPath
         Return dd.生成路径
     End Function
