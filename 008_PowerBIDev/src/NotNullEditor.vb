@@ -16,10 +16,14 @@ Public Class NotNullEditor
 
 
         frm.StartPosition = Windows.Forms.FormStartPosition.CenterScreen
-        frm.ShowDialog()
+        Try
+            frm.ShowDialog()
 
-        ' Result is returned however the dialog was closed.
-        Return frm.Result
+            ' Result is returned however the dialog was closed.
+            Return frm.Result
+        Finally
+            frm.Dispose()
+        End Try
     End Function 'EditValue
 
     Public Overrides Function GetEditStyle(ByVal context As System.ComponentModel.ITypeDescriptorContext) As System.Drawing.Design.UITypeEditorEditStyle
