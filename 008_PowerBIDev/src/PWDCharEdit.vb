@@ -19,7 +19,9 @@ Public Class PWDCharEdit
         dd.StartPosition = Windows.Forms.FormStartPosition.CenterScreen
         dd.ShowDialog()
 
-        Return dd.Result
+        Dim edited As Object = dd.Result
+        dd.Dispose()
+        Return edited
     End Function 'EditValue
 
     Public Overrides Function GetEditStyle(ByVal context As System.ComponentModel.ITypeDescriptorContext) As System.Drawing.Design.UITypeEditorEditStyle
