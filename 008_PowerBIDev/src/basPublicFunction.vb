@@ -195,11 +195,13 @@ Module basPublicFunction
         If i = 0 Then Return oLev
 
         For Each oMemberTmp As Microsoft.AnalysisServices.AdomdClient.Member In oLev.GetMembers
-            i = i - 1
-            If i = 0 Then Return oMemberTmp
-            oMember = oMemberTmp
-            Exit For
+            If oMemberTmp.Name = s(i) OrElse oMemberTmp.UniqueName = s(i) Then
+                oMember = oMemberTmp
+                Exit For
+            End If
         Next
+        i = i - 1
+        If i = 0 Then Return oMember
 
         While Not i = 0
             For Each oChild As Microsoft.AnalysisServices.AdomdClient.Member In oMember.GetChildren
