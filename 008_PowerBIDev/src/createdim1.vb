@@ -144,7 +144,7 @@ Public Class createdim1
         TextBox1.Enabled = True
     End Sub
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
-        If ComboBox1.Text = "" Then
+        If TextBox1.Text.Trim = "" Then
             pub.TipMsg("请正确设置维度名称！", pub.Tips.错误)
             Exit Sub
         ElseIf ComboBox2.Text = "" Then
