@@ -83,6 +83,7 @@ Public Class createtimedim1
 
             If Not cb Is Nothing Then
 
+                RemoveHandler cb.LostFocus, AddressOf ComboBox_LostFocus
                 AddHandler cb.LostFocus, AddressOf ComboBox_LostFocus
             End If
         End If
@@ -204,7 +205,7 @@ Public Class createtimedim1
             stepto = "end"
 
         Else
-            stepto = "next"
+            stepto = "cancel"
             ' The fiscal script is rebuilt from scratch on this step.
             dimsql2 = ""
             Button1.Text = "完  成"
