@@ -4,7 +4,7 @@ Public Class fmLogin
     Dim myfrmmain As frmmain = New frmmain
     Private Sub fmLogin_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         '默认填充服务器名称和数据仓库名称
-        txt_ServerName.Text = System.Environment.GetEnvironmentVariable("Logonserver").ToString().TrimStart("\"c)
+        txt_ServerName.Text = If(System.Environment.GetEnvironmentVariable("Logonserver"), "").TrimStart("\"c)
         erpbrand = readxml("appsetting.xml", "basesetting", "erpbrand") '2015.9.2  
         ' If the returned setting contains this text, the whole application ends here.
         If InStr(erpbrand, "未能找到文件") <> 0 Then TipMsg(erpbrand & "请与软件供应商联系！", Tips.提示) : End
@@ -24,7 +24,9 @@ Public Class fmLogin
 
     Private Sub btn_Connection_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_Connection.Click
         Try
-            conndw = "Data Source=" & txt_ServerName.Text & ";Initial Catalog=" & txt_DataBaseName.Text & ";Provider=SQLOLEDB.1;User ID=" & txt_UserName.Text & ";Password=" & txt_PWD.Text & ";Persist Security Info=false;"
+            ' Only a password holding ; or a quote is quoted: conndw is stored in t_connstr, whose
+            ' readers (getuser_pass) take the password as written.
+            conndw = "Data Source=" & txt_ServerName.Text & ";Initial Catalog=" & txt_DataBaseName.Text & ";Provider=SQLOLEDB.1;User ID=" & txt_UserName.Text & ";Password=" & If(txt_PWD.Text.IndexOfAny(";""'".ToCharArray()) < 0, txt_PWD.Text, """" & txt_PWD.Text.Replace("""", """""") & """") & ";Persist Security Info=false;"
             ' Cuts the Provider part out of conndw. For example, "Data Source=S;Initial
             ' Catalog=D;Provider=SQLOLEDB.1;User ID=u;…" becomes "Data Source=S;Initial
             ' Catalog=D;User ID=u;…".
