@@ -132,6 +132,12 @@ Public Class Part008UsersReportsTests
                 f.username.Text = "u1"
                 Run(f, "b5_Click")
                 Assert.Equal("0", w.Value("select count(*) from t_user where username='u1'"))
+                ' added without rights, u1 leaves another user's rights whole
+                w.Run("update menu set fright=';xu1;' where fmenuid=2")
+                f.username.Text = "u1"
+                f.TreeView1.Nodes(0).Nodes("1 ID").Checked = False
+                Run(f, "b4_Click")
+                Assert.Equal(";xu1;", w.Value("select fright from menu where fmenuid=2"))
                 f.username.Text = "admin"
                 Run(f, "b5_Click")
                 Assert.Contains("不允许删除系统管理员用户！", m.All)

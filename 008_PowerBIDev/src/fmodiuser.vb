@@ -49,7 +49,7 @@ Public Class fmodiuser
             Me.TreeView1.Nodes.Add(mm1)
 
             Dim aa As String
-            aa = "select fmenuname as fname,fmenuid as fitemid,case when CHARINDEX(';" + Replace(username.Text, "'", "''") + ";', fright)<>0 then 1 else 0 end as fenable,case when flevel=3 then 1 else 0 end as fdetail  from menu  order by fmenuid"
+            aa = "select fmenuname as fname,fmenuid as fitemid,case when CHARINDEX(';" + Replace(username.Text, "'", "''") + ";', fright)<>0 then 1 else 0 end as fenable,case when flevel=3 then 1 else 0 end as fdetail  from menu where fprojid=" & projid & " order by fmenuid"
             total = 0
             showtvw(0, mm1, aa, True)
             Frame1.Enabled = True
@@ -121,6 +121,8 @@ Public Class fmodiuser
         Catch ex As Exception
             TipMsg(ex.Message.ToString, Tips.提示)
         Finally
+            If rs1 IsNot Nothing AndAlso rs1.State <> ObjectStateEnum.adStateClosed Then rs1.Close()
+            If conn1.State <> ObjectStateEnum.adStateClosed Then conn1.Close()
             rs1 = Nothing
             conn1 = Nothing
         End Try
@@ -170,6 +172,8 @@ Public Class fmodiuser
         Catch ex As Exception
             TipMsg(ex.Message.ToString, Tips.提示)
         Finally
+            If rs1 IsNot Nothing AndAlso rs1.State <> ObjectStateEnum.adStateClosed Then rs1.Close()
+            If conn1.State <> ObjectStateEnum.adStateClosed Then conn1.Close()
             rs1 = Nothing
             conn1 = Nothing
         End Try
@@ -408,7 +412,7 @@ Public Class fmodiuser
             i = "select fright from menu where fmenuid='" & getArrValue(v_menuid, node.Name, total) & "'"
             Dim rgt As String
             rgt = getsqlvalue(i, connsource, "string")
-            rgt = Replace(rgt, username.Text & ";", "", 1)
+            rgt = Replace(rgt, ";" & username.Text & ";", ";", 1)
             If node.Checked = True Then
                 If rgt = "" Then
                     rgt = ";" & username.Text & ";"
@@ -444,7 +448,7 @@ Public Class fmodiuser
             Else
                 t = TipMsg("你确认要删除用户名为：" & username.Text & "的用户吗？", Tips.询问1)
                 If t = 1 Then
-                    s = "delete from t_user where username='" & Replace(username.Text, "'", "''") & "'"
+                    s = "delete from t_user where username='" & Replace(username.Text, "'", "''") & "' and fprojid=" & projid
                     executeSQLbyTran1(s, connsource)
                     TipMsg("删除用户成功！", Tips.提示)
                 End If
