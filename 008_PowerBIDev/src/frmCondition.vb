@@ -24,23 +24,24 @@ Public Class frmCondition
         Dim rs2 As New ADODB.Recordset
         rs2 = cn2.Execute("select meacfilter from reportitem where item_id=" & ItemID)
         CMR = rs2.Fields("meacfilter").Value.ToString.Trim()
+        rs2.Close()
+        cn2.Close()
         If CMR <> "" Then
             CMR = CMR.TrimStart
             If CMR.StartsWith("AND ") Then CMR = CMR.Substring(3)
             If CMR.StartsWith("OR ") Then CMR = CMR.Substring(2)
             CMR = CMR.TrimStart
             BreakStr(CMR)
-        Else
-            If MeasureItem <> "" Then
-                For Each s As String In MeasureItem.Split(",")
-                    cboBasicMeacLeftValue.Items.Add(s)
-                Next
-            End If
-            If DimensionItem <> "" Then
-                For Each s As String In DimensionItem.Split(",")
-                    cbbMeasure.Items.Add(s)
-                Next
-            End If
+        End If
+        If MeasureItem <> "" Then
+            For Each s As String In MeasureItem.Split(",")
+                cboBasicMeacLeftValue.Items.Add(s)
+            Next
+        End If
+        If DimensionItem <> "" Then
+            For Each s As String In DimensionItem.Split(",")
+                cbbMeasure.Items.Add(s)
+            Next
         End If
         cboBasicMeacLeftValue.Text = ""
         cbbMeasure.Enabled = False
@@ -60,25 +61,25 @@ Public Class frmCondition
                 If listBasicMeac.Items.Count > 0 Then
                     listBasicMeac.Items.Add(NextStr)
                 End If
-                If InStr(Str, "OR") <> 0 And InStr(Str, "AND") = 0 Then
-                    ForeStr = Strings.Left(Str, InStr(Str, "OR") - 1)
+                If InStr(Str, " OR ") <> 0 And InStr(Str, " AND ") = 0 Then
+                    ForeStr = Strings.Left(Str, InStr(Str, " OR ") - 1)
                     NextStr = "OR"
-                    Str = Trim(Strings.Right(Str, Len(Str) - InStr(Str, "OR") - 1))
+                    Str = Trim(Strings.Right(Str, Len(Str) - InStr(Str, " OR ") - 3))
                 End If
                 If InStr(Str, " OR ") = 0 And InStr(Str, " AND ") <> 0 Then
-                    ForeStr = Strings.Left(Str, InStr(Str, "AND") - 1)
+                    ForeStr = Strings.Left(Str, InStr(Str, " AND ") - 1)
                     NextStr = "AND"
-                    Str = Trim(Strings.Right(Str, Len(Str) - InStr(Str, "AND") - 2))
+                    Str = Trim(Strings.Right(Str, Len(Str) - InStr(Str, " AND ") - 4))
                 End If
                 If InStr(Str, " OR ") <> 0 And InStr(Str, " AND ") <> 0 Then
-                    If InStr(Str, "OR") > InStr(Str, "AND") Then '先有And就怕And的
-                        ForeStr = Strings.Left(Str, InStr(Str, "AND") - 1)
+                    If InStr(Str, " OR ") > InStr(Str, " AND ") Then '先有And就怕And的
+                        ForeStr = Strings.Left(Str, InStr(Str, " AND ") - 1)
                         NextStr = "AND"
-                        Str = Trim(Strings.Right(Str, Len(Str) - InStr(Str, "AND") - 2))
+                        Str = Trim(Strings.Right(Str, Len(Str) - InStr(Str, " AND ") - 4))
                     Else
-                        ForeStr = Strings.Left(Str, InStr(Str, "OR") - 1)
+                        ForeStr = Strings.Left(Str, InStr(Str, " OR ") - 1)
                         NextStr = "OR"
-                        Str = Trim(Strings.Right(Str, Len(Str) - InStr(Str, "OR") - 1))
+                        Str = Trim(Strings.Right(Str, Len(Str) - InStr(Str, " OR ") - 3))
                     End If
                 End If
                 If listBasicMeac.Items.Count = 0 Then
@@ -157,7 +158,10 @@ Public Class frmCondition
         If listBasicMeac.SelectedIndex = 0 And listBasicMeac.Items.Count > 1 Then
             '将原先第二行的内容暂存起来
             TmpStr = listBasicMeac.Items.Item(1).ToString
-            TmpStr = TmpStr.Replace("AND", "").Replace("OR", "").Trim
+            TmpStr = TmpStr.TrimStart
+            If TmpStr.StartsWith("AND ") Then TmpStr = TmpStr.Substring(3)
+            If TmpStr.StartsWith("OR ") Then TmpStr = TmpStr.Substring(2)
+            TmpStr = TmpStr.Trim
             listBasicMeac.Items.Remove(listBasicMeac.Items.Item(1))
             listBasicMeac.Items.Insert(1, TmpStr)
         End If
@@ -186,8 +190,11 @@ Public Class frmCondition
         cn.Open(reportconnstr)
         InsertSql = "update reportitem set meacfilter='" & MyLimit.Replace("'", "''") & "'where item_id=" & ItemID
 
-        cn.Execute(InsertSql)
-        cn.Close()
+        Try
+            cn.Execute(InsertSql)
+        Finally
+            cn.Close()
+        End Try
         TipMsg("保存成功！", Tips.提示)
         Me.Close()
 
@@ -200,8 +207,11 @@ Public Class frmCondition
         cn = New ADODB.Connection
         cn.Open(reportconnstr)
         DelSql = "update reportitem set meacfilter='' where item_id=" & ItemID
-        cn.Execute(DelSql)
-        cn.Close()
+        Try
+            cn.Execute(DelSql)
+        Finally
+            cn.Close()
+        End Try
         listBasicMeac.Items.Clear()
         cboBasicMeacLeftValue.Text = ""
         cbbMeasure.Text = ""
