@@ -102,8 +102,9 @@ Public Class frmUserPara
             ' Added rows get new ids from the database, not from the grid.
             changtable = DTPara.GetChanges(DataRowState.Added)
             If Not IsNothing(changtable) Then
-                For i = 0 To changtable.Rows.Count - 1
-                    Call AddNewPara(ConnClient, changtable.Rows(i)("标题").ToString, changtable.Rows(i)("关键字").ToString)
+                For Each addedRow As DataRow In DTPara.Select("", "", DataViewRowState.Added)
+                    Call AddNewPara(ConnClient, addedRow("标题").ToString, addedRow("关键字").ToString)
+                    addedRow("fitemid") = ConnClient.Execute("select max(fitemid) from userkeyword").Fields(0).Value
                 Next
             End If
 
@@ -151,6 +152,7 @@ Public Class frmUserPara
             Select Case result
                 Case MsgBoxResult.Yes
                     Call ToolStripMenuItem保存_Click(Nothing, Nothing)
+                    If Not IsNothing(DTPara.GetChanges()) Then Exit Sub
                 Case MsgBoxResult.No
                     Me.Close()
                 Case MsgBoxResult.Cancel
