@@ -96,6 +96,7 @@ Partial Public Class frmmain
             ' Requires at least two items in the list.
             ComboBox14.SelectedIndex = 1
             my任务属性.SQL来源 = ComboBox14.Text
+            ComboBox14.Enabled = True
             myReadOnlyPropertyGridProperties.SetPropertyReadOnly(my任务属性, "SQL来源", False)
             myReadOnlyPropertyGridProperties.SetPropertyVisibility(my任务属性, "数据源", True)
             strsql = "select b.fid,b.fname from t_themeconnstr a join t_connstr b on a.fconnid=b.fid where b.ftype in (2,3) and a.fthemeid=" & themeid
@@ -111,7 +112,9 @@ Partial Public Class frmmain
             strsql = "select b.fname from t_taskvar a join t_variables b on a.fvarid=b.fid where a.ftaskid=" & taskid
             oRs = oconnection.Execute(strsql)
             Do While oRs.EOF = False
-                CheckedListBox1.SetItemChecked(CheckedListBox1.FindString(oRs.Fields("fname").Value), True)
+                If CheckedListBox1.FindString(oRs.Fields("fname").Value) >= 0 Then
+                    CheckedListBox1.SetItemChecked(CheckedListBox1.FindString(oRs.Fields("fname").Value), True)
+                End If
                 oRs.MoveNext()
             Loop
             myReadOnlyPropertyGridProperties.SetPropertyVisibility(my任务属性, "目的", False)
@@ -151,6 +154,7 @@ Partial Public Class frmmain
         End If
         ' Assigned after all visibility and read-only changes above.
         PropertyGrid26.SelectedObject = my任务属性
+        oconnection.Close()
     End Sub
     Private Sub CheckedListBox1_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles CheckedListBox1.SelectedIndexChanged
         ' Empty Text means no item is selected, so there is nothing to validate.
@@ -218,7 +222,9 @@ Partial Public Class frmmain
         ' targeted.
         If taskid = 0 Then
             str0 = "它会删除当前数据转换主题的所有任务信息，继续吗？"
-            strsql = "delete from t_task where fthemeid=" & themeid
+            strsql = "delete from t_taskvar where ftaskid in (select fid from t_task where fthemeid=" & themeid & ")"
+            strsql = strsql & ChrW(2)
+            strsql = strsql & " delete from t_task where fthemeid=" & themeid
         Else
             str0 = "它会删除当前任务信息，继续吗？"
             strsql = "delete from t_taskvar where ftaskid=" & taskid
@@ -307,7 +313,7 @@ Partial Public Class frmmain
             ' task at or above that order is pushed up by one instead. Example: both at 3, the
             ' others become 4 and up while this task stays at 3 and now sorts first.
             If flag0 = flag2 Then
-                strsql = "update t_task set forder=forder+1 where forder>=" & flag2 & " and fid<>" & flag1
+                strsql = "update t_task set forder=forder+1 where forder>=" & flag2 & " and fid<>" & flag1 & " and fthemeid=" & themeid
             Else
                 ' Plain swap of the two orders. Example: this task at 4 and the previous at 3
                 ' become 3 and 4.
@@ -351,7 +357,7 @@ Partial Public Class frmmain
             d2 = searchnode(tvwmenu.SelectedNode.Parent, flag3.ToString, "")
             flag3 = d2.Name
             flag0 = d2.Tag
-            strsql = strsql & " update t_task set forder=" & flag0 - 1 & ",fisafterdataflow=1 where fid=" & flag1
+            strsql = " update t_task set forder=" & flag0 - 1 & ",fisafterdataflow=1 where fid=" & flag1
         Else
             flag3 = d2.Name
             flag0 = d2.Tag
@@ -440,6 +446,7 @@ Partial Public Class frmmain
                 End If
             End If
         End If
+        oconnection.Close()
     End Sub
     ''' <summary>
     ''' Unchecks every item but keeps the items. An empty list gives j2 = -1, so the loop doesn't
@@ -486,6 +493,8 @@ Partial Public Class frmmain
             oRs.MoveNext()
         Loop
         mylistbox.EndUpdate()
+        oRs.Close()
+        oconnection.Close()
         oconnection = Nothing
     End Sub
 
