@@ -160,6 +160,7 @@ Partial Public Class frmmain
             Exit Sub
         End If
         cmd.Open(conndw)
+        Try
         mycmd = cmd.Execute(strsql)
         ' With no matching dimension the method returns without refreshing the tree.
         If mycmd.EOF Then Exit Sub
@@ -190,6 +191,10 @@ Partial Public Class frmmain
             tvwmenu.SelectedNode = tvwmenu.SelectedNode.Parent
         End If
         refreshtvwmenu(tvwmenu.SelectedNode)
+        Finally
+            If mycmd.State <> ADODB.ObjectStateEnum.adStateClosed Then mycmd.Close()
+            cmd.Close()
+        End Try
     End Sub
 
     Private Sub TabPage维度设计_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles TabPage维度设计.Enter
@@ -295,6 +300,8 @@ Partial Public Class frmmain
             initcombobox1(strsql, "fname", "fid", Me.ComboBox24)
             myReadOnlyPropertyGridProperties.SetPropertyReadOnly(my维度基本信息, "来源视图", False)
         End If
+        myrs.Close()
+        conn.Close()
 
 
         Me.PropertyGrid9.SelectedObject = my维度基本信息
@@ -327,6 +334,8 @@ Partial Public Class frmmain
             my层次结构信息.英文名称 = myrecordset.Fields("fname_e").Value
             my层次结构信息.说明 = myrecordset.Fields("fdesc").Value
         End If
+        myrecordset.Close()
+        cmd.Close()
         Me.PropertyGrid11.Refresh()
 
 
