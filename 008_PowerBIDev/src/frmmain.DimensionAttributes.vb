@@ -55,6 +55,8 @@ Partial Public Class frmmain
             rs.MoveNext()
         Loop
         mylistbox.EndUpdate()
+        rs.Close()
+        myconn.Close()
         myconn = Nothing
     End Sub
 
@@ -143,8 +145,11 @@ Partial Public Class frmmain
             my维度属性信息.非叶结点显示 = rs.Fields("fnonleafvisible").Value
 
             PropertyGrid10.Refresh()
+            rs1.Close()
 
         End If
+        rs.Close()
+        cn.Close()
 
     End Sub
 
@@ -195,6 +200,8 @@ Partial Public Class frmmain
             PropertyGrid12.Refresh()
             PropertyGrid12.Enabled = True
         End If
+        rs.Close()
+        cn.Close()
 
     End Sub
 
