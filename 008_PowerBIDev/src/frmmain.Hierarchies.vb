@@ -31,15 +31,22 @@ Partial Public Class frmmain
 
 
 
-        ' The new fid is read back by the fixed name and dimid, and the level inserts below attach
-        ' to whatever row this returns.
-        strsql = "select fid from t_dimhier where fname='新层次结构' and fdimid=" & dimid
+        ' The new fid is read back as the highest fid with the fixed name and dimid, and the level
+        ' inserts below attach to the row this returns.
+        strsql = "select max(fid) from t_dimhier where fname='新层次结构' and fdimid=" & dimid
         dimhierid = getsqlvalue(strsql, conndw, "integer")
 
 
         strsql = "select fid,fname from t_dimhier where fdimid=" & dimid
         initcombobox1(strsql, "fname", "fid", ComboBox24)
-        ComboBox24.SelectedIndex = ComboBox24.FindString("新层次结构")
+        ' The new row is selected by its fid, because ComboBox24_SelectedIndexChanged sets
+        ' dimhierid from the selected row.
+        For i As Integer = 0 To ComboBox24.Items.Count - 1
+            If CType(ComboBox24.Items(i), DataRowView)("fid") = dimhierid Then
+                ComboBox24.SelectedIndex = i
+                Exit For
+            End If
+        Next
 
 
         Dim myenum As IEnumerator = Me.ListView2.SelectedItems.GetEnumerator()
@@ -202,11 +209,12 @@ Partial Public Class frmmain
     ''' </summary>
     Private Sub menu下移层次级别_click(ByVal sender As Object, ByVal e As System.EventArgs)
         Dim item As ListViewItem
-        ' Indexes, orders and level ids are Short, so these values must stay within -32768..32767.
+        ' Indexes and orders are Short, so these values must stay within -32768..32767. Level ids
+        ' are Integer.
         Dim index As Short
-        Dim nextindex As Short
+        Dim nextindex As Integer
         Dim norder, nextorder As Short
-        Dim levelid As Short
+        Dim levelid As Integer
 
 
         item = ListView3.SelectedItems.Item(0)
@@ -255,9 +263,9 @@ Partial Public Class frmmain
     Private Sub menu上移层次级别_click(ByVal sender As Object, ByVal e As System.EventArgs)
         Dim item As ListViewItem
         Dim index As Short
-        Dim nextindex As Short
+        Dim nextindex As Integer
         Dim norder, nextorder As Short
-        Dim levelid As Short
+        Dim levelid As Integer
 
 
         item = ListView3.SelectedItems.Item(0)
@@ -368,7 +376,7 @@ Partial Public Class frmmain
     Private Sub ListView2_DragDrop(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles ListView2.DragDrop
         ' Only a drag from the source-table list, whose header is "来源表[name]" (set when ListView6
         ' is filled), adds attributes.
-        If Sourcelistview.Columns.Item(0).Text.IndexOf("来源表[") < 0 Then
+        If Sourcelistview Is Nothing OrElse Sourcelistview.Columns.Item(0).Text.IndexOf("来源表[") < 0 Then
         Else
             menu添加到属性_click(Nothing, Nothing)
         End If
@@ -408,7 +416,7 @@ Partial Public Class frmmain
     Private Sub ListView3_DragDrop(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles ListView3.DragDrop
 
         ' Only a drag from the list headed 维度属性 becomes hierarchy levels.
-        If Sourcelistview.Columns.Item(0).Text = "维度属性" Then
+        If Sourcelistview IsNot Nothing AndAlso Sourcelistview.Columns.Item(0).Text = "维度属性" Then
         Else
             Exit Sub
         End If
@@ -443,6 +451,7 @@ Partial Public Class frmmain
 
         Dim g As Drawing.Graphics = Panel3.CreateGraphics()
         g.Clear(Color.White)
+        g.Dispose()
 
         ListView4.Items.Clear()
         ListView6.Items.Clear()
@@ -504,6 +513,9 @@ Partial Public Class frmmain
             ListView7.Enabled = False
         End If
 
+        myrs.Close()
+        conn.Close()
+
         PropertyGrid7.SelectedObject = my数据源视图信息
         PropertyGrid8.SelectedObject = my命名计算信息
         PropertyGrid8.Enabled = False
@@ -511,7 +523,7 @@ Partial Public Class frmmain
 
     End Sub
     Private Sub ListView6_DragDrop(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles ListView6.DragDrop
-        If Sourcelistview.Columns.Item(0).Text = "数据源视图表" Then
+        If Sourcelistview IsNot Nothing AndAlso Sourcelistview.Columns.Item(0).Text = "数据源视图表" Then
         Else
             Exit Sub
         End If
@@ -536,6 +548,7 @@ Partial Public Class frmmain
         Else
             Dim g As Drawing.Graphics = Panel3.CreateGraphics()
             g.Clear(Color.White)
+            g.Dispose()
             RichTextBox4.Text = ""
         End If
 
@@ -576,7 +589,7 @@ Partial Public Class frmmain
 
     Private Sub ListView4_DragDrop(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles ListView4.DragDrop
         ' Tables are added to the view only when dragged from the list headed 所有表.
-        If Sourcelistview.Columns.Item(0).Text <> "所有表" Then
+        If Sourcelistview Is Nothing OrElse Sourcelistview.Columns.Item(0).Text <> "所有表" Then
             Exit Sub
         End If
 
