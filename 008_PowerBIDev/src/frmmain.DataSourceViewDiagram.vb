@@ -13,7 +13,8 @@ Partial Public Class frmmain
         Dim ge As Graphics
         ' The header text tells which list the drag came from. Sourcelistview is set in the source
         ' list's MouseDown before DoDragDrop, which returns only after the drop, so it is still
-        ' set here.
+        ' set here. A drag from another program leaves it Nothing.
+        If Sourcelistview Is Nothing Then Exit Sub
         If Sourcelistview.Columns(0).Text = "数据源视图表" Then
             desttableid = CInt(ListView4.SelectedItems.Item(0).SubItems(1).Text)
             desttablename = ListView4.SelectedItems.Item(0).SubItems(0).Text
@@ -42,6 +43,7 @@ Partial Public Class frmmain
                 RichTextBox4.Text = ""
                 ge = Panel3.CreateGraphics()
                 ge.Clear(Color.White)
+                ge.Dispose()
 
             End If
         End If
@@ -77,6 +79,7 @@ Partial Public Class frmmain
         g1.Clear(Color.White)
 
         g1.DrawPath(Pens.Blue, myGraphicsPath)
+        g1.Dispose()
         Dim strcon As String
         Dim myConn As New ADODB.Connection()
         myConn.Open(conndw, "", "", -1)
@@ -101,10 +104,15 @@ Partial Public Class frmmain
             strcon = strcon & " and "
             myrs.MoveNext()
         Loop
+        myrs.Close()
+        myConn.Close()
         ' Each row adds " and " (five characters), and cutting four leaves one trailing space:
-        ' "A.x=B.y and " becomes "A.x=B.y ". This needs at least one joined row, because with no
-        ' rows the length would be negative.
-        RichTextBox4.Text = strcon.Substring(0, strcon.Length - 4)
+        ' "A.x=B.y and " becomes "A.x=B.y ". With no joined rows the text is left empty.
+        If strcon.Length >= 4 Then
+            RichTextBox4.Text = strcon.Substring(0, strcon.Length - 4)
+        Else
+            RichTextBox4.Text = ""
+        End If
 
     End Sub
 
@@ -116,7 +124,7 @@ Partial Public Class frmmain
 
     Private Sub ListView7_DragOver(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles ListView7.DragOver
         Dim displaytext As String
-        If Sourcelistview.Columns(0).Text.IndexOf("来源表[") >= 0 Then
+        If Sourcelistview IsNot Nothing AndAlso Sourcelistview.Columns(0).Text.IndexOf("来源表[") >= 0 Then
             Dim point1 As New Point(e.X, e.Y)
             ' DragEventArgs gives screen coordinates, so they are converted before hit-testing the
             ' items.
@@ -200,6 +208,8 @@ Partial Public Class frmmain
                 txt_ConditionsValue.Text = sqldecode1(myrs.Fields("fformula").Value, Chr(3)).Trim
                 ConditionsValue = sqldecode1(myrs.Fields("fformula").Value, Chr(3)).Trim
             End If
+            myrs.Close()
+            myConn.Close()
             ' This is set even when no t_dsvtablecalc row was found, so the grid then shows the
             ' new table with the old name and formula.
             my命名计算信息.来源表 = calctablename
@@ -453,6 +463,8 @@ Partial Public Class frmmain
             myOLAP数据库属性.说明 = ""
             myOLAP数据库属性.服务器名称 = ""
         End If
+        myrs.Close()
+        myconn.Close()
         PropertyGrid5.SelectedObject = myOLAP数据库属性
 
     End Sub
