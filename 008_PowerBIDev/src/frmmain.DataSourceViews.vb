@@ -26,6 +26,7 @@ Partial Public Class frmmain
         Dim rs1 As New ADODB.Recordset
         conn.Open(conndw)
         Dim V As Integer
+        Try
         ' With an OLAP selected, this removes only the t_olapdsv links between the OLAP and its
         ' views. The views and their tables stay, because that branch builds no other delete.
         If olapid <> 0 Then
@@ -99,6 +100,10 @@ Partial Public Class frmmain
             ' from the tree.
             Call refreshtvwmenu(tvwmenu.SelectedNode.Parent)
         End If
+        Finally
+            If rs1.State <> 0 Then rs1.Close()
+            conn.Close()
+        End Try
     End Sub
 
 
@@ -207,6 +212,7 @@ Partial Public Class frmmain
             Dim g1 As Graphics
             g1 = Panel3.CreateGraphics
             g1.Clear(Color.White)
+            g1.Dispose()
 
             '操纵richtextbox;
             RichTextBox4.Text = ""
@@ -233,6 +239,7 @@ Partial Public Class frmmain
             Dim g1 As Graphics
             g1 = Panel3.CreateGraphics
             g1.Clear(Color.White)
+            g1.Dispose()
             '操纵richtextbox;
             RichTextBox4.Text = ""
 
@@ -256,6 +263,7 @@ Partial Public Class frmmain
             Dim g1 As Graphics
             g1 = Panel3.CreateGraphics
             g1.Clear(Color.White)
+            g1.Dispose()
 
             '操纵richtextbox;
             RichTextBox4.Text = ""
@@ -407,7 +415,7 @@ Partial Public Class frmmain
             tableid = sqlexec.getsqlvalue(strsql, conndw, "integer")
             facttableid = tableid  '用来添加维度属性；
             strsql = "select distinct b.fname from t_cubemeasuregroup a join t_tables b on a.ftableid=b.fid where a.fcubeid=" & cubeid & " order by b.fname"
-            tablename = sqlexec.getsqlvalue(strsql, conndw, "integer")
+            tablename = sqlexec.getsqlvalue(strsql, conndw, "string")
 
 
             If showname = True Then
@@ -462,6 +470,9 @@ Partial Public Class frmmain
             ListView13.Enabled = False
             tvwcube1.Enabled = False
         End If
+
+        rs1.Close()
+        conn.Close()
 
         '如果使用了，将视图设置为只读；
         Call cubedsvreadonly(cubeid)
