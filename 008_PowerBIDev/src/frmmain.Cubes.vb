@@ -152,6 +152,8 @@ Partial Public Class frmmain
         rst = conn.Execute(strsql)
 
         If rst.EOF Then
+            rst.Close()
+            conn.Close()
             Exit Sub
         End If
 
@@ -173,6 +175,8 @@ Partial Public Class frmmain
             errcode = executeSQLbyTran1(strsql, conndw)
             If errcode <> "" Then
                 TipMsg("删除对象[" & rst.Fields("fname").Value & "]时发生错误：" & errcode, Tips.错误)
+                rst.Close()
+                conn.Close()
                 Exit Sub
             End If
 
@@ -184,6 +188,8 @@ Partial Public Class frmmain
             tvwmenu.SelectedNode = tvwmenu.SelectedNode.Parent
         End If
 
+        rst.Close()
+        conn.Close()
         refreshtvwmenu(tvwmenu.SelectedNode)
 
     End Sub
