@@ -20,6 +20,7 @@ Partial Public Class frmmain
         Dim conn As New ADODB.Connection
         Dim rs As New ADODB.Recordset, rs1 As New ADODB.Recordset
         conn.Open(conndw)
+        Try
 
         For Each item As ListViewItem In Sourcelistview.SelectedItems
             mgname = item.Text
@@ -163,6 +164,11 @@ Partial Public Class frmmain
                 End If
             Next
         Next
+        Finally
+            If rs.State = ADODB.ObjectStateEnum.adStateOpen Then rs.Close()
+            If rs1.State = ADODB.ObjectStateEnum.adStateOpen Then rs1.Close()
+            conn.Close()
+        End Try
 
         ' showname swaps the fname and fdesc aliases, so the first column shows either the name or
         ' the description, and the list is sorted by what is shown.
