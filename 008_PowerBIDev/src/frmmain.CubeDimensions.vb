@@ -30,6 +30,7 @@ Partial Public Class frmmain
         Dim rs As New ADODB.Recordset
         Dim rs1 As New ADODB.Recordset
         conn.Open(conndw)
+        Try
         For Each item As ListViewItem In ListView11.Items
             facttableid = item.SubItems.Item(1).Text
             ' The measure group is found by name, which must equal the fact table's name in the
@@ -89,6 +90,7 @@ Partial Public Class frmmain
                     ' excluded so it cannot act as its own intermediate.
                     strsql = "select a.fdimid,b.ftableid from t_cubedim a join t_dim b on a.fdimid=b.fid where a.fcubeid=" & cubeid & " and fdimid<>" & dimid
                     rs = conn.Execute(strsql)
+                    Dim linked As Boolean = False
                     If Not rs.EOF Then
                         Do While Not rs.EOF
                             strsql = "select fsourcefieldid,fsourcetype,fdestfieldid,fdesttype from t_dsvtablerelation where fsourcetableid=" & rs.Fields("ftableid").Value & " and fdesttableid=" & dimtableid & " and fdsvid=" & dsvid
@@ -96,6 +98,10 @@ Partial Public Class frmmain
                             If Not rs1.EOF Then
                                 strsql = "select a.fid from t_dimattr a join t_dimattrkey b on a.fid=b.fdimattrid where b.ffieldid=" & rs1.Fields("fdestfieldid").Value & " and b.fsourcetype=" & rs1.Fields("fdesttype").Value & " and a.fdimid=" & dimid
                                 dimattrid = getsqlvalue(strsql, conndw, "integer")
+                                If dimattrid = 0 Then
+                                    Call TipMsg("维度的主键属性存在错误，请修改维度！", Tips.错误)
+                                    Exit Sub
+                                End If
                                 strsql = "select a.fid from t_dimattr a join t_dimattrkey b on a.fid=b.fdimattrid where b.ffieldid=" & rs1.Fields("fsourcefieldid").Value & " and b.fsourcetype=" & rs1.Fields("fsourcetype").Value & " and a.fdimid=" & rs.Fields("fdimid").Value
                                 dimattrid1 = getsqlvalue(strsql, conndw, "integer")
                                 ' The intermediate dimension has no attribute keyed on the
@@ -135,15 +141,16 @@ Partial Public Class frmmain
                                     Exit Sub
                                 End If
                                 flag = True
+                                linked = True
                                 ' The first intermediate dimension that relates wins, and the rest
                                 ' are not tried.
                                 Exit Do
                             End If
                             rs.MoveNext()
                         Loop
-                        ' flag collects results across all fact tables and dimensions. This skip
-                        ' applies only while no earlier pair has linked.
-                        If Not flag Then Continue For
+                        ' linked records whether this pair found an intermediate. Without one the
+                        ' dimension is not added.
+                        If Not linked Then Continue For
                     Else
                         ' With no other dimensions in the cube there is no possible intermediate,
                         ' so this dimension is not added.
@@ -170,6 +177,9 @@ Partial Public Class frmmain
         End If
         strsql = "select b.fid,b.fname,b.fdesc from t_cubedim a join t_dim b on a.fdimid=b.fid where a.fcubeid=" & cubeid & " order by b.fname"
         Call initlistview(strsql, "CUBE维度", ListView13)
+        Finally
+            conn.Close()
+        End Try
 
     End Sub
     Private Sub ListView13_DragEnter(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles ListView13.DragEnter
