@@ -130,6 +130,8 @@ Partial Public Class frmmain
             PropertyGrid4.Refresh()
 
         End If
+        rs.Close()
+        conn.Close()
     End Sub
     ''' <summary>
     ''' Fields are cleared before the lookup, so a missing record leaves an empty grid rather than
@@ -190,6 +192,8 @@ Partial Public Class frmmain
         Else
 
         End If
+        rs.Close()
+        conn.Close()
 
     End Sub
 
@@ -371,9 +375,9 @@ Partial Public Class frmmain
         Else
             txt_FormulaValue.Text = ""   '清空计算成员的公式信息
             FormulaValue = ""
-            ' The new row is found again by its placeholder name, so this relies on only one
-            ' member in the cube still being named 新计算成员.
-            strsql = "select fid from t_cubecalcmember where fname='新计算成员' and fcubeid=" & cubeid
+            ' The new row is found again by its placeholder name; when several members still
+            ' carry that name, the latest one is taken.
+            strsql = "select max(fid) from t_cubecalcmember where fname='新计算成员' and fcubeid=" & cubeid
             memberid = getsqlvalue(strsql, conndw, "integer")
             refreshtvwcube1(tvwcube1.SelectedNode)
             ' When the folder node itself is selected the new node sits under it; when a member is
@@ -409,6 +413,8 @@ Partial Public Class frmmain
             conn.Open(conndw)
             rs = conn.Execute(strsql)
             If rs.EOF Then
+                rs.Close()
+                conn.Close()
                 Exit Sub
             Else
 
@@ -423,6 +429,8 @@ Partial Public Class frmmain
                     End If
                     rs.MoveNext()
                 Loop
+                rs.Close()
+                conn.Close()
                 refreshtvwcube1(tvwcube1.SelectedNode)
 
             End If
