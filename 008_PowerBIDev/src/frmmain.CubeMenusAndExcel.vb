@@ -29,7 +29,7 @@ Partial Public Class frmmain
         conn.Open(conndw)
         rs = conn.Execute(strsql, o)
         ' With no matching rows, the lists are not reloaded.
-        If rs.EOF Then Exit Sub
+        If rs.EOF Then rs.Close() : conn.Close() : Exit Sub
         strsql = ""
         Do While Not rs.EOF
             ' Children are deleted before parents: fact keys (reached through their reference
@@ -48,6 +48,8 @@ Partial Public Class frmmain
             If errcode <> "" Then TipMsg("删除对象[" & rs.Fields("fname").Value & "]时发生错误：" & errcode, Tips.错误)
             rs.MoveNext()
         Loop
+        rs.Close()
+        conn.Close()
 
         ' When showname is False, fname and fdesc trade places, so the list shows descriptions in
         ' the name column.
@@ -61,7 +63,7 @@ Partial Public Class frmmain
         tableid = getsqlvalue(strsql, conndw, "integer")
         facttableid = tableid
         strsql = "select distinct b.fname from t_cubemeasuregroup a join t_tables b on a.ftableid=b.fid where a.fcubeid=" & cubeid & " order by b.fname"
-        tablename = getsqlvalue(strsql, conndw, "integer")
+        tablename = getsqlvalue(strsql, conndw, "string")
         If showname = True Then
             strsql = "select fid,fname,fdesc,ftype from v_fieldcalc where ftableid=" & tableid & " and (fdsvid=0 or fdsvid=" & dsvid & ") order by ftype,fname"
         Else
@@ -89,7 +91,7 @@ Partial Public Class frmmain
         If tip <> 1 Then Exit Sub
         conn.Open(conndw)
         rs = conn.Execute(strsql, o)
-        If rs.EOF Then Exit Sub
+        If rs.EOF Then rs.Close() : conn.Close() : Exit Sub
         strsql = ""
         Do While Not rs.EOF
             strsql = " delete from t_cubemeasure where fid=" & rs.Fields("fid").Value
@@ -98,6 +100,8 @@ Partial Public Class frmmain
             rs.MoveNext()
 
         Loop
+        rs.Close()
+        conn.Close()
 
         ' The parent is refreshed because the selected node may be one of the deleted measures.
         refreshtvwcube1(Me.tvwcube1.SelectedNode.Parent)
@@ -310,22 +314,23 @@ Partial Public Class frmmain
         Dim objQTables As Excel.QueryTables
         Dim objQuery As Excel.QueryTable
         Dim outputPath As String
+        Dim ownApp As Boolean = False
         On Error Resume Next
         ' Reuses a running Excel; if none is found, the error is cleared and a new instance is
         ' started.
         app = GetObject(, "Excel.Application")
         If Err.Number <> 0 Then
             app = New Excel.Application
+            ownApp = True
             Err.Clear()
         End If
-        app.Visible = False
+        If ownApp Then app.Visible = False
         books = app.Workbooks()
         book = books.Add
 
         sheet1 = book.Worksheets(1)
         objRange = sheet1.Range("A1")
         objQTables = sheet1.QueryTables
-        objQTables.Add("oledb;" & conndw, objRange, strsql)
         objQuery = objQTables.Add("oledb;" & conndw, objRange, strsql)
         objQuery.RefreshStyle = 2  '以插入方式输出(因为是第一个表链接，最好用xlInsertDeleteCells; 这样可以同时更新输出，覆盖原有记录，删除上次输出超出本次记录数部分))
         ' BackgroundQuery:=False makes the refresh finish before SaveAs, so the file holds the
@@ -334,11 +339,15 @@ Partial Public Class frmmain
         outputPath = my表字段说明文件.EXCEL文件名称
         book.SaveAs(outputPath)
 
-        ' Closing with False skips a second save prompt. Quit also ends an Excel instance that
-        ' GetObject picked up from the user.
+        ' Closing with False skips a second save prompt. Quit ends only an Excel instance that
+        ' was started here.
         book.Close(False)
-        app.Quit()
+        If ownApp Then app.Quit()
         app = Nothing   '释放空间，很重要，不要忽略
+        If Err.Number <> 0 Then
+            TipMsg(Err.Description, Tips.错误)
+            Exit Sub
+        End If
         TipMsg("成功导出表字段说明！", Tips.提示)
     End Sub
 
