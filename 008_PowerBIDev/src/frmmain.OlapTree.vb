@@ -18,6 +18,12 @@ Partial Public Class frmmain
     Dim dimattr As String
     Dim righttype As String
 
+    Private Function iEntryPos(ByVal lst As String, ByVal entry As String) As Integer
+        Dim m As Match = Regex.Match(lst, "(?<=^|,\s*)" & Regex.Escape(entry) & "(?=\s*,|\s*$)")
+        If m.Success Then Return m.Index
+        Return -1
+    End Function
+
     ''' <summary>
     ''' Fills a node's placeholder with real children and sets each checkbox from righttype and the
     ''' role's allow/deny lists. A member that matches a list entry has that entry removed from
@@ -93,6 +99,7 @@ Partial Public Class frmmain
                 If righttype = "none" Then
                     ChildNode.Checked = True
                     iscontinue = False
+                    If mmbr.ChildCount > 0 Then AddDummyChild(ChildNode)
                 Else
                     If righttype = "allow" Then
                         If allowset <> "" Then
@@ -111,7 +118,7 @@ Partial Public Class frmmain
                             iscontinue = False
                         End If
                     ElseIf deniset <> "" Then
-                        If deniset.IndexOf(mmbr.Name) >= 0 Then
+                        If deniset.IndexOf(mmbr.UniqueName) >= 0 Then
                             Me.deniset = deniset.Replace(mmbr.UniqueName, "").TrimStart(",").TrimEnd(",")
                             iscontinue = False
                         Else
@@ -161,6 +168,7 @@ Partial Public Class frmmain
                 If Not bErrorOccurred Then
 
                 End If
+                iscontinue = True
                 If righttype = "none" Then
                     ChildNode.Checked = True
                     iscontinue = False
@@ -170,11 +178,11 @@ Partial Public Class frmmain
                         ' Example: allowset "Sales,Cost" and measure "Sales" give iPos 0, leaving
                         ' ",Cost", which is trimmed to "Cost".
                         If mmbr.UniqueName.IndexOf("[Measures]") >= 0 Then
-                            If allowset.IndexOf(mmbr.Name) >= 0 Then
+                            If iEntryPos(allowset, mmbr.Name) >= 0 Then
                                 ChildNode.Checked = True
                                 ' iPos is Int16, so a match beyond position 32767 raises
                                 ' OverflowException.
-                                Dim iPos As Int16 = allowset.IndexOf(mmbr.Name)
+                                Dim iPos As Int16 = iEntryPos(allowset, mmbr.Name)
                                 allowset = allowset.Substring(0, iPos) & allowset.Substring(iPos + mmbr.Name.Length, allowset.Length - (iPos + mmbr.Name.Length))
                                 Me.allowset = allowset.TrimStart(",").TrimEnd(",")
                                 iscontinue = False
@@ -203,9 +211,9 @@ Partial Public Class frmmain
                     End If
                 ElseIf deniset <> "" Then
                     If mmbr.UniqueName.IndexOf("[Measures]") >= 0 Then
-                        If deniset.IndexOf(mmbr.Name) >= 0 Then
+                        If iEntryPos(deniset, mmbr.Name) >= 0 Then
                             ChildNode.Checked = False
-                            Dim iPos As Int16 = deniset.IndexOf(mmbr.Name)
+                            Dim iPos As Int16 = iEntryPos(deniset, mmbr.Name)
                             deniset = deniset.Substring(0, iPos) & deniset.Substring(iPos + mmbr.Name.Length, deniset.Length - (iPos + mmbr.Name.Length))
                             Me.deniset = deniset.TrimStart(",").TrimEnd(",")
                             iscontinue = False
@@ -262,9 +270,9 @@ Partial Public Class frmmain
                 ElseIf righttype = "allow" Then
                     If allowset <> "" Then
                         If child.UniqueName.IndexOf("[Measures]") >= 0 Then
-                            If allowset.IndexOf(child.Name) >= 0 Then
+                            If iEntryPos(allowset, child.Name) >= 0 Then
                                 ChildNode.Checked = True
-                                Dim iPos As Int16 = allowset.IndexOf(child.Name)
+                                Dim iPos As Int16 = iEntryPos(allowset, child.Name)
                                 allowset = allowset.Substring(0, iPos) & allowset.Substring(iPos + child.Name.Length, allowset.Length - (iPos + child.Name.Length))
                                 Me.allowset = allowset.TrimStart(",").TrimEnd(",")
                                 iscontinue = False
@@ -291,9 +299,9 @@ Partial Public Class frmmain
                     End If
                 ElseIf deniset <> "" Then
                     If child.UniqueName.IndexOf("[Measures]") >= 0 Then
-                        If deniset.IndexOf(child.Name) >= 0 Then
+                        If iEntryPos(deniset, child.Name) >= 0 Then
                             ChildNode.Checked = False
-                            Dim iPos As Int16 = deniset.IndexOf(child.Name)
+                            Dim iPos As Int16 = iEntryPos(deniset, child.Name)
                             deniset = deniset.Substring(0, iPos) & deniset.Substring(iPos + child.Name.Length, deniset.Length - (iPos + child.Name.Length))
                             Me.deniset = deniset.TrimStart(",").TrimEnd(",")
                             iscontinue = False
@@ -582,13 +590,15 @@ Partial Public Class frmmain
             End If
 
             For Each mmbr As Member In curLevel.GetMembers
-                iCount = iCount - 1
-                If iCount = 0 Then
-                    Return mmbr
-                End If
+                If mmbr.Name = strSavedUniqueName(iCount) Then
+                    iCount = iCount - 1
+                    If iCount = 0 Then
+                        Return mmbr
+                    End If
 
-                curMember = mmbr
-                Exit For
+                    curMember = mmbr
+                    Exit For
+                End If
             Next
 
 
