@@ -79,6 +79,7 @@ Partial Public Class frmmain
                 End If
                 rs1.MoveNext()
             Loop
+            rs1.Close()
             If my角色授权信息.权限设置 <> "" Then
                 ' Drop the trailing comma, e.g. "Sales,Stock," becomes "Sales,Stock". An empty
                 ' list is left empty.
@@ -98,6 +99,8 @@ Partial Public Class frmmain
         Else
 
         End If
+        rs.Close()
+        curconn.Close()
         ' Every opened role starts in "选择成员" mode, whatever was shown before.
         my角色授权信息.成员类型 = "选择成员"
         Panel2.Visible = False
@@ -112,9 +115,9 @@ Partial Public Class frmmain
     Private Sub getdomainuser() '获取域用户
         Dim computer As Object
         Dim Z As Object
-        ' Requires a LOGONSERVER variable; when it is absent this line throws. The value starts
-        ' with backslashes, e.g. "\\SRV" becomes "SRV".
-        Dim server_name As String = Environment.GetEnvironmentVariable("Logonserver").ToString '
+        ' An absent LOGONSERVER variable gives "". The value starts with backslashes, e.g.
+        ' "\\SRV" becomes "SRV".
+        Dim server_name As String = If(Environment.GetEnvironmentVariable("Logonserver"), "") '
         Dim cname As String = server_name.TrimStart("\")
         CheckedListBox4.Items.Clear()
         ' Late-bound ADSI WinNT provider; the Filter limits enumeration first to groups, then to
@@ -190,16 +193,16 @@ Partial Public Class frmmain
                                 RichTextBox7.Text &= "," & allowsetstr
                                 RichTextBox7.Text = RichTextBox7.Text.TrimStart(",")
                             Else
-                                ' Replace removes every occurrence of the text, then stray commas
+                                ' Replace removes every whole entry equal to the text, then stray commas
                                 ' are trimmed from both ends.
-                                RichTextBox7.Text = RichTextBox7.Text.Replace(allowsetstr, "").TrimEnd(",").TrimStart(",")
+                                RichTextBox7.Text = ("," & RichTextBox7.Text & ",").Replace("," & allowsetstr & ",", ",").TrimEnd(",").TrimStart(",")
                             End If
                         Else
                             If e.Node.Checked = False Then
                                 RichTextBox7.Text &= "," & allowsetstr
                                 RichTextBox7.Text = RichTextBox7.Text.TrimStart(",")
                             Else
-                                RichTextBox7.Text = RichTextBox7.Text.Replace(allowsetstr, "").TrimEnd(",").TrimStart(",")
+                                RichTextBox7.Text = ("," & RichTextBox7.Text & ",").Replace("," & allowsetstr & ",", ",").TrimEnd(",").TrimStart(",")
                             End If
                         End If
                     End If
@@ -294,6 +297,7 @@ Partial Public Class frmmain
                 curcb = molap_cnActiveConnection.Cubes(e.Node.Parent.Parent.Text)
                 curdim = curcb.Dimensions(dimstr)
                 dimname = dimstr
+                ' "Measures" goes to TextBox72, where ToolBar_RoleSave_Click reads it.
                 cubename = dimname
                 curhier = curdim.Hierarchies(attrstr)
                 dimattr = attrstr
@@ -363,7 +367,7 @@ Partial Public Class frmmain
                     curcb = molap_cnActiveConnection.Cubes(e.Node.Parent.Parent.Text)
                     curdim = curcb.Dimensions(dimstr)
                     dimname = dimstr
-                    cubename = dimname
+                    cubename = e.Node.Parent.Parent.Text
                     For Each curhier In curdim.Hierarchies
                         If curhier.Name = attrstr Then Exit For
                     Next
