@@ -315,7 +315,7 @@ Partial Public Class frmmain
 
         rs = conn.Execute(strsql)
 
-        If rs.EOF Then Exit Sub
+        If rs.EOF Then rs.Close() : conn.Close() : Exit Sub
 
         strsql = ""
         ' Each role is deleted in its own call, permissions before the role row. A failure is
@@ -328,6 +328,8 @@ Partial Public Class frmmain
             If errcode <> "" Then TipMsg("删除对象[" & rs.Fields("fname").Value & "]时发生错误：" & errcode, Tips.错误)
             rs.MoveNext()
         Loop
+        rs.Close()
+        conn.Close()
         roleid = 0
         refreshtvwmenu(tvwmenu.SelectedNode)
 
@@ -407,7 +409,7 @@ Partial Public Class frmmain
 
         rs = conn.Execute(strsql)
 
-        If rs.EOF Then Exit Sub
+        If rs.EOF Then rs.Close() : conn.Close() : Exit Sub
 
         strsql = ""
         Do Until rs.EOF
@@ -416,6 +418,8 @@ Partial Public Class frmmain
             If errcode <> "" Then TipMsg("删除对象[" & rs.Fields("fname").Value & "]时发生错误：" & errcode, Tips.错误)
             rs.MoveNext()
         Loop
+        rs.Close()
+        conn.Close()
 
         drillid = 0
         refreshtvwmenu(tvwmenu.SelectedNode)
