@@ -31,7 +31,7 @@ Partial Public Class frmmain
             Dim str1 As String
             curpath = Directory.GetCurrentDirectory
             Me.Cursor = Cursors.WaitCursor
-            conndw = "Data Source=" & servername & ";Initial Catalog=master;Provider=SQLOLEDB.1;User ID=sa;Password=" & LoginPWD & ";Persist Security Info=false;"
+            conndw = "Data Source=" & servername & ";Initial Catalog=master;Provider=SQLOLEDB.1;User ID=sa;Password=" & If(LoginPWD.IndexOfAny(";""'".ToCharArray()) < 0, LoginPWD, """" & LoginPWD.Replace("""", """""") & """") & ";Persist Security Info=false;"
             strsql = "select * from sysdatabases where name='" & Replace(DataBaseName, "'", "''") & "'"
             errcode = hasrecord(strsql, conndw, 1)
             If errcode <> "0" And errcode <> "1" Then
@@ -45,7 +45,7 @@ Partial Public Class frmmain
                         TipMsg(errcode, Tips.错误)
                         Exit Sub
                     Else
-                        conndw = "Data Source=" & servername & ";Initial Catalog=" & DataBaseName & ";Provider=SQLOLEDB.1;User ID=sa;Password=" & LoginPWD & ";Persist Security Info=false;"
+                        conndw = "Data Source=" & servername & ";Initial Catalog=" & DataBaseName & ";Provider=SQLOLEDB.1;User ID=sa;Password=" & If(LoginPWD.IndexOfAny(";""'".ToCharArray()) < 0, LoginPWD, """" & LoginPWD.Replace("""", """""") & """") & ";Persist Security Info=false;"
                         str1 = curpath + "\initdw.sql"
                         Dim sr As StreamReader = New StreamReader(str1, System.Text.Encoding.Default)
                         strsql = sr.ReadToEnd()
@@ -101,7 +101,7 @@ Partial Public Class frmmain
 
 
 
-                conndw = "Data Source=" & servername & ";Initial Catalog=" & DataBaseName & ";Provider=SQLOLEDB.1;User ID=sa;Password=" & LoginPWD & ";Persist Security Info=false;"
+                conndw = "Data Source=" & servername & ";Initial Catalog=" & DataBaseName & ";Provider=SQLOLEDB.1;User ID=sa;Password=" & If(LoginPWD.IndexOfAny(";""'".ToCharArray()) < 0, LoginPWD, """" & LoginPWD.Replace("""", """""") & """") & ";Persist Security Info=false;"
                 Dim sr2 As StreamReader = New StreamReader(str1, System.Text.Encoding.Default)
                 strsql = sr2.ReadToEnd()
                 sr2.Close()
@@ -120,11 +120,13 @@ Partial Public Class frmmain
 
         Catch ex As Exception
             TipMsg(ex.Message, Tips.错误)
+        Finally
+            Me.Cursor = Cursors.Default
         End Try
     End Sub
     Private Sub PropertyGrid1_PropertyValueChanged(ByVal s As Object, ByVal e As PropertyValueChangedEventArgs) Handles PropertyGrid1.PropertyValueChanged
         ComboBox20.Focus()
-        ComboBox20.SelectedIndex = ComboBox20.FindString(myCUBE基本信息.来源视图)
+        ComboBox20.SelectedIndex = ComboBox20.FindStringExact(myCUBE基本信息.来源视图)
         Dim fname As String = Replace(myCUBE基本信息.CUBE名称, "'", "''")
         Dim fdesc As String = Replace(myCUBE基本信息.CUBE说明, "'", "''")
         Dim fname_e As String = Replace(myCUBE基本信息.英文名称, "'", "''")
@@ -253,7 +255,7 @@ Partial Public Class frmmain
 
     ''----计算成员
     Private Sub PropertyGrid3_DragDrop(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles PropertyGrid3.DragDrop
-        If Sourcelistview.SelectedItems.Count = 0 Then
+        If Sourcelistview Is Nothing OrElse Sourcelistview.SelectedItems.Count = 0 Then
             Exit Sub
         Else
             If Sourcelistview.SelectedItems.Count > 1 Then TipMsg("只允许选择一个字段！", Tips.禁止) : Exit Sub
@@ -455,6 +457,7 @@ Partial Public Class frmmain
 
     Private Sub txt_FormulaValue_DragDrop(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles txt_FormulaValue.DragDrop
         Dim thisinput As String() = ((e.Data.GetData(DataFormats.Text))).ToString.Split(".")
+        If thisinput.Length < 2 Then Exit Sub
         txt_FormulaValue.Text += thisinput(0) + "." + thisinput(1)
         my计算成员.公式 = Me.txt_FormulaValue.Text
         ''----更新数据库
