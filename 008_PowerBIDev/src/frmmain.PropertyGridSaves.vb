@@ -45,7 +45,7 @@ Partial Public Class frmmain
                 '修改数据源视图所属的数据源
                 If System.Windows.Forms.MessageBox.Show("您是否确定修改来源视图?", "提示!", _
                               MessageBoxButtons.YesNo) = DialogResult.Yes Then
-                    Me.ComboBox30.SelectedIndex = Me.ComboBox30.FindString(my数据源视图信息.来源视图)
+                    Me.ComboBox30.SelectedIndex = Me.ComboBox30.FindStringExact(my数据源视图信息.来源视图)
                     datasourceid = CInt(ComboBox30.SelectedValue)
                     Dim mydatasourceid As Integer = CInt(Me.ComboBox30.SelectedValue)
                     strsql = String.Format("update t_datasourceview set fname='{0}',fdesc='{1}',fconnid={2} where fid={3}", _
@@ -191,7 +191,7 @@ Partial Public Class frmmain
             If my维度基本信息.来源视图 <> Me.ComboBox22.Text Then
                 If System.Windows.Forms.MessageBox.Show("您是否确定修改来源视图?", "提示!", _
                        MessageBoxButtons.YesNo) = DialogResult.Yes Then
-                    Me.ComboBox22.SelectedIndex = Me.ComboBox22.FindString(my维度基本信息.来源视图)
+                    Me.ComboBox22.SelectedIndex = Me.ComboBox22.FindStringExact(my维度基本信息.来源视图)
                     dsvid = CInt(Me.ComboBox22.SelectedValue)
                     strsql = String.Format("update t_dim set fname='{0}',fname_e='{1}',fdesc='{2}',fdimtype='{3}',ftableid={4},fdsvid={5} where fid={6}", _
                        fname, fname_e, fdesc, fdimtype, dimtableid, dsvid, dimid)
@@ -226,10 +226,11 @@ Partial Public Class frmmain
     End Sub
     'propertygrid文本框可接收从其他控件中拖拽过来的文本
     Private Sub PropertyGrid10_DragDrop(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles PropertyGrid10.DragDrop
-        If Me.Sourcelistview.Columns(0).Text.IndexOf("来源表[") < 0 Then Exit Sub
+        If Me.Sourcelistview Is Nothing OrElse Me.Sourcelistview.Columns(0).Text.IndexOf("来源表[") < 0 Then Exit Sub
         If nametableid <> tableid Then
             Call TipMsg("主键字段与名称字段必须来自于同一个表！", Tips.禁止) : Exit Sub
         End If
+        strsql = ""
         If Me.PropertyGrid10.SelectedGridItem.Label = "主键字段" Then
             Dim mylistview As ListViewItem
             Dim fieldid As Integer
@@ -237,8 +238,7 @@ Partial Public Class frmmain
             For Each mylistview In Me.ListView1.SelectedItems
                 fieldid = mylistview.SubItems(1).Text
                 sourcetype = mylistview.SubItems(2).Text
-                strsql = "delete from t_dimattrkey where fdimattrid=" & dimattrid
-                strsql += vbCrLf
+                If strsql = "" Then strsql = "delete from t_dimattrkey where fdimattrid=" & dimattrid & vbCrLf
                 strsql += " insert into t_dimattrkey(fdimattrid,ffieldid,fsourcetype) "
                 strsql += " values( " & dimattrid & "," & fieldid & "," & sourcetype & ")"
                 strsql += vbCrLf
@@ -260,8 +260,10 @@ Partial Public Class frmmain
                 strsql = String.Format("update t_dimattr set fsourcetype='{0}',fnamefieldid='{1}' where fid={2}", sourcetype, fieldid, dimattrid)
             Next
         End If
-        errcode = sqlexec.executeSQLbyTran1(strsql, conndw)
-        If errcode <> "" Then Call TipMsg(errcode, Tips.错误) : Exit Sub
+        If strsql <> "" Then
+            errcode = sqlexec.executeSQLbyTran1(strsql, conndw)
+            If errcode <> "" Then Call TipMsg(errcode, Tips.错误) : Exit Sub
+        End If
         '-----------------------
         If Me.PropertyGrid10.SelectedGridItem.Label = "主键字段" Then
             keytableid = tableid
