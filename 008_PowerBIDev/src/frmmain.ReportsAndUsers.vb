@@ -125,6 +125,7 @@ Partial Public Class frmmain
         innerFrmObj = New Form8()
 
         innerFrmObj.ShowDialog(Me)
+        innerFrmObj.Dispose()
 
         ' Once the dialog closes, the earlier source and destination lists, headers, table ids and
         ' script are cleared. This stops a later step from using a stale selection.
@@ -155,6 +156,7 @@ Partial Public Class frmmain
         innerFrmObj = New Form8()
 
         innerFrmObj.ShowDialog(Me)
+        innerFrmObj.Dispose()
 
     End Sub
 
@@ -339,6 +341,7 @@ Partial Public Class frmmain
         innerFrmObj = New frmProject()
 
         innerFrmObj.ShowDialog(Me)
+        innerFrmObj.Dispose()
 
     End Sub
 
@@ -348,6 +351,7 @@ Partial Public Class frmmain
         innerFrmObj = New frmrpt_format()
 
         innerFrmObj.ShowDialog(Me)
+        innerFrmObj.Dispose()
 
     End Sub
 
@@ -357,6 +361,7 @@ Partial Public Class frmmain
         innerFrmObj = New frmrpt_right()
 
         innerFrmObj.ShowDialog(Me)
+        innerFrmObj.Dispose()
 
     End Sub
 
@@ -366,6 +371,7 @@ Partial Public Class frmmain
         innerFrmObj = New frmReport()
 
         innerFrmObj.ShowDialog(Me)
+        innerFrmObj.Dispose()
 
     End Sub
 
@@ -376,6 +382,7 @@ Partial Public Class frmmain
         innerFrmObj = New fmodiuser()
 
         innerFrmObj.ShowDialog(Me)
+        innerFrmObj.Dispose()
 
     End Sub
 
@@ -386,6 +393,7 @@ Partial Public Class frmmain
         innerFrmObj = New fmodimenu()
 
         innerFrmObj.ShowDialog(Me)
+        innerFrmObj.Dispose()
 
     End Sub
 
