@@ -220,11 +220,13 @@ Public Class Part008TablesTests
         Dim f As frmmain = Nothing
         Try
             Dim orders = WithOrders(w, f)
+            w.Run("update t_tables set fperiod=-2 where fname='orders'")
             Click(f, orders)
             Assert.Equal("物理表", Prop(f, "my表属性", "表属于"))
             Assert.Equal("src", Prop(f, "my表属性", "数据源"))
             Edit(f, "my表属性", "PropertyGrid14", "说明", "订单")
             Assert.Equal("订单", w.Value("select fdesc from t_tables where fname='orders'"))
+            Assert.Equal("-2", w.Value("select fperiod from t_tables where fname='orders'")) ' 不更新 stays
             Assert.Equal("其他表", w.Value("select ftype from t_tables where fname='orders'"))
             ' fields: add one, change one, delete one, save
             Dim dgv = Grid(f, "DataGridView1")

@@ -125,7 +125,7 @@ Partial Public Class frmmain
                 End If
                 If InStr("小数位数", DataGridView1.Columns(e.ColumnIndex).HeaderText) Then
                     ' Scale must be below length; length 10 with scale 10 is flagged.
-                    If DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells("长度").Value <= i Then
+                    If Not IsDBNull(DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells("长度").Value) AndAlso DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells("长度").Value <= i Then
                         DataGridView1.Rows(e.RowIndex).ErrorText = "必须小于长度！"
                     End If
                 End If
@@ -193,10 +193,9 @@ Partial Public Class frmmain
         Dim tempval2 As Integer
         Dim tableDQXG As Integer
 
-        ' tableZZXG is set only while "增量更新属性1" is selected; otherwise it stays 0. The codes are
+        ' tableZZXG is taken from "增量更新属性1" on every save. The codes are
         ' "全部更新" = -1, "不更新" = -2, and a number is stored as itself. Non-numeric text abandons the
         ' whole save.
-        If PropertyGrid14.SelectedGridItem.Label = "增量更新属性1" Then
             ComboBox2.Text = my表属性.增量更新属性1
             Select Case ComboBox2.Text
                 Case "全部更新"
@@ -210,7 +209,6 @@ Partial Public Class frmmain
                         Exit Sub
                     End If
             End Select
-        End If
         '文件原有相关类转换
         '表类型
         ComboBox5.SelectedIndex = ComboBox5.FindString(my表属性.表类型)
@@ -385,6 +383,9 @@ Partial Public Class frmmain
                     TipMsg(errcode, Tips.错误)
                     Exit Sub
                 End If
+                For Each addedrow As DataRow In dtable.Select("", "", DataViewRowState.Added)
+                    addedrow.AcceptChanges()
+                Next
             End If
             '-------下面代码-2-----
             changes = dtable.GetChanges(DataRowState.Modified)
@@ -439,7 +440,8 @@ Partial Public Class frmmain
             TipMsg(ex.Message, Tips.错误)
             Exit Sub
         End Try
-        ' Changes are accepted only after every batch succeeded; the grid is then reloaded.
+        ' Added rows are accepted once their batch succeeded; the remaining changes are accepted
+        ' only after every batch succeeded; the grid is then reloaded.
         dtable.AcceptChanges()
         SetUpDataGridView1()
         TipMsg("保存成功！", Tips.提示)
