@@ -79,7 +79,7 @@ Partial Public Class frmmain
         ' table is inserted; otherwise it is updated in place.
         If tblexist = 0 Then
             strsql = "insert into l_tables([fname],[fdesc],[forder],[ftype],[fperiod],[fperiodtype],[fdatetype],[ftemptable],[fisolap],[findustryid],[fclass],[fscript])"
-            strsql = strsql & " select [fname],[fdesc],[forder],[ftype],[fperiod],[fperiodtype],[fdatetype],[ftemptable],[fisolap],1,[fclass],[fscript] from t_tables where fid=" & tableid
+            strsql = strsql & " select [fname],[fdesc],[forder],[ftype],[fperiod],[fperiodtype],[fdatetype],[ftemptable],[fisolap]," & industryid & ",[fclass],[fscript] from t_tables where fid=" & tableid
             errcode = sqlexec.executeSQLbyTran1(strsql, conndw)
             If errcode <> "" Then
                 pub.TipMsg(errcode, pub.Tips.错误)
@@ -121,6 +121,7 @@ Partial Public Class frmmain
                     Replace(Convert.ToString(rcd.Fields("fscript").Value), "'", "''"), _
                     Replace(Convert.ToString(rcd.Fields("fname").Value), "'", "''"), _
                     industryid)
+                rcd.Close() : conn.Close()
                 ' The library's field list is deleted and copied again from t_fields rather than
                 ' merged, so fields removed from the source table do not remain in the library.
                 strsql = strsql & " delete from l_fields where ftableid=" & tblexist
@@ -132,6 +133,7 @@ Partial Public Class frmmain
                     Exit Sub
                 End If
             Else
+                rcd.Close() : conn.Close()
                 pub.TipMsg("意外错误！", pub.Tips.错误)
                 Exit Sub
             End If
@@ -197,6 +199,8 @@ Partial Public Class frmmain
             ' When no project row exists, the industry defaults to the standard library.
             my解决方案属性.行业 = "标准库"                  '此处的“标准库”是一个缺省值，在编码时手动指定为1
         End If
+
+        rcd.Close() : conn.Close()
 
         PropertyGrid13.SelectedObject = my解决方案属性
 
