@@ -56,7 +56,7 @@ Partial Public Class frmmain
             strsql = "select frelationid from t_libclass where fid=" & tempmenu.Tag
             Dim relationid As Integer = sqlexec.getsqlvalue(strsql, conndw, "integer")
             strsql = "select fname from l_tables where fid=" & relationid
-            Dim tbname As String = sqlexec.getsqlvalue(strsql, conndw, "integer")
+            Dim tbname As String = sqlexec.getsqlvalue(strsql, conndw, "string")
             tbname = tbname & "_" & tempmenu.Text
             Dim connid As Integer
             ' Without a connection on the selected node, the project's connection with fsource=2
@@ -288,6 +288,8 @@ Partial Public Class frmmain
             createmenu(submenuitem, rs.Fields("fid").Value, ftype, 1)
             rs.MoveNext()
         End While
+        rs.Close()
+        conn.Close()
 
 
     End Sub
