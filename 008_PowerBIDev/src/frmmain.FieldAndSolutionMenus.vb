@@ -108,6 +108,7 @@ Partial Public Class frmmain
 
             i += 1
         Next
+        Array.Clear(cname, i, cname.Length - i)
     End Sub
 
     Private Sub menu粘贴字段行_click(ByVal sender As Object, ByVal e As System.EventArgs)
