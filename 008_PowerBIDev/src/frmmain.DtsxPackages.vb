@@ -411,6 +411,8 @@ Partial Public Class frmmain
         rs = conn.Execute(strsql)
         ' If no package matches, the method returns with nothing deleted and no message.
         If rs.EOF Then
+            rs.Close()
+            conn.Close()
             Exit Sub
         End If
 
@@ -432,6 +434,8 @@ Partial Public Class frmmain
             strsql = strsql & vbCrLf
             rs.MoveNext()
         Loop
+        rs.Close()
+        conn.Close()
         errcode = sqlexec.executeSQLbyTran1(strsql, conndw)
         If errcode <> "" Then
             TipMsg(errcode, Tips.错误)
@@ -510,6 +514,8 @@ Partial Public Class frmmain
             my数据转换主题属性.说明 = ""
             my数据转换主题属性.是否在ETL中执行 = True
         End If
+        rs.Close()
+        conn.Close()
         PropertyGrid16.SelectedObject = my数据转换主题属性
 
     End Sub
