@@ -135,6 +135,8 @@ Partial Public Class frmmain
         strsql &= " select " & themeid & ",fid from t_connstr where fsource=2 and ftype='1' and fprojid=" & projid
         errcode = executeSQLbyTran1(strsql, conndw)
         If errcode <> "" Then
+            TipMsg(errcode, Tips.错误)
+            Exit Sub
         End If
 
         ' When a package node is selected, move up to its container so the refresh rebuilds the
@@ -426,6 +428,7 @@ HandleErr:
         Dim rec As New ADODB.Recordset
 
         cmd.Open(conndw)
+        Try
         ' With no current source, every source of the project is deleted. Rows with fsource 2 are
         ' never deleted here.
         If connid = 0 Then
@@ -457,6 +460,10 @@ HandleErr:
         Call refreshtvwmenu(tvwcurnode)
         tvwcurnode = CType(searchnode(tvwcurnode, "共享元数据", ""), TreeNode)
         tvwcurnode = CType(searchnode(tvwcurnode, "共享数据源", ""), TreeNode)
+        Finally
+            If rec IsNot Nothing AndAlso rec.State = ADODB.ObjectStateEnum.adStateOpen Then rec.Close()
+            If cmd.State = ADODB.ObjectStateEnum.adStateOpen Then cmd.Close()
+        End Try
     End Sub
 
 #End Region
