@@ -50,6 +50,8 @@ Partial Public Class frmmain
         ' The grid edits myOLAP数据源属性 directly. Reassigning SelectedObject makes it show the values
         ' just loaded.
         PropertyGrid6.SelectedObject = myOLAP数据源属性
+        rs.Close()
+        conn.Close()
     End Sub
     '&&&&&&&&&&&&&设计TabPage-变量设计&&&&&&&&&&&&&&'
     '*****+*****+*****+*****+*****+*****+*****+*****+****'  
@@ -106,6 +108,8 @@ Partial Public Class frmmain
         End If
         ' Grid edits change my变量属性, which PropertyGrid15_PropertyValueChanged reads when saving.
         PropertyGrid15.SelectedObject = my变量属性
+        rs.Close()
+        conn.Close()
     End Sub
     Private Sub menu删除变量_click(ByVal sender As Object, ByVal e As System.EventArgs)
         Dim conn As ADODB.Connection = New ADODB.Connection
@@ -129,7 +133,11 @@ Partial Public Class frmmain
         conn.Open(conndw)
         rs = conn.Execute(strsql)
         ' When nothing matches, the method leaves before the tree refresh.
-        If rs.EOF Then Exit Sub
+        If rs.EOF Then
+            rs.Close()
+            conn.Close()
+            Exit Sub
+        End If
         strsql = ""
         ' Each row is deleted by its own call. A failure is reported for that row and the loop
         ' goes on with the rest.
@@ -141,6 +149,8 @@ Partial Public Class frmmain
             End If
             rs.MoveNext()
         Loop
+        rs.Close()
+        conn.Close()
         refreshtvwmenu(tvwmenu.SelectedNode)
     End Sub
 
