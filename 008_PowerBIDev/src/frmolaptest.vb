@@ -8,7 +8,7 @@ Public Class Frmolaptest
         If ComboBox1.Items.Count <> 0 Then ComboBox1.SelectedIndex = 0
         ' The logon server reads like "\\HOST"; trimming the backslashes leaves "HOST" as the web
         ' host.
-        TextBox1.Text = Environment.GetEnvironmentVariable("Logonserver").ToString.TrimStart("\"c)
+        TextBox1.Text = If(Environment.GetEnvironmentVariable("Logonserver"), "").TrimStart("\"c)
     End Sub
 
     Private Sub ToolStripButton1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButton1.Click
@@ -20,9 +20,13 @@ Public Class Frmolaptest
         ' An empty server in t_olap falls back to servername.
         If olapserver = "" Then olapserver = servername
         Dim u As Uri
-        fullurl = "http://" & TextBox1.Text & "/powerbi/powerbi_default/dev/olaptest.asp?isreport=true&olapname=" & olapname & "&cubeid=" & cubeid & "&cubename=" & cubename & _
-                     "&server=" & olapserver & "&olapversion=" & olapversion & "&drillsqlname=" & ComboBox1.Text & "&conndrill=" & connstr
+        fullurl = "http://" & TextBox1.Text & "/powerbi/powerbi_default/dev/olaptest.asp?isreport=true&olapname=" & EncodeQueryValue(olapname) & "&cubeid=" & EncodeQueryValue(cubeid) & "&cubename=" & EncodeQueryValue(cubename) & _
+                     "&server=" & EncodeQueryValue(olapserver) & "&olapversion=" & EncodeQueryValue(olapversion) & "&drillsqlname=" & EncodeQueryValue(ComboBox1.Text) & "&conndrill=" & EncodeQueryValue(connstr)
         u = New Uri(fullurl)
         WebBrowser1.Url = u
     End Sub
+
+    Private Function EncodeQueryValue(ByVal value As Object) As String
+        Return Uri.EscapeDataString(Convert.ToString(value))
+    End Function
 End Class
