@@ -148,7 +148,7 @@ Class frmrpt_format
         If vTxtFont <> "" Then vFontName = vTxtFont
         If vTxtFontName = "粗体" Then vFontStyle = FontStyle.Bold
         If vTxtFontName = "斜体" Then vFontStyle = FontStyle.Italic
-        If vTxtFontName = "粗斜体" Then vFontStyle = FontStyle.Bold
+        If vTxtFontName = "粗斜体" Then vFontStyle = FontStyle.Bold Or FontStyle.Italic
         If vTxtFontName = "常规" Then vFontStyle = FontStyle.Regular
 
         ' CInt rounds half to even, so a stored size of "10.5" previews as 10, while "11.5"
@@ -167,7 +167,7 @@ Class frmrpt_format
             End If
         Else
             If vtxt1 = "" And vtxt2 = "" And vtxt3 = "" Then
-                vForeColor = Color.FromArgb(255, 255, 255)
+                vForeColor = Color.Black
             Else
                 vForeColor = Color.FromArgb(CInt(vtxt1), CInt(vtxt2), CInt(vtxt3))
             End If
@@ -265,6 +265,7 @@ Class frmrpt_format
         ' With no matching row, the input boxes and sample keep whatever the previous format left
         ' in them.
         If rs.EOF Then
+            conn.Close()
             Exit Sub
         Else
             txtfont.Text = Trim(rs.Fields("font").Value.ToString())
@@ -621,6 +622,7 @@ Class frmrpt_format
         cmd.Parameters.Append(cmd.CreateParameter("idname", ADODB.DataTypeEnum.adVarWChar, ADODB.ParameterDirectionEnum.adParamInput, 255, sIdName))
         rs = cmd.Execute()
         rs = Nothing
+        conn.Close()
         conn = Nothing
         ' Disabling the panel means another section has to be picked before the next edit.
         GroupBox4.Enabled = False
@@ -651,11 +653,11 @@ Class frmrpt_format
     Private Sub PictureBox1_MouseUp(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles picturebox1.MouseUp
         Dim vR, vG, vB, va As String
         Dim vColor As System.Drawing.Color
+        pixX = e.X
+        pixY = e.Y
         vColor = GetPixelColor()
         Dim vtemp As String
         vtemp = vColor.ToString
-        pixX = e.X
-        pixY = e.Y
         ' Relies on Color.ToString giving "Color [A=a, R=r, G=g, B=b]", which holds for the ARGB
         ' colours GetPixel returns. For "Color [A=255, R=12, G=34, B=56]", IndexOf("A") is 7 and
         ' IndexOf("R") is 14, so Substring(7, 14 - 2 - 7) gives "A=255". The minus 2 drops the ",
@@ -694,11 +696,11 @@ Class frmrpt_format
     Private Sub PictureBox1_MouseMove(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles picturebox1.MouseMove
         Dim vR, vG, vB, va As String
         Dim vColor As System.Drawing.Color
+        pixX = e.X
+        pixY = e.Y
         vColor = GetPixelColor()
         Dim vtemp As String
         vtemp = vColor.ToString
-        pixX = e.X
-        pixY = e.Y
         ' Same parsing as in MouseUp. Any change to one copy has to be made to the other as well.
         va = vtemp.Substring(vtemp.IndexOf("A"), vtemp.IndexOf("R") - 2 - vtemp.IndexOf("A"))
         va = va.Substring(va.IndexOf("=") + 1, va.Length - (va.IndexOf("=") + 1))
@@ -752,6 +754,7 @@ Class frmrpt_format
 ' Both the normal path and Resume from L1 end here.
 L0:
         rs = Nothing
+        If conn IsNot Nothing AndAlso (conn.State And ADODB.ObjectStateEnum.adStateOpen) <> 0 Then conn.Close()
         conn = Nothing
         Exit Sub
 L1:
