@@ -63,6 +63,7 @@ Public Class frmrpt_itemimport
             ' The chosen file must be the main scheme file, not one of its " lg.txt", "
             ' rptsql.txt" or " rptmdx.txt" companions.
             TipMsg("请选择末尾不是< lg.txt>且不是< rptsql.txt>,< rptmdx.txt>的同名文件", Tips.提示)
+            conn.Close()
             Exit Sub
         End If
 
@@ -103,6 +104,7 @@ Public Class frmrpt_itemimport
                     If rst.EOF = False Then
                         TipMsg("已有同名方案,请先修改此记事本文件的首行对应部分", Tips.提示)
                         sr.Close()
+                        conn.Close()
                         Exit Sub
                     End If
                     sql = "insert into reportproject(pro_name,rpt_title,rpt_bytime,rpt_br,fprojid)"
@@ -195,12 +197,14 @@ Public Class frmrpt_itemimport
                     hdcolumn = Replace(hdcolumn, "item_output,", "")
                     sql = "insert into reportitem( pro_id,item_output," & hdcolumn & " ) values(" & vprojectid & ",'" & vitemoutputschema & "',"
                     ' With the first header name dropped, data field i pairs with header name i+1.
-                    For i = 0 To colnum - 2
+                    For Each hdcol As String In Split(hdcolumn, ",")
+                        For i = 0 To colnum - 2
 
-                        If sql1(i + 1) = "pro_id" Or sql1(i + 1) = "item_output" Then
-                        Else
-                            sql = sql & "'" & sqltext(str2(i)) & "',"
-                        End If
+                            If sql1(i + 1) = hdcol Then
+                                sql = sql & "'" & sqltext(str2(i)) & "',"
+                                Exit For
+                            End If
+                        Next
                     Next
                     ' Removes the trailing comma left by the loop.
                     sql = Microsoft.VisualBasic.Left(sql, Len(sql) - 1)
@@ -215,22 +219,26 @@ Public Class frmrpt_itemimport
         '--------------------------------------------------
         Dim filenamelg As String
 
-        ' Companion files share the text before the first "." in the full path: "D:\rpt\sales.txt"
-        ' gives "D:\rpt\sales lg.txt", but "D:\v1.2\a.txt" gives "D:\v1 lg.txt".
-        filenamelg = Microsoft.VisualBasic.Left(folderaddress, Microsoft.VisualBasic.InStr(folderaddress, ".") - 1) & " lg.txt"
+        ' Companion files share the text before the last "." in the full path: "D:\rpt\sales.txt"
+        ' gives "D:\rpt\sales lg.txt", and "D:\v1.2\a.txt" gives "D:\v1.2\a lg.txt".
+        filenamelg = Microsoft.VisualBasic.Left(folderaddress, Microsoft.VisualBasic.InStrRev(folderaddress, ".") - 1) & " lg.txt"
 
         '导入lg.txt
         If System.IO.File.Exists(filenamelg) = True Then
             str = ""
-            sr = New System.IO.StreamReader(filenamelg)
+            If ComboBox1.Text = "不指定" Then
+                sr = New System.IO.StreamReader(filenamelg)
+            Else
+                sr = New System.IO.StreamReader(filenamelg, System.Text.Encoding.Default)
+            End If
             str = sr.ReadLine
             '循环语句，循环读取 txt 文档的每一行
             While Not str Is Nothing
                 sqlstr = Split(str, ";")
                 sql = "insert into reportlg(lgtitle,rowcontent,objectcontent,ischart,pro_id,lgkey,rownumber)"
-                ' Fields 3 and 6 are inserted unquoted, so they must be numeric; field 4 is
-                ' replaced by the new pro_id.
-                sql = sql & "values('" & sqltext(sqlstr(0)) & "','" & sqltext(sqlstr(1)) & "','" & sqltext(sqlstr(2)) & "'," & sqlstr(3) & "," & vprojectid & ",'" & sqltext(sqlstr(5)) & "'," & sqlstr(6) & ")"
+                ' Fields 3 and 6 are inserted as quoted literals into numeric columns, so they must be
+                ' numeric; field 4 is replaced by the new pro_id.
+                sql = sql & "values('" & sqltext(sqlstr(0)) & "','" & sqltext(sqlstr(1)) & "','" & sqltext(sqlstr(2)) & "','" & sqltext(sqlstr(3)) & "'," & vprojectid & ",'" & sqltext(sqlstr(5)) & "','" & sqltext(sqlstr(6)) & "')"
                 conn.Execute(sql)
                 str = sr.ReadLine()
             End While
@@ -241,12 +249,16 @@ Public Class frmrpt_itemimport
         End If
         '-----------------------------------------
         Dim filenamesql As String
-        filenamesql = Microsoft.VisualBasic.Left(folderaddress, Microsoft.VisualBasic.InStr(folderaddress, ".") - 1) & " rptsql.txt"
+        filenamesql = Microsoft.VisualBasic.Left(folderaddress, Microsoft.VisualBasic.InStrRev(folderaddress, ".") - 1) & " rptsql.txt"
 
         '导入rptsql.txt
         If System.IO.File.Exists(filenamesql) = True Then
             str = ""
-            sr = New System.IO.StreamReader(filenamesql)
+            If ComboBox1.Text = "不指定" Then
+                sr = New System.IO.StreamReader(filenamesql)
+            Else
+                sr = New System.IO.StreamReader(filenamesql, System.Text.Encoding.Default)
+            End If
             str = sr.ReadLine
             '循环语句，循环读取 txt 文档的每一行
             While Not str Is Nothing
@@ -267,11 +279,15 @@ Public Class frmrpt_itemimport
         '导入rptmdx.txt
         Dim filenamemdx As String
 
-        filenamemdx = Microsoft.VisualBasic.Left(folderaddress, Microsoft.VisualBasic.InStr(folderaddress, ".") - 1) & " rptmdx.txt"
+        filenamemdx = Microsoft.VisualBasic.Left(folderaddress, Microsoft.VisualBasic.InStrRev(folderaddress, ".") - 1) & " rptmdx.txt"
 
         If System.IO.File.Exists(filenamemdx) = True Then
             str = ""
-            sr = New System.IO.StreamReader(filenamemdx)
+            If ComboBox1.Text = "不指定" Then
+                sr = New System.IO.StreamReader(filenamemdx)
+            Else
+                sr = New System.IO.StreamReader(filenamemdx, System.Text.Encoding.Default)
+            End If
             str = sr.ReadLine
             '循环语句，循环读取 txt 文档的每一行
             While Not str Is Nothing
