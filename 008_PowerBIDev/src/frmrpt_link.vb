@@ -30,10 +30,10 @@ Public Class frmrpt_link
         ElseIf Not StrLink.Contains("powerbi\powerbi_default") OrElse strlist(strlist.GetLength(0) - 1) = "powerbi_default" Then
             Call TipMsg("请选择powerbi_default子文件夹下的文件！", Tips.禁止)
         Else
-            ' Keeps only the last folder name with its leading backslash, so
+            ' Keeps the folder path below powerbi_default with its leading backslash, so
             ' "C:\powerbi\powerbi_default\sales" becomes "\sales" and the link becomes
-            ' "/sales/page.asp"; deeper folders lose their upper levels.
-            StrLink = StrLink.Substring(StrLink.LastIndexOf("\"), StrLink.Length - StrLink.LastIndexOf("\"))
+            ' "/sales/page.asp"; deeper folders keep all their levels.
+            StrLink = StrLink.Substring(StrLink.IndexOf("powerbi\powerbi_default") + "powerbi\powerbi_default".Length)
             StrLink = StrLink & "\" & File1.SelectedItem.ToString.Trim
             StrLink = StrLink.Replace("\", "/")
             Me.Close()
@@ -51,12 +51,13 @@ Public Class frmrpt_link
         mystr = myfile.ReadLine
         gettitle = ""
         Do While Not mystr Is Nothing
-            If InStr(mystr, "<title>") <> 0 Then
+            If InStr(mystr, "<title>") <> 0 AndAlso InStr(mystr, "</title>") > InStr(mystr, "<title>") Then
                 ' 7 is the length of "<title>"; the last line holding a title wins.
                 gettitle = Mid(mystr, InStr(mystr, "<title>") + 7, InStr(mystr, "</title>") - InStr(mystr, "<title>") - 7)
             End If
             mystr = myfile.ReadLine
         Loop
+        myfile.Close()
     End Function
 
     Private Sub btnClose_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnClose.Click
