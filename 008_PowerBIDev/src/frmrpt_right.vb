@@ -42,7 +42,8 @@ Public Class frmrpt_right
         ' With no users the tree keeps only the root node, so Nodes(0) still exists for the
         ' caller.
         If rs.EOF Then
-            Exit Sub
+            rs.Close()
+            connection.Close()
         Else
             rs.MoveFirst()
             Do Until rs.EOF
@@ -141,6 +142,7 @@ Public Class frmrpt_right
             For i = 0 To listRight.Items.Count - 1
                 proright1 = ""
                 sqlprojrole = "select rpt_right from reportproject where pro_name=? and fprojid=" & projid
+                If rs2.State = ObjectStateEnum.adStateOpen Then rs2.Close()
                 rs2 = ExecuteSql(connection, sqlprojrole, listRight.Items(i).ToString)
                 proright1 = Trim(rs2.Fields("rpt_right").Value.ToString)
 
@@ -173,8 +175,6 @@ Public Class frmrpt_right
         Dim strSQL As String
         Dim proright As String
 
-        connection.Open(reportconnstr)
-
         If txtSelUser.Text = "" Then
             TipMsg("请选择一个用户", Tips.提示)
             Exit Sub
@@ -184,6 +184,8 @@ Public Class frmrpt_right
             TipMsg("未选择一项", Tips.提示)
             Exit Sub
         End If
+
+        connection.Open(reportconnstr)
 
         ' listRight loses the item only after the update, so SelectedIndex still points to the
         ' same scheme for the read and the write.
@@ -219,8 +221,6 @@ Public Class frmrpt_right
         Dim strSQL As String
         Dim proright1 As String
 
-        connection.Open(reportconnstr)
-
         If txtSelUser.Text = "" Then
             TipMsg("请选择一个用户！", Tips.禁止)
             Exit Sub
@@ -230,9 +230,12 @@ Public Class frmrpt_right
             Exit Sub
         End If
 
+        connection.Open(reportconnstr)
+
         For i = 0 To listRight.Items.Count - 1
             proright1 = ""
             sqlprojrole = "select rpt_right from reportproject where pro_name=?"
+            If rs.State = ObjectStateEnum.adStateOpen Then rs.Close()
             rs = ExecuteSql(connection, sqlprojrole, listRight.Items(i).ToString)
             proright1 = Trim(rs.Fields("rpt_right").Value.ToString)
 
@@ -276,7 +279,7 @@ Public Class frmrpt_right
             connection = New ADODB.Connection
             connection.Open(reportconnstr)
 
-            strSQL = "select pro_name,rpt_right from reportproject"
+            strSQL = "select pro_name,rpt_right from reportproject where fprojid=" & projid
             rs = connection.Execute(strSQL)
 
             listAll.Items.Clear()
