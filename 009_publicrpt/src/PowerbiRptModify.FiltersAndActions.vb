@@ -85,7 +85,7 @@ Partial Public Class PowerbiRptModify
         ' item without actions gives an empty list.
         Dim linklist As New List(Of Object)()
         If Not o.ActionInfo Is Nothing Then
-            If o.ActionInfo.Actions.count > 0 Then
+            If o.ActionInfo.Actions.count > 0 AndAlso Not o.ActionInfo.Actions.Item(0).Drillthrough Is Nothing Then
                 Dim ln = o.ActionInfo.Actions.Item(0).Drillthrough.ReportName.Expression
                 linklist.Add(ln)
                 If Not o.ActionInfo.Actions.Item(0).Drillthrough.Parameters Is Nothing Then
