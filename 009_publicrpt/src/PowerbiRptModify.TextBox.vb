@@ -107,11 +107,15 @@ Partial Public Class PowerbiRptModify
 
         o.Name = name
         o.DocumentMapLabel = maplabel
-        ' A new UserSort is always set, whatever express and scope hold.
-        Dim usersor As New UserSort
-        usersor.SortExpression = express
-        usersor.SortExpressionScope = scope
-        o.UserSort = usersor
+        ' A new UserSort is set only when a sort expression is given.
+        If Not String.IsNullOrEmpty(express) Then
+            Dim usersor As New UserSort
+            usersor.SortExpression = express
+            usersor.SortExpressionScope = scope
+            o.UserSort = usersor
+        Else
+            o.UserSort = Nothing
+        End If
         o.CanGrow = True
         o.CanShrink = True
         o.ActionInfo = saveaction(actionlist)
