@@ -192,12 +192,17 @@ Partial Public Class PowerbiRptModify
                     Dim parent As Object = members.Parent
                     If parent.GetType.Name = "TablixMember" Then
                         Dim p As TablixMember = parent
-                        ' The parent keeps only the removed member's children, and its other
-                        ' children are not put back.
-                        p.TablixMembers.Clear()
+                        ' The removed member's children take its place, and the parent's other
+                        ' children stay.
                         '再把member装入
-                        For u = 0 To newmember_before.TablixMembers.Count - 1
-                            p.TablixMembers.Add(newmember_before.TablixMembers.Item(u))
+                        For u = 0 To p.TablixMembers.Count - 1
+                            If p.TablixMembers.Item(u) Is members Then
+                                p.TablixMembers.RemoveAt(u)
+                                For uu = 0 To newmember_before.TablixMembers.Count - 1
+                                    p.TablixMembers.Insert(u + uu, newmember_before.TablixMembers.Item(uu))
+                                Next
+                                Exit For
+                            End If
                         Next
                     ElseIf parent.GetType.Name = "TablixHierarchy" Then
                         Dim p As TablixHierarchy = parent
