@@ -98,6 +98,7 @@ Partial Public Class PowerbiRptModify
         Catch ex As Exception
             pcnt.RollbackTrans()
             MsgBox(ex.Message)
+            Throw
         Finally
             pcnt.Close()
         End Try
