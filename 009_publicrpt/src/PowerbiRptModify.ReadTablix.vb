@@ -35,9 +35,9 @@ Partial Public Class PowerbiRptModify
                 Dim cell As New Textbox
                 cell.CanGrow = True
                 cell.CanShrink = True
-                If (tablix.TablixBody.TablixRows(i).TablixCells(j).CellContents IsNot Nothing) Then
-                    ' The cell item is taken as a Textbox, so other item types fail this
-                    ' conversion.
+                If (tablix.TablixBody.TablixRows(i).TablixCells(j).CellContents IsNot Nothing) AndAlso TypeOf tablix.TablixBody.TablixRows(i).TablixCells(j).CellContents.ReportItem Is Textbox Then
+                    ' Only Textbox cell items are read; other item types keep the
+                    ' placeholder.
                     cell = tablix.TablixBody.TablixRows(i).TablixCells(j).CellContents.ReportItem
 
                 End If
@@ -103,7 +103,7 @@ Partial Public Class PowerbiRptModify
     Public Shared Function getdetaillabel(ByVal tablix As Tablix)
         Dim list5 As New List(Of Object)
         If tablix.TablixCorner IsNot Nothing Then
-            For i = 0 To tablix.TablixColumnHierarchy.TablixMembers.Count - 1
+            For i = 0 To tablix.TablixCorner.TablixCornerRows.Count - 1
                 Dim cell1 As New List(Of Object)
                 For j = 0 To tablix.TablixCorner.TablixCornerRows(i).Count - 1
                     Dim cell As Textbox = tablix.TablixCorner.TablixCornerRows(i).Item(j).CellContents.ReportItem
@@ -116,6 +116,7 @@ Partial Public Class PowerbiRptModify
                 list5.Add(cell1)
             Next
         End If
+        Return list5
     End Function
     ''' <summary>
     ''' Returns [height, width] in type 3, with height first. Header sizes are added only along the
@@ -265,7 +266,7 @@ Partial Public Class PowerbiRptModify
         Dim temp
         ' Count / 3 is a Double, and the loop bound rounds it to an Integer.
         For j As Integer = 0 To ss1.Count / 3 - 2
-            For i As Integer = 0 To ss1.Count / 3 - 2 * (j + 1)
+            For i As Integer = 0 To ss1.Count / 3 - 2 - j
 
                 If ss1(i * 3).item(0) > ss1((i + 1) * 3).item(0) Then
                     temp = ss1(i * 3)
