@@ -132,7 +132,7 @@ Partial Public Class PowerbiRptModify
             If namelist.Count > 0 Then
                 member.TablixMembers.Add(member_child)
                 member = member.TablixMembers(0)
-                generatemember(namelist, member, stylelist, sizenum)
+                member = generatemember(namelist, member, stylelist, sizenum)
             End If
         End If
         Return member
@@ -182,12 +182,12 @@ Partial Public Class PowerbiRptModify
                 tablix_cell.CellContents = cell_content
                 ' Append the cell while the row has fewer than twice the detail count of cells, or
                 ' at least columnsnum times that count; otherwise insert it at index
-                ' detailnamelist.Count. With 2 detail fields and columnsnum 3, rows of 0–3 or 6+
-                ' cells append, rows of 4 or 5 insert at index 2.
+                ' detailnamelist.Count plus j. With 2 detail fields and columnsnum 3, rows of 0–3 or 6+
+                ' cells append, rows of 4 or 5 insert from index 2.
                 If tablix1.TablixBody.TablixRows(i).TablixCells.Count < detailnamelist.Count * 2 Or tablix1.TablixBody.TablixRows(i).TablixCells.Count >= columnsnum * detailnamelist.Count Then
                     tablix1.TablixBody.TablixRows(i).TablixCells.Add(tablix_cell)
                 Else
-                    tablix1.TablixBody.TablixRows(i).TablixCells.Insert(detailnamelist.Count, tablix_cell)
+                    tablix1.TablixBody.TablixRows(i).TablixCells.Insert(detailnamelist.Count + j, tablix_cell)
                 End If
             Next
         Next
