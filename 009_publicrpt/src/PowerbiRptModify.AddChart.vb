@@ -204,8 +204,8 @@ Partial Public Class PowerbiRptModify
         chart1.ChartCategoryAxes.Add(valueAxes1)
         chart.ChartAreas.Add(chart1)
 
-        chartheight = New ReportSize(100, SizeTypes.Inch)
-        chartwidth = New ReportSize(120, SizeTypes.Inch)
+        chartheight = New ReportSize(100, SizeTypes.Mm)
+        chartwidth = New ReportSize(120, SizeTypes.Mm)
         chart.Height = chartheight
         chart.Width = chartwidth
 
