@@ -125,7 +125,10 @@ Partial Public Class PowerbiRptModify
         ' The bytes keep the image's own encoding, as produced by ImageToByteArray.
         imagedata.Bytes = ImageToByteArray(image)
         embeddedimage.ImageData = imagedata
-        embeddedimage.MIMEType = "image/jpeg"
+        embeddedimage.MIMEType = "image/png"
+        For Each codec As System.Drawing.Imaging.ImageCodecInfo In System.Drawing.Imaging.ImageCodecInfo.GetImageEncoders()
+            If codec.FormatID = image.RawFormat.Guid Then embeddedimage.MIMEType = codec.MimeType
+        Next
 
         newimage.Source = SourceType.Embedded
         embeddedimage.Name = name
