@@ -42,7 +42,11 @@ Public Class PowerbiRptPublish
         list.Clear()
         number = 0
         ' Recursion into subfolders happens only when publishing models.
-        itemlist = FindFile(path, IsModel, Nothing)
+        If path = Nothing OrElse Not Directory.Exists(path) Then
+            itemlist = Nothing
+        Else
+            itemlist = FindFile(path, IsModel, Nothing)
+        End If
         If itemlist Is Nothing Then
             resultlist.Add("publish_all:: " & path & ",上传失败!")
         Else
@@ -295,10 +299,13 @@ Public Class PowerbiRptPublish
         batchHeaderObj.BatchID = rs.CreateBatch()
         rs.BatchHeaderValue = batchHeaderObj
 
-        rs.MoveItem(oldpath, newpath)
-        rs.ExecuteBatch()
-        ' Clear the batch ID so that the session is no longer batching.
-        rs.BatchHeaderValue = Nothing
+        Try
+            rs.MoveItem(oldpath, newpath)
+            rs.ExecuteBatch()
+        Finally
+            ' Clear the batch ID so that the session is no longer batching.
+            rs.BatchHeaderValue = Nothing
+        End Try
     End Sub
 
     Public Function PublishReport_model(ByVal rs As ReportingService2005, ByVal path As String, ByVal ReportFileItem As String, ByVal IsModel As Boolean, ByVal IsCover As Boolean) As String
@@ -310,6 +317,7 @@ Public Class PowerbiRptPublish
             stream.Close()
         Catch e As IOException
             Console.WriteLine(e.Message)
+            Return path & ",上传失败!" & vbCrLf & e.Message
         End Try
         Try
             ' The item name is the file name without its extension ("Sales" for a path ending in
@@ -529,7 +537,6 @@ Public Class PowerbiRptPublish
             If Not (oNode Is Nothing) Then
 
                 resultversion = oNode.InnerText   '输出节点数据
-                doc.Save(configFileName)
             End If
 
         Catch e As Exception
