@@ -334,6 +334,7 @@ Public Class Part009PublicRptTests
         Assert.Equal("Sales report", text(2)(0)(0)(0))
         Assert.Equal(L("/" & folder & "/detail", "region", "=Fields!region.Value"), text(1), New ListComparer())
         Assert.Equal(FontStyle.Bold Or FontStyle.Underline, web.styletofont(CType(text(2)(0)(0)(1), Style)).Style)
+        Assert.Equal(FontStyle.Bold, web.styletofont(web.fonttostyle(New Font("Tahoma", 12, FontStyle.Bold), Color.Red)).Style)
         Assert.Equal(BorderStyles.Solid, CType(text(3), Style).Border.Style.Value)
         Dim image = CType(body(3)(0), List(Of Object))
         Assert.Equal("Image1", image(1))

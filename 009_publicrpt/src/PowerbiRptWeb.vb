@@ -105,20 +105,27 @@ Public Class PowerbiRptWeb
             GlacialList1.Refresh()
         Next
         columnsi = -1
+        Dim selcols As New List(Of Integer)
         For j = 0 To GlacialList1.Items.Count - 1
-            ' The loop starts at 1, so sub-item 0 and column 0 are never removed.
-            For i = 1 To GlacialList1.Columns.Count - 1
+            ' The loop stops at 1, so sub-item 0 and column 0 are never removed. It counts down so
+            ' that a removal does not shift the cells still to be checked.
+            For i = GlacialList1.Columns.Count - 1 To 1 Step -1
                 If (GlacialList1.Items(j).SubItems(i).Selected = True) Then
                     columnsi = i
+                    If Not selcols.Contains(i) Then selcols.Add(i)
                     GlacialList1.Items(j).SubItems.RemoveAt(i)
                 End If
             Next
         Next
-        ' Only one column header is removed: the last selected column index found in the loop
-        ' above.
-        If (GlacialList1.Columns.Count > 0) And (columnsi > 0) Then
-            GlacialList1.Columns.RemoveAt(columnsi)
-        End If
+        ' Every column header whose cells were removed is removed too, from the highest index
+        ' down.
+        selcols.Sort()
+        selcols.Reverse()
+        For Each c As Integer In selcols
+            If (GlacialList1.Columns.Count > c) And (c > 0) Then
+                GlacialList1.Columns.RemoveAt(c)
+            End If
+        Next
         GlacialList1.Refresh()
     End Sub
     ''' <summary>
@@ -229,7 +236,7 @@ Public Class PowerbiRptWeb
         rootTreenode.SelectedImageIndex = 5
         catalogTreeView.Nodes.Add(rootTreenode)
         AddChildNodes(m_rs2005, rootTreenode, rootTreenode, obtype)
-        Cursor.Current = Cursors.WaitCursor
+        Cursor.Current = Cursors.Default
     End Sub
     Public Sub AddChildNodes(ByVal m_reportService As ReportService2005.ReportingService2005, ByVal rootTreeNode As TreeNode, ByVal currentNode As TreeNode, Optional ByVal obtype As ReportService2005.ItemTypeEnum = ReportService2005.ItemTypeEnum.Unknown)
         ' Only folder nodes (image index 0, see GetItemTypeIndex) are listed on the server.
@@ -422,9 +429,9 @@ Public Class PowerbiRptWeb
         If querytxt.IndexOf("User") >= 0 And querytxt.IndexOf("Password") >= 0 Then
             If querytxt.IndexOf("User") < querytxt.IndexOf("Password") Then
                 ' The offset 8 skips "User" plus four more characters, as in "User ID=". For "User
-                ' ID=u1;Password=p1", "User" is at 0 and ";Password" at 10, so the length is 10 -
+                ' ID=u1;Password=p1", "User" is at 0 and the next ";" at 10, so the length is 10 -
                 ' 0 - 8 = 2 and the user name is "u1".
-                getusername = querytxt.Substring(querytxt.IndexOf("User") + 8, querytxt.IndexOf(";Password") - querytxt.IndexOf("User") - 8)
+                getusername = querytxt.Substring(querytxt.IndexOf("User") + 8, querytxt.IndexOf(";", querytxt.IndexOf("User")) - querytxt.IndexOf("User") - 8)
                 If querytxt.IndexOf(";", querytxt.IndexOf("Password")) < 0 Then
                     ' "Password=" is 9 characters. In the same example it starts at 11, so the
                     ' password is read from 20 to the end: "p1".
@@ -433,9 +440,9 @@ Public Class PowerbiRptWeb
                     getpassword = querytxt.Substring(querytxt.IndexOf("Password=") + 9, querytxt.IndexOf(";", querytxt.IndexOf("Password=")) - querytxt.IndexOf("Password=") - 9)
                 End If
             Else
-                ' This branch is for text where the password comes first. It needs ";User"
-                ' somewhere after the password, and the value runs up to that point.
-                getpassword = querytxt.Substring(querytxt.IndexOf("Password") + 9, querytxt.IndexOf(";User") - querytxt.IndexOf("Password") - 9)
+                ' This branch is for text where the password comes first. It needs a ";"
+                ' somewhere after the password, and the value runs up to the first one.
+                getpassword = querytxt.Substring(querytxt.IndexOf("Password") + 9, querytxt.IndexOf(";", querytxt.IndexOf("Password")) - querytxt.IndexOf("Password") - 9)
                 If querytxt.IndexOf(";", querytxt.IndexOf("User")) < 0 Then
                     getusername = querytxt.Substring(querytxt.IndexOf("User") + 8)
                 Else
@@ -574,6 +581,7 @@ Public Class PowerbiRptWeb
         Catch ex As Exception
             MsgBox(ex.Message, , "温馨提示！")
         Finally
+            PowerbiRptModify.public_rs2005.BatchHeaderValue = Nothing
 
         End Try
     End Sub
@@ -639,8 +647,8 @@ Public Class PowerbiRptWeb
             Return Nothing
         End If
 
-        ' Bold is kept only together with underline or strikeout. Italic is kept only when there
-        ' is no decoration. With neither, the font is Regular.
+        ' Bold and italic are combined with underline or strikeout. With none of them, the font is
+        ' Regular.
         If style1.TextDecoration.Value = Microsoft.ReportingServices.RdlObjectModel.TextDecorations.Underline Then
             If style1.FontWeight.Value = Microsoft.ReportingServices.RdlObjectModel.FontWeights.Bold Then
                 fontst = System.Drawing.FontStyle.Bold Or System.Drawing.FontStyle.Underline
@@ -656,6 +664,8 @@ Public Class PowerbiRptWeb
         Else
             fontst = System.Drawing.FontStyle.Regular
         End If
+        If style1.FontWeight.Value = Microsoft.ReportingServices.RdlObjectModel.FontWeights.Bold Then fontst = fontst Or System.Drawing.FontStyle.Bold
+        If style1.FontStyle.Value = Microsoft.ReportingServices.RdlObjectModel.FontStyles.Italic Then fontst = fontst Or System.Drawing.FontStyle.Italic
         If fontst <> System.Drawing.FontStyle.Regular Then
             Dim fontname2 As New System.Drawing.Font(style1.FontFamily.Value,
                                                      CSng(style1.FontSize.Value.ToPoints), fontst, Drawing.GraphicsUnit.Point, 134)
