@@ -185,6 +185,7 @@ Friend Class dwdataconn
                     nextbutton.Enabled = False
                     Command1.Enabled = True
                 End If
+                rs1.Close()
             Else
                 Command1.Enabled = False
                 nextbutton.Enabled = False
@@ -193,6 +194,7 @@ Friend Class dwdataconn
         Catch e As Exception
             TipMsg("发生错误：" & e.Message.ToString, Tips.提示)
         Finally
+            If (conn.State And ADODB.ObjectStateEnum.adStateOpen) <> 0 Then conn.Close()
             conn = Nothing
         End Try
     End Sub
