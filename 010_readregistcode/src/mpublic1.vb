@@ -49,6 +49,7 @@ Module mpublic1
             connok = False
             Exit Function
         Finally
+            If Not conn1 Is Nothing AndAlso conn1.State <> ADODB.ObjectStateEnum.adStateClosed Then conn1.Close()
             rs1 = Nothing
             conn1 = Nothing
         End Try
@@ -94,6 +95,8 @@ Module mpublic1
             connokdata = False
             Exit Function
         Finally
+            If Not rs1 Is Nothing AndAlso rs1.State <> ADODB.ObjectStateEnum.adStateClosed Then rs1.Close()
+            If conn1.State <> ADODB.ObjectStateEnum.adStateClosed Then conn1.Close()
             rs1 = Nothing
             conn1 = Nothing
         End Try
@@ -131,6 +134,8 @@ Module mpublic1
             connokdest = False
             Exit Function
         Finally
+            If Not rs1 Is Nothing AndAlso rs1.State <> ADODB.ObjectStateEnum.adStateClosed Then rs1.Close()
+            If conn1.State <> ADODB.ObjectStateEnum.adStateClosed Then conn1.Close()
             rs1 = Nothing
             conn1 = Nothing
         End Try
@@ -165,6 +170,8 @@ Module mpublic1
             connokdest_groupsetup = False
             Exit Function
         Finally
+            If Not rs1 Is Nothing AndAlso rs1.State <> ADODB.ObjectStateEnum.adStateClosed Then rs1.Close()
+            If conn1.State <> ADODB.ObjectStateEnum.adStateClosed Then conn1.Close()
             rs1 = Nothing
             conn1 = Nothing
         End Try
@@ -353,6 +360,8 @@ Module mpublic1
                 retruen = "0"
             End If
         Finally
+            If Not rs Is Nothing AndAlso rs.State <> ADODB.ObjectStateEnum.adStateClosed Then rs.Close()
+            If cn.State <> ADODB.ObjectStateEnum.adStateClosed Then cn.Close()
             cn = Nothing
         End Try
         getsqlvalue = retruen
@@ -384,6 +393,8 @@ Module mpublic1
                 retruen = "0"
             End If
         Finally
+            If Not rs Is Nothing AndAlso rs.State <> ADODB.ObjectStateEnum.adStateClosed Then rs.Close()
+            If cn.State <> ADODB.ObjectStateEnum.adStateClosed Then cn.Close()
             cn = Nothing
         End Try
         getsqlvalue1 = retruen
