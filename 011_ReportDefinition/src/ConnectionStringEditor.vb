@@ -53,6 +53,7 @@ Public Class ConnectionStringEditor
             value = dlg.ConnectionString
 
         End If
+        dlg.Dispose()
         Return value
 
     End Function
