@@ -28,6 +28,7 @@ Public Class DatasetFilterEditor
            ob1(2) = fm.object1
 
         End If
+        fm.Dispose()
         Return value
     End Function
 
