@@ -103,6 +103,7 @@ Public Class Form5
         If e.Control.GetType().ToString.IndexOf("ComboBox") >= 0 Then
             Dim cb As ComboBox = CType(e.Control, ComboBox)
             If (Not (cb) Is Nothing) Then
+                RemoveHandler cb.LostFocus, AddressOf ComboBox_LostFocus
                 AddHandler cb.LostFocus, AddressOf ComboBox_LostFocus
 
 
@@ -113,15 +114,15 @@ Public Class Form5
     Private Sub ComboBox_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs)
 
         Dim combo As ComboBox = CType(sender, ComboBox)
-        ' Column 0 is the source column. The edited side is read from the combo's text, because
+        ' Column 0 is the source column. The edited side is read from the combo's selected value, because
         ' the cell may not be committed yet when focus leaves. The other side is read from the
         ' cell.
         If DataGridView1.CurrentCell.ColumnIndex = 0 Then
-            sourcefieldname = combo.Text
+            sourcefieldname = Convert.ToString(combo.SelectedValue)
             destfieldname = DataGridView1.CurrentRow.Cells(1).Value.ToString
         Else
             sourcefieldname = DataGridView1.CurrentRow.Cells(0).Value.ToString
-            destfieldname = combo.Text
+            destfieldname = Convert.ToString(combo.SelectedValue)
         End If
         checkdatatype()
     End Sub
