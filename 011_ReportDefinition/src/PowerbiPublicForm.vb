@@ -23,6 +23,7 @@ Public Class PowerbiPublicForm
         Else
             ex.Close()
         End If
+        ex.Dispose()
     End Sub
 
     ''' <summary>
@@ -59,10 +60,10 @@ Public Class PowerbiPublicForm
             Return CInt(CInt(reportsize1.Value) / 10 * 567 * 1 / 15)
 
         ElseIf reportsize1.Type = 2 Then
-            Return CInt(CInt(reportsize1.Value) * 567 * 1 / 15)
+            Return CInt(reportsize1.Value * 567 * 1 / 15)
 
         ElseIf reportsize1.Type = 1 Then
-            Return CInt(CInt(reportsize1.Value) * 2.54 * 567 * 1 / 15)
+            Return CInt(reportsize1.Value * 2.54 * 567 * 1 / 15)
         Else
             Return 0
         End If
@@ -287,12 +288,11 @@ Public Class PowerbiPublicForm
         parameterslist = PowerbiRptModify.readParameters(rptdataset2)
         parameterstr1 = ""
         For i = 0 To parameterslist.Count - 1
-            ' Every name gets a trailing comma, so Split returns one extra empty last element. For
-            ' example, two parameters give {"A","B",""}, and no parameters give a single empty
-            ' string.
+            ' Every name gets a trailing comma, and empty entries are dropped. For example, two
+            ' parameters give {"A","B"}, and no parameters give an empty array.
             parameterstr1 = parameterstr1 & (parameterslist(i).item(0).item(0) & ",")
         Next
-        Return Split(parameterstr1, ",")
+        Return parameterstr1.Split(New Char() {","c}, StringSplitOptions.RemoveEmptyEntries)
     End Function
 
 End Class
