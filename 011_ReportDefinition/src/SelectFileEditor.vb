@@ -24,6 +24,7 @@ Public Class SelectFileEditor
             If folderPath <> "" And folderPath <> Nothing Then
                 If CStr(folderPath(folderPath.Length - 1)) <> "\" Then
                     folderPath += "\"
+                    value = folderPath
                 End If
             End If
         Else
