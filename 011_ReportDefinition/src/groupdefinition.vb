@@ -125,7 +125,7 @@ Public Class groupdefinition
             modify_object.loadreportbody(modify_object.bodysNode)
             modify_object.bodysNode.Expand()
             For i = 0 To reportfunction.Body.ReportItems.Count - 1
-                If reportfunction.Body.ReportItems(i).GetType.Name = "Tablix" And reportfunction.Body.ReportItems(i).Name = ob.item(0).item(1) Then
+                If reportfunction.Body.ReportItems(i).GetType.Name = "Tablix" And reportfunction.Body.ReportItems(i).Name = tablixname Then
                     tablixpre.ob = readtablix(reportfunction.Body.ReportItems(i))
                     tablixpre.loadtablix()
                 End If
