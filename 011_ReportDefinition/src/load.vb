@@ -20,7 +20,7 @@ Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.Event
         'when using this dialog to reload report ,manually closing and reopen ,just show the report design dialog
         'and let reload== false , by default
         Try
-            PowerbiRptModify.conndw = "Data Source=" + Me.dwservername.Text + ";Initial Catalog=" + Me.tbdwname.Text + ";Provider=SQLOLEDB.1;User ID=sa;Password=" + Me.tbpassword.Text + ";Persist Security Info=false;" '查询DW
+            PowerbiRptModify.conndw = "Data Source=" + Me.dwservername.Text + ";Initial Catalog=" + Me.tbdwname.Text + ";Provider=SQLOLEDB.1;User ID=sa;Password=""" + Me.tbpassword.Text.Replace("""", """""") + """;Persist Security Info=false;" '查询DW
             ' Removes the "Provider=...;" segment so SqlClient can use the string. For example
             ' "Data Source=a;Initial Catalog=b;Provider=SQLOLEDB.1;User ID=sa;..." becomes "Data
             ' Source=a;Initial Catalog=b;User ID=sa;...".
@@ -94,7 +94,7 @@ Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.Event
     ''' </summary>
     Public Sub test(ByVal m_connectString As String)
         Dim mytable As New ArrayList
-        Dim m_SqlConnection As System.Data.SqlClient.SqlConnection = New System.Data.SqlClient.SqlConnection
+        Using m_SqlConnection As System.Data.SqlClient.SqlConnection = New System.Data.SqlClient.SqlConnection
         m_SqlConnection.ConnectionString = m_connectString
         If IsNothing(m_SqlConnection) = False Then
             If m_SqlConnection.State = ConnectionState.Closed Then
@@ -115,6 +115,7 @@ Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.Event
 
 
         End If
+        End Using
     End Sub
 
     Private Sub TextBox1_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
