@@ -595,7 +595,7 @@ Public Class navigation_add
                 ' leading "=" is dropped from every expression after the first. For example, "e1"
                 ' and "=e2" give "e1-e2-".
                 For j As Integer = 0 To public_rpt.PowerbiRptModify.getfieldexp(columns).Item(0).Count - 1
-                    Dim valudstringvalue As String
+                    Dim valudstringvalue As String = public_rpt.PowerbiRptModify.getfieldexp(columns).Item(0).item(j).ToString
                     If Not j = 0 Then
                         If public_rpt.PowerbiRptModify.getfieldexp(columns).Item(0).item(j).ToString.IndexOf("=") = 0 Then
                             valudstringvalue = public_rpt.PowerbiRptModify.getfieldexp(columns).Item(0).item(j).ToString.Substring(1)
@@ -624,7 +624,7 @@ Public Class navigation_add
 
             For i As Integer = 0 To public_rpt.PowerbiRptModify.getfieldexp(row).Item(0).Count - 1
                 Dim temprowgroupname As String
-                temprowgroupname = chartname & "__CategoryGroup" & i
+                temprowgroupname = chartname & "_CategoryGroup" & i
                 ' Groups use the same flat six-entry layout that gettablixlist reads: index from
                 ' 1, name, field, field, sort direction and an empty list.
                 rowgroup.Add(i + 1)
@@ -687,7 +687,7 @@ Public Class navigation_add
 
             For i = 0 To public_rpt.PowerbiRptModify.getrowgroup(report, tablename.Text).Count - 1
                 Dim temprowgroupname As String
-                temprowgroupname = chartname & "__CategoryGroup" & i
+                temprowgroupname = chartname & "_CategoryGroup" & i
                 rowgroup.Add(i + 1)
                 rowgroup.Add(temprowgroupname)
                 public_rpt.PowerbiRptModify.getcolumnsgroup(report, tablename.Text)
@@ -761,6 +761,8 @@ Public Class navigation_add
 
         panelvalue.Items.Clear()
         dgfilter.Rows.Clear()
+        GlacialList1.Items.Clear()
+        DataGridView1.Rows.Clear()
 
         ListView3.Items.Clear()
         For Each showdatagroup In treenode.FirstNode.NextNode.NextNode.Nodes
@@ -943,6 +945,7 @@ exit1:
                     newcell.ReadOnly = False
                     datagridview1.Columns.Add("", "")
                 End If
+                datagridview1.Rows(i).Cells(3).ReadOnly = False
                 columnend = True
             Else
                 If datagridview1.Columns.Count >= 4 Then
