@@ -155,6 +155,7 @@ Public Class reportdesign
             ' Find matches on the node key, searching every level. Each child's Tag under the
             ' metadata folder is added to the shared path list.
             tvn = catalogTreeView.Nodes.Find("/元数据数据源", True)
+            public_rpt.PowerbiRptModify.public_metadatapath.Clear()
             For Each tnparent As System.Windows.Forms.TreeNode In tvn
                 For Each tn As System.Windows.Forms.TreeNode In tnparent.Nodes
                     public_rpt.PowerbiRptModify.public_metadatapath.Add(tn.Tag)
@@ -331,7 +332,12 @@ Public Class reportdesign
     Private Sub 查看属性ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lookat.Click
 
         Dim item_pro() As public_rpt.ReportService2005.Property = Nothing
-        item_pro = m_reportService.GetProperties(reportPath, Nothing)
+        Try
+            item_pro = m_reportService.GetProperties(reportPath, Nothing)
+        Catch ex As Exception
+            MsgBox(ex.Message(), MsgBoxStyle.Information, "温馨提示！")
+            Return
+        End Try
 
         For Each t1 As TabPage In TabControl2.TabPages
             If t1.Tag = "查看属性" + reportPath Then
@@ -488,6 +494,7 @@ Public Class reportdesign
         Dim conn As New ADODB.Connection
         Dim rst As New ADODB.Recordset
         conn.Open(vconnstr)
+        Try
 
         Dim sql As String
         sql = "select * from t_connstr "
@@ -498,8 +505,12 @@ Public Class reportdesign
         Do Until rst.EOF
             connection_new = rst.Fields("fconnstr").Value.ToString
             ' The text is converted to Integer implicitly. A NULL or non-numeric ftype turns into
-            ' text that cannot convert, so the conversion throws and stops the loop part way.
-            type_new = rst.Fields("ftype").Value.ToString
+            ' text that cannot convert, and the row is then given type 0.
+            Try
+                type_new = rst.Fields("ftype").Value.ToString
+            Catch ex As InvalidCastException
+                type_new = 0
+            End Try
             name_new = rst.Fields("fname").Value.ToString
             desc_new = rst.Fields("fdesc").Value.ToString
 
@@ -535,6 +546,10 @@ Public Class reportdesign
             End If
             rst.MoveNext()
         Loop
+        Finally
+            If rst.State <> ADODB.ObjectStateEnum.adStateClosed Then rst.Close()
+            conn.Close()
+        End Try
 
     End Sub
 End Class
