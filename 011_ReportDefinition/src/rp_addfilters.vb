@@ -140,7 +140,7 @@ Public Class rp_addfilters
             If cbexpress.SelectedIndex > -1 And fieldtype.Count > 0 Then
                 If fieldtype(cbexpress.SelectedIndex) = "System.String" Then
                     cbtype.SelectedIndex = 0
-                ElseIf fieldtype(cbexpress.SelectedIndex) = "System.Decimal" Or fieldtype(cbexpress.SelectedIndex) = "System.Decimal" Then
+                ElseIf fieldtype(cbexpress.SelectedIndex) = "System.Decimal" Or fieldtype(cbexpress.SelectedIndex) = "System.Double" Or fieldtype(cbexpress.SelectedIndex) = "System.Single" Then
                     cbtype.SelectedIndex = 4
                 ElseIf fieldtype(cbexpress.SelectedIndex) = "System.DateTime" Then
                     cbtype.SelectedIndex = 2
