@@ -39,7 +39,7 @@ Partial Class rp_design
         If toolbox1selecttype = rpobjecttype.仪表 Then
             Dim gaugecomp As rp_gauge.rp_gauge = TryCast(comp1, rp_gauge.rp_gauge)
             comp = gaugecomp
-            If Not iscodeadd Then
+            If Not iscodeadd AndAlso Not comp Is Nothing Then
                 ' The wizard runs only for a component with no linked report item whose name no
                 ' body item uses yet. This keeps it from reopening for a component that already
                 ' has an item.
