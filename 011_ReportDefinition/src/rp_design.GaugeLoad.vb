@@ -275,7 +275,7 @@ Partial Public Class rp_design
         ob(3).item(0).item(2).Insert(0, Nothing)
         ob(3).item(0).item(2).Insert(0, Nothing)
 
-        rp_gauge1.标签值 = ob(3).item(0).item(1).ToString
+        rp_gauge1.标签值 = Convert.ToString(ob(3).item(0).item(1))
 
     End Sub
 
