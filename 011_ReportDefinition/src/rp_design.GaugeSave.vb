@@ -49,6 +49,7 @@ Partial Public Class rp_design
         End If
         temp1.Add(rp_gauge1.标签值)
         temp1.Add(rp_gauge1.ob(3).item(0).item(2))
+        ob(3).clear()
         ob(3).Add(temp1)
 
         ob(4).item(0).item(0) = rp_gauge1.最小值
