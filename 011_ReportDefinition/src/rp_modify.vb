@@ -429,7 +429,7 @@ Public Class rp_modify
             For Each eachtb As TabPage In tabcontrol.TabPages
                 ' `Is` compares the name strings by reference. Only a tab opened on the same list
                 ' entry is treated as related.
-                If eachtb.Tag.item(0).item(1) Is selectnode.Tag.item(0).item(1) Then
+                If eachtb.Tag IsNot Nothing AndAlso eachtb.Tag.item(0).item(1) Is selectnode.Tag.item(0).item(1) Then
                     tabcontrol.SelectedTab = eachtb
                     MsgBox("请先关闭相关窗口！", MsgBoxStyle.OkOnly, "温馨提示！")
                     Exit Sub
