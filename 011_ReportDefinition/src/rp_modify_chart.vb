@@ -229,7 +229,7 @@ Public Class rp_modify_chart
             ' the first series is "X_ChartData1".
             Dim valuename As Object = gaugename & "_ChartData" & 1
             add_value(Nothing, valuename, datasetname.Text)
-            valuename = gaugename & "_" & "_CategoryGroup" & 1
+            valuename = gaugename & "_CategoryGroup" & 1
             add_group(tabgroup, Nothing, valuename, Me.datasetname.Text)
         End If
         Me.filter.GlacialList1.Refresh()
