@@ -179,7 +179,9 @@ Public Class rp_modify_datasources
                     Else
                         nodeparent = node
                     End If
-                    birptweb.treenode_add(myformred.TreeView1, nodeparent.Name, my数据源.数据源名称, myitem, dstype, False)
+                    If nodeparent IsNot Nothing Then
+                        birptweb.treenode_add(myformred.TreeView1, nodeparent.Name, my数据源.数据源名称, myitem, dstype, False)
+                    End If
                 End If
 
                 '修改数据集的所有过滤器
