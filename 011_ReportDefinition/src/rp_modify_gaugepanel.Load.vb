@@ -9,12 +9,15 @@ Imports System.Windows.Forms
 
 Partial Public Class rp_modify_gaugepanel
 	Inherits System.Windows.Forms.UserControl
+
+	Private actionsPadded As Boolean = False
 	
 	Public Sub rp_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
 		' Load can run more than once, so every list and hosted control is cleared before it is
 		' filled again.
 		datasetname.Items.Clear()
 		gaugename.Text = ob(0).item(1)
+		If filter IsNot Nothing Then filter.Dispose()
 		GroupBox1.Controls.Clear()
 		GlacialList1.Items.Clear()
 		type.Items.Clear()
@@ -22,6 +25,7 @@ Partial Public Class rp_modify_gaugepanel
 		scalefill2.Items.Clear()
 		scalefill3.Items.Clear()
 		pointfill.Items.Clear()
+		If addaction IsNot Nothing Then addaction.Dispose()
 		TabPage3.Controls.Clear()
 		' The gauge name can be edited only when treenode is Nothing.
 		If treenode Is Nothing Then
@@ -182,10 +186,12 @@ Partial Public Class rp_modify_gaugepanel
 		If ob(3).count > 0 Then
 			For i As Integer = 0 To ob(3).count - 1
 				GlacialList1.ItemHeight = 35
-				' Two Nothing entries are inserted at the front of the stored list itself,
-				' shifting its entries by two.
-				ob(3).item(i).item(2).Insert(0, Nothing)
-				ob(3).item(i).item(2).Insert(0, Nothing)
+				' On the first load only, two Nothing entries are inserted at the front of the
+				' stored list itself, shifting its entries by two.
+				If Not actionsPadded Then
+					ob(3).item(i).item(2).Insert(0, Nothing)
+					ob(3).item(i).item(2).Insert(0, Nothing)
+				End If
 				Dim action_label As New gauge_label_action(reportnode, ob(3).item(i).item(2), ob(3).item(i).item(1), ob(0).item(2))
 				Dim textbox1 As New TextBox
 				textbox1.Enabled = False
@@ -195,6 +201,7 @@ Partial Public Class rp_modify_gaugepanel
 				GlacialList1.Items(GlacialList1.Items.Count - 1).subitems(0).control = textbox1
 				GlacialList1.Items(GlacialList1.Items.Count - 1).subitems(1).control = action_label
 			Next
+			actionsPadded = True
 		End If
 	End Sub
 End Class
