@@ -188,7 +188,7 @@ Public Class Part011EditingTests
         End Using
         Dim text = Xml()
         Assert.Contains("<ReportParameter Name=""region"">", text)
-        Assert.Contains("<Prompt>region</Prompt>", text) ' a visible parameter is prompted by its name
+        Assert.Contains("<Prompt>Region</Prompt>", text) ' a visible parameter is prompted by its prompt
         Assert.Contains("<Label>North</Label>", text)
         Assert.Matches("<DefaultValue>\s*<Values>\s*<Value>north</Value>", text)
 

@@ -314,14 +314,14 @@ Public Class rp_modify_parameters
         Dim MyMainForm As Object = Me.Parent.Parent.Parent.Parent.Parent
 
         Try
-            ' Combo selections are re-synced from the property grid before validation. FindString
-            ' matches by prefix and gives -1 when nothing matches, which the checks below treat as
+            ' Combo selections are re-synced from the property grid before validation. FindStringExact
+            ' matches the whole text and gives -1 when nothing matches, which the checks below treat as
             ' no selection.
-            ComboBox5.SelectedIndex = ComboBox5.FindString(my参数.B数据集)
-            ComboBox3.SelectedIndex = ComboBox3.FindString(my参数.B值字段)
-            ComboBox4.SelectedIndex = ComboBox4.FindString(my参数.B标签字段)
-            ComboBox10.SelectedIndex = ComboBox10.FindString(my参数.C数据集)
-            ComboBox9.SelectedIndex = ComboBox9.FindString(my参数.C值字段)
+            ComboBox5.SelectedIndex = ComboBox5.FindStringExact(my参数.B数据集)
+            ComboBox3.SelectedIndex = ComboBox3.FindStringExact(my参数.B值字段)
+            ComboBox4.SelectedIndex = ComboBox4.FindStringExact(my参数.B标签字段)
+            ComboBox10.SelectedIndex = ComboBox10.FindStringExact(my参数.C数据集)
+            ComboBox9.SelectedIndex = ComboBox9.FindStringExact(my参数.C值字段)
             parametertype.SelectedIndex = parametertype.FindString(my参数.数据类型)
             ' Query mode requires a dataset and a value field. The label field may be left
             ' unselected, and its SelectedItem is then Nothing.
@@ -393,16 +393,17 @@ Public Class rp_modify_parameters
             End If
 
             ' Visibility maps onto two arguments. 内部 sends hidden True with a Nothing prompt. 隐藏
-            ' sends hidden True with the name as prompt. 可见 sends hidden False with the name as
-            ' prompt. The load code at the 830 branch reads this back by testing whether the
-            ' prompt is Nothing.
+            ' sends hidden True with the prompt, or the name when the prompt is empty. 可见 sends
+            ' hidden False with the same prompt. The load code at the 830 branch reads this back
+            ' by testing whether the prompt is Nothing.
             Dim mystr As String = Nothing
             Dim myboolean As Boolean
             If isinside.Checked Then
                 myboolean = True
             Else
                 myboolean = ishidden.Checked
-                mystr = my参数.名称
+                mystr = my参数.提示
+                If String.IsNullOrEmpty(mystr) Then mystr = my参数.名称
             End If
             ' Modify looks the parameter up by node.Text, which is the name before editing, so a
             ' rename still finds it.
@@ -484,11 +485,11 @@ Public Class rp_modify_parameters
     ''' </summary>
     Private Sub PropertyGrid1_PropertyValueChanged(ByVal s As Object, ByVal e As System.Windows.Forms.PropertyValueChangedEventArgs) Handles PropertyGrid1.PropertyValueChanged
         parametertype.SelectedIndex = parametertype.FindString(my参数.数据类型)
-        ComboBox5.SelectedIndex = ComboBox5.FindString(my参数.B数据集)
-        ComboBox3.SelectedIndex = ComboBox3.FindString(my参数.B值字段)
-        ComboBox4.SelectedIndex = ComboBox4.FindString(my参数.B标签字段)
-        ComboBox10.SelectedIndex = ComboBox10.FindString(my参数.C数据集)
-        ComboBox9.SelectedIndex = ComboBox9.FindString(my参数.C值字段)
+        ComboBox5.SelectedIndex = ComboBox5.FindStringExact(my参数.B数据集)
+        ComboBox3.SelectedIndex = ComboBox3.FindStringExact(my参数.B值字段)
+        ComboBox4.SelectedIndex = ComboBox4.FindStringExact(my参数.B标签字段)
+        ComboBox10.SelectedIndex = ComboBox10.FindStringExact(my参数.C数据集)
+        ComboBox9.SelectedIndex = ComboBox9.FindStringExact(my参数.C值字段)
         Select Case my参数.B可用值类型
             Case "无"
                 RadioButton5.Checked = True
