@@ -546,6 +546,13 @@ Public Class Part011EditingTests
         End Using
         Assert.Equal({headers, corner, groups}, {count("<TablixHeader>"), count("<TablixCornerCell>"), count("<Group Name=")})
         Assert.Equal({"列1", "列2", "列2"}, levels())
+        ' 删除 stays shown when a column group level is picked next, and deletes nothing there.
+        PickIn(tree, "行组区域", "行1", "列2", "详细信息")
+        tree.SelectedNode = PickIn(tree, "列组区域", "列1").Nodes(0)
+        Using d As New Modals()
+            CType(Field(t, "btdel"), ToolStripItem).PerformClick()
+        End Using
+        Assert.Equal(name, Server().Body.ReportItems(0).Name)
         text = Xml()
         ' 行组区域: a total for the inner row group.
         Dim members = Function() Xml().Split({"<TablixMember>"}, StringSplitOptions.None).Length

@@ -356,7 +356,7 @@ Public Class rp_modify_tablix
     Private Sub ToolStripMenuItem3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btdel.Click
         Try
             Dim selectnode = TreeView1.SelectedNode
-            Dim report As New Microsoft.ReportingServices.RdlObjectModel.Report
+            Dim report As Microsoft.ReportingServices.RdlObjectModel.Report = Nothing
             If selectnode.Text = "分组信息" Then
                 report = public_rpt.PowerbiRptModify.delbody_tablix_rowgroup(modify_object.report, ob.item(0).item(1), selectnode.Tag)
             ElseIf selectnode.Text = "详细信息" Then
