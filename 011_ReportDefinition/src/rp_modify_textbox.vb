@@ -14,6 +14,7 @@ Public Class rp_modify_textbox
     Dim scope As String = Nothing
     Dim actionlist As New List(Of Object)
     Dim rowslist As New List(Of Object)
+    Dim originalname As Object = Nothing
     Public textboxvalue As String
     Public grouplist As New List(Of Object) 'grouplist(0)=rowslist; grouplist(1)=columnslist; grouplist(2)=ob;
     Public dataset As String
@@ -60,6 +61,7 @@ Public Class rp_modify_textbox
         End If
         If Not ob Is Nothing Then
             tbname.Text = ob.item(0).item(1)
+            originalname = ob.item(0).item(1)
             tbmap.Text = ob.item(0).item(2)
 
             ' A row with a single cell gets a one-element list holding Nothing as its second side.
@@ -108,7 +110,7 @@ Public Class rp_modify_textbox
                 Else
                     RadioButton1.Checked = True
                 End If
-                If ob.item(0).item(4) = Nothing Then CheckBox1.Checked = False
+                If ob.item(0).item(3) = Nothing Then CheckBox1.Checked = False
                 TextBox2.Text = ob.item(0).item(3)
             Else
                 CheckBox1.Checked = False
@@ -146,7 +148,6 @@ Public Class rp_modify_textbox
                     TextBox4.BackColor = colors.Color
                     TextBox4.Text = borderstyle.Border.Color.Value.Color.Name
                 End If
-            End If
             If Not borderstyle.BackgroundColor.Expression Is Nothing Then
                 cbbj.Checked = True
                 Dim s As String = borderstyle.BackgroundColor.Expression
@@ -164,6 +165,7 @@ Public Class rp_modify_textbox
                 colors = borderstyle.BackgroundColor.Value
                 TextBox9.BackColor = colors.Color
                 TextBox9.Text = borderstyle.BackgroundColor.Value.Color.Name
+            End If
             End If
         Else
             ' A new text box gets only a generated name, and every other field keeps its designer
@@ -194,7 +196,7 @@ Public Class rp_modify_textbox
         If node.Text.IndexOf("文本框") >= 0 Then
             ' ob.item(3) is the border and background style that savedata appends last. The final
             ' argument is the font style of the single saved cell.
-            reportzi = PowerbiRptModify.modifybody_textbox(modify_object1.report, ob.item(0).item(1), tbname.Text, tbmap.Text, express, scope, actionlist, rowslist, ob.item(3), ob.item(2).item(0).item(0).item(1))
+            reportzi = PowerbiRptModify.modifybody_textbox(modify_object1.report, If(originalname, ob.item(0).item(1)), tbname.Text, tbmap.Text, express, scope, actionlist, rowslist, ob.item(3), ob.item(2).item(0).item(0).item(1))
 
         ElseIf node.Text.IndexOf("表") >= 0 Then
             ' grouplist(2) holds ob, as the field declaration notes.
@@ -234,6 +236,10 @@ Public Class rp_modify_textbox
 
     End Sub
     Public Sub savedata()
+        express = Nothing
+        scope = Nothing
+        actionlist = New List(Of Object)
+        rowslist = New List(Of Object)
         ' scope is set only for group sorting and express only while sorting is on. Otherwise both
         ' stay Nothing.
         If CheckBox1.Checked Then
@@ -259,11 +265,11 @@ Public Class rp_modify_textbox
         For amount1 As Integer = 0 To 0
             Dim rowslist1, rowslist11 As New List(Of Object)
             rowslist11.Add(TextBox10.Text)
-            ' An unchecked box stores the ForeColor of TextBox10. A checked box stores the
+            ' An unchecked box stores the BackColor of TextBox1. A checked box stores the
             ' expression text of TextBox1.
             If cbwb.Checked = False Then
-                rowslist11.Add(birptweb.fonttostyle(TextBox10.Font, TextBox10.ForeColor))
-            Else : rowslist11.Add(birptweb.fonttostyle(TextBox10.Font, TextBox1.Text))
+                rowslist11.Add(birptweb.fonttostyle(TextBox1.Font, TextBox1.BackColor))
+            Else : rowslist11.Add(birptweb.fonttostyle(TextBox1.Font, TextBox1.Text))
             End If
             rowslist1.Add(rowslist11)
             rowslist.Add(rowslist1)
