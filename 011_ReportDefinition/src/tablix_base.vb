@@ -34,14 +34,14 @@ Public Class tablix_base
     Private Sub ToolStripButton3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButton3.Click
         Dim report2 As Microsoft.ReportingServices.RdlObjectModel.Report = public_rpt.PowerbiRptModify.modifybody_tablix_base(modify_object1.report, tablixname1, datasetname.Text)
 
-        object1.item(2) = datasetname.Text
         If Not report2 Is Nothing Then
             public_rpt.PowerbiRptModify.PublishReportDefinition(modify_object1.rs, report2, modify_object1.reportpath)
             ' Replaced only after publishing returns, so a failed publish keeps the previous
             ' definition.
             modify_object1.report = report2
+            object1.item(2) = datasetname.Text
+            Me.Parent.Parent.Controls.Remove(Me.Parent)
         End If
-        Me.Parent.Parent.Controls.Remove(Me.Parent)
 
 
     End Sub
