@@ -209,8 +209,11 @@ Public Class tablix_detail
 
         Try
             Dim type_a
-            Dim fvalue = ob.item(0).item(0)
-            type_a = fvalue.GetType.Name
+            type_a = ""
+            If ob.count > 0 Then
+                Dim fvalue = ob.item(0).item(0)
+                type_a = fvalue.GetType.Name
+            End If
             Dim saverows_columns As List(Of Object) = Me.saverows_columns
             Dim reportdef As New Report
             ' This is the same shape test as in the constructor. It also decides which slot of
