@@ -77,7 +77,7 @@ Public Class tablix_filter
             If object1.item(n).count > 5 Then
                 value1 = object1.item(n).item(5)
             End If
-            biform.addfilters(modify_object1.report, tablix_object1.ob.item(0).item(2), Me.GlacialList1, reportnode, object1.item(n).item(0), object1.item(n).item(1), object1.item(n).item(2), object1.item(n).item(3), value1, Nothing)
+            biform.addfilters(modify_object1.report, datasetname1, Me.GlacialList1, reportnode, object1.item(n).item(0), object1.item(n).item(1), object1.item(n).item(2), object1.item(n).item(3), value1, Nothing)
         Next
     End Sub
 
