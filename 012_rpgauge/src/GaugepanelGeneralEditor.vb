@@ -27,6 +27,7 @@ Public Class GaugepanelGeneralEditor
             End If
         End If
         fm_reportvariable.Close()
+        fm_reportvariable.Dispose()
         Return value
     End Function
 
