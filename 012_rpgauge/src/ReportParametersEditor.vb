@@ -10,6 +10,7 @@ Public Class ReportParametersEditor
         If fmselectactionreport.DialogResult = Windows.Forms.DialogResult.OK Then
             pagepath = fmselectactionreport.reportpath
         End If
+        fmselectactionreport.Dispose()
         ' An empty path keeps the old value and leaves GlobalClass._参数 untouched. The path is
         ' empty on cancel, or on OK with no report chosen.
         If (pagepath.Length > 0) Then
