@@ -18,6 +18,7 @@ Public Class TableOperationEditor
             ob.item(2) = fm_reportvariable.object1
         End If
         fm_reportvariable.Close()
+        fm_reportvariable.Dispose()
         Return value
     End Function
 
