@@ -19,6 +19,7 @@ Public Class Tableix_LableNameEditor
 
         End If
         fm_reportvariable.Close()
+        fm_reportvariable.Dispose()
         Return value
     End Function
 
