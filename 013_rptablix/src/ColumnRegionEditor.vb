@@ -20,6 +20,7 @@ Public Class ColumnRegionEditor
             ob.item(5) = fm.ob.item(5)
         End If
         fm.Close()
+        fm.Dispose()
         ' ob is edited in place, and the grid value is returned unchanged.
         Return value
     End Function
@@ -41,6 +42,7 @@ Public Class detailLableRegion
         Dim j As Integer
         myPageName = "数值标题区域"
         '开始准备数据集
+        sortexp = New List(Of Object)
 
         For i = 0 To ob.item(2).item(0).count / 2 - 1
             sortexp.Add(ob.item(2).item(1).item(ob.item(2).item(1).count - 1).item(i).item(2).item(0).item(0).item(0))
@@ -93,6 +95,7 @@ Public Class detailLableRegion
 
         End If
         listclmn.Hide()
+        listclmn.Dispose()
         Return value
 
     End Function
