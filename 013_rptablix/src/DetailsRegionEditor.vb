@@ -52,6 +52,7 @@ Public Class DetailsRegionEditor
         End If
 
         numbers.Hide()
+        numbers.Dispose()
         Return value
     End Function
 
