@@ -19,6 +19,7 @@ Public Class FontStyleEditor
             value = form.Font
         End If
         ' On Cancel the incoming value goes back unchanged, so the grid keeps the old font.
+        form.Dispose()
         Return value
     End Function
 
