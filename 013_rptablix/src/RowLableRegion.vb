@@ -64,6 +64,7 @@ Public Class RowLableRegion
         End If
 
         row_lables.Hide()
+        row_lables.Dispose()
 
 
         Return value
