@@ -18,6 +18,7 @@ Public Class FilterEditor
         If filter.DialogResult = DialogResult.OK Then
             ob.Item(1) = filter.object1
         End If
+        filter.Dispose()
         Return value
     End Function
 
