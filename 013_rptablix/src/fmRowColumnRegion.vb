@@ -198,7 +198,11 @@ Public Class fmRowColumnRegion
     ''' </summary>
     Sub detail_query(ByVal sender As Object, ByVal e As System.EventArgs)
         Dim sender1 As Object = sender
-        Me.TabControl1.Controls.Remove(TabControl1.SelectedTab)
+        Dim closedTab As TabPage = TabControl1.SelectedTab
+        Me.TabControl1.Controls.Remove(closedTab)
+        If closedTab IsNot Nothing Then
+            closedTab.Dispose()
+        End If
     End Sub
     Private Sub tabcontrolclose_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles tabcontrolclose.Click
         If Me.TabControl1.SelectedTab IsNot Nothing Then
