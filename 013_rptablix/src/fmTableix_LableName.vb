@@ -111,10 +111,12 @@ Public Class fmTableix_LableName
         Next
 
         If jsonstr.Length > 0 Then
-            ' Drops the trailing comma. GlobalClass._定义标签_值 keeps its old value when no dataset
+            ' Drops the trailing comma. GlobalClass._定义标签_值 is cleared when no dataset
             ' has fields.
             jsonstr = jsonstr.Substring(0, jsonstr.Length - 1)
             GlobalClass._定义标签_值 = Split(jsonstr, ",")
+        Else
+            GlobalClass._定义标签_值 = New String() {}
         End If
 
 
@@ -129,7 +131,7 @@ Public Class fmTableix_LableName
             ' the last one's values end up in the panel.
             DataGridView1.Rows(DataGridView1.CurrentCell.RowIndex).Selected = True
             If DataGridView1.Rows(i).Selected Then
-                PropertyValue(i)
+                PropertyValue(DT.Rows.IndexOf(CType(DataGridView1.Rows(i).DataBoundItem, DataRowView).Row))
             End If
         Next
     End Sub
