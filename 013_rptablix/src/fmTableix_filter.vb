@@ -113,14 +113,14 @@ Public Class fmTableix_filter
         Me.object1.clear()
         list1 = New List(Of Object)
         For i = 0 To DataGridView1.Rows.Count - 1
-            list1.Clear()
+            list1 = New List(Of Object)
             list1.Add(DataGridView1.Item(0, i).Value.ToString())
+            list1.Add(DataGridView1.Item(1, i).Value.ToString())
             list1.Add(DataGridView1.Item(2, i).Value.ToString())
             list1.Add(DataGridView1.Item(3, i).Value.ToString())
             list1.Add(Nothing)
             list1.Add(DataGridView1.Item(4, i).Value.ToString())
             list1.Add(Nothing)
-            list1.Add(DataGridView1.Item(6, i).Value.ToString())
             Me.object1.add(list1)
         Next
     End Sub
@@ -231,7 +231,7 @@ Public Class fmTableix_filter
         For i = 0 To readset.Count - 1
             ' A field named A becomes "=Fields!A.Value". Fields A and B give
             ' "=Fields!A.Value,=Fields!B.Value" before the split. With no matching dataset, the
-            ' shared expression list keeps its earlier value.
+            ' shared expression list is cleared.
             If readset.item(i).item(0).item(1) = datasetname1 Then
                 For j = 0 To readset.item(i).item(1).count - 1
                     cbexpress.Items.Add("=Fields!" + readset.item(i).item(1).item(j).item(0) + ".Value")
@@ -243,6 +243,8 @@ Public Class fmTableix_filter
         If str.Length > 0 Then
             str = str.Substring(0, str.Length - 1)
             GlobalClass._筛选器_表达式 = Split(str, ",")
+        Else
+            GlobalClass._筛选器_表达式 = New String() {}
         End If
 
         ' Between must stay first, because the OK button keeps value 2 only when SelectedIndex is
