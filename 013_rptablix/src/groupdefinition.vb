@@ -44,7 +44,7 @@ Public Class groupdefinition
         '名称
         ob.item(0).item(1) = my分组信息.名称
         '表达式
-        ob.item(0).item(2) = my分组信息.表达式
+        ob.item(0).item(2) = my分组信息.分组表达式
         '排序表达式
         ob.item(0).item(3) = my分组信息.排序表达式
         ' Any value other than "升序", including an empty one, is saved as Descending.
@@ -256,6 +256,8 @@ Public Class groupdefinition
         If t.Length > 0 Then
             t = t.Substring(0, t.Length - 1)
             GlobalClass._筛选器_表达式 = Split(t, ",")
+        Else
+            GlobalClass._筛选器_表达式 = New String() {}
         End If
 
         cboperator.Items.Add(Microsoft.ReportingServices.RdlObjectModel.Operators.Between)
