@@ -15,8 +15,8 @@ Public Class rp_modify_textbox
         InitializeComponent()
         ob = listob
         If ob.Item(1).count > 0 Then
-            For i = 1 To 2
-                If ob.Item(1).item(0) Is Nothing Then
+            For i = 2 To 1 Step -1
+                If ob.Item(1).item(0) Is Nothing AndAlso i < ob.Item(1).count Then
                     ob.Item(1).RemoveAt(i)
                 End If
             Next
@@ -100,6 +100,8 @@ Public Class rp_modify_textbox
             ' With no existing definition a new text box name is generated.
             Dim textboxname1 = birptweb.generateobname(PowerbiRptModify.public_textboxname, 1)
             my表详细区域设计.名称 = textboxname1.ToString
+            PropertyGrid1.SelectedObject = my表详细区域设计
+            Return
         End If
         ' The font style is read from rows entry [0][0][1], the same place savedata writes it.
         Dim stylename1 As Microsoft.ReportingServices.RdlObjectModel.Style = ob.Item(2).Item(0).Item(0).Item(1)
@@ -204,10 +206,12 @@ Public Class rp_modify_textbox
                 Next
             End If
         Next
-        ' When no field matched, the earlier value of _定义标签_值 is left as it was.
+        ' When no field matched, _定义标签_值 is cleared.
         If xx1.Length > 0 Then
             xx1 = xx1.Substring(0, xx1.Length - 1)
             GlobalClass._定义标签_值 = Split(xx1, ",")
+        Else
+            GlobalClass._定义标签_值 = New String() {}
         End If
         '*****************************
         '*********重定位标签******************
@@ -342,6 +346,7 @@ Public Class rp_modify_textbox
     Dim scope As String = Nothing
     Dim actionlist As New List(Of Object)
     Dim rowslist As New List(Of Object)
+    Dim oldtextboxname As Object = Nothing
     Public textboxvalue As String
     Public birptweb As New PowerbiRptWeb
     Public biform As New PowerbiPublicForm
@@ -364,7 +369,7 @@ Public Class rp_modify_textbox
         ' Without a group list the text box is changed in the report body rather than inside a
         ' tablix row group.
         If grouplist Is Nothing Then
-            _report = PowerbiRptModify.modifybody_textbox(modify_object1.report, ob.item(0).item(1), my表详细区域设计.名称, my表详细区域设计.文档结构图, express, scope, actionlist, rowslist, Nothing, Nothing)
+            _report = PowerbiRptModify.modifybody_textbox(modify_object1.report, If(oldtextboxname, ob.item(0).item(1)), my表详细区域设计.名称, my表详细区域设计.文档结构图, express, scope, actionlist, rowslist, Nothing, Nothing)
         Else
 
             ' The rebuilt ob goes into slot 2 of grouplist before the tablix row group is
@@ -372,7 +377,7 @@ Public Class rp_modify_textbox
             grouplist.Item(2) = ob
             Dim ob2 As Object = ob
             Dim tablixname2 As Object = tablixname
-            _report = PowerbiRptModify.modifybody_tablix_rowgroup(modify_object1.report, tablixname2, grouplist, ob.item(0).item(1))
+            _report = PowerbiRptModify.modifybody_tablix_rowgroup(modify_object1.report, tablixname2, grouplist, If(oldtextboxname, ob.item(0).item(1)))
             ' This call is late bound. The control five Parent levels up must expose ob,
             ' fmRowGroupRegion_Load and TreeView1, or it fails at run time.
             Dim tabix As Object = Me.Parent.Parent.Parent.Parent.Parent
@@ -397,6 +402,7 @@ Public Class rp_modify_textbox
         End If
     End Sub
     Public Sub savedata()
+        If ob IsNot Nothing Then oldtextboxname = ob.item(0).item(1)
         If my表详细区域设计.文本框启用交互式排序 Then
             If modifytype1 = PowerbiPublicForm.modifytype.行标题 Then '行标题
                 scope = Me.sortscope
@@ -454,6 +460,7 @@ Public Class rp_modify_textbox
         list1.Add(my表详细区域设计.列)
         list1.Add(birptweb.fonttostyle(my表详细区域设计.字体样式, my表详细区域设计.ztcolor))
         list2.Add(list1)
+        Me.rowslist = New List(Of Object)
         Me.rowslist.Add(list2)
         '*************************************************************************************
 
@@ -572,7 +579,7 @@ Public Class rp_modify_textbox
             DataGridView1.Rows(DataGridView1.CurrentCell.RowIndex).Selected = True
             If DataGridView1.Rows(i).Selected = True Then
 
-                PropertyValue(i)
+                PropertyValue(DT.Rows.IndexOf(CType(DataGridView1.Rows(i).DataBoundItem, DataRowView).Row))
 
             End If
         Next
