@@ -27,6 +27,7 @@ Public Class tablix_base
         ' Closes the panel by removing its parent from the grandparent's controls. Nothing is
         ' saved.
         Me.Parent.Parent.Controls.Remove(Parent)
+        Parent.Dispose()
     End Sub
 
     Dim my常规 As New General
@@ -58,9 +59,10 @@ Public Class tablix_base
     Private Sub ToolStripButton3_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ToolStripButton3.Click
         Dim reportobject As Report
 
-        ' The combo sits in a hidden panel, so it is synced from the grid value. FindString
-        ' matches by prefix, and no match gives -1, which empties Text.
-        datasetname.SelectedIndex = datasetname.FindString(my常规.数据集)
+        ' The combo sits in a hidden panel, so it is synced from the grid value. An exact
+        ' match is required, and with no match the current Text is kept.
+        Dim idx As Integer = datasetname.FindStringExact(my常规.数据集)
+        If idx >= 0 Then datasetname.SelectedIndex = idx
         reportobject = PowerbiRptModify.modifybody_tablix_base(modify_object1.report, tablixname1, datasetname.Text)
         object1.item(2) = datasetname.Text
 
@@ -71,5 +73,6 @@ Public Class tablix_base
             modify_object1.report = reportobject
         End If
         Me.Parent.Parent.Controls.Remove(Parent)
+        Parent.Dispose()
     End Sub
 End Class
