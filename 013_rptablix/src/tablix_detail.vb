@@ -180,7 +180,7 @@ Public Class tablix_detail
     ''' </summary>
     Public Function getlist() As List(Of Object)
         Dim aa As New List(Of Object)
-        If ob_1.count > 0 Then
+        If ob_1 IsNot Nothing AndAlso ob_1.count > 0 Then
             For index As Integer = 0 To ob_1.count - 1
 
                 Dim item = (ob_1.item(index))
@@ -191,7 +191,7 @@ Public Class tablix_detail
                     Dim style2 As New Style
                     ' Styles are taken from the first cell of the row so the new cell matches it,
                     ' with the text color set to black.
-                    style1 = ob_1.item(index).item(0).item(2).item(0).item(0).item(1)
+                    style1 = CType(CType(ob_1.item(index).item(0).item(2).item(0).item(0).item(1), Style).DeepClone(), Style)
                     style1.Color = New ReportExpression(Of ReportColor) With {.Value = New ReportColor(Drawing.Color.Black)}
                     style2 = ob_1.item(index).item(0).item(3)
 
@@ -262,13 +262,15 @@ Public Class tablix_detail
             Dim listobject As Object = getlist()
             If listobject.count > 0 Then
 
-                For a As Integer = 0 To ob_1.count - 1
+                If iii = 1 Then
+                    For a As Integer = 0 To ob_1.count - 1
 
-                    ' Each data row gets one new cell at the end, so all rows keep the same
-                    ' length.
-                    ob_1.item(a).add(listobject(a)) '插入一个单元格
+                        ' Each data row gets one new cell at the end, so all rows keep the same
+                        ' length.
+                        ob_1.item(a).add(listobject(a)) '插入一个单元格
 
-                Next
+                    Next
+                End If
 
                 ' The editor holds the new cell of the first data row.
                 Dim detailtext As New detail_textbox(modify_object, tablixname, listobject.item(0), Nothing, dataset)
@@ -327,7 +329,7 @@ Public Class tablix_detail
 
             For a As Integer = 0 To ob_1.count - 1
                 Dim b = New List(Of Object)
-                ob_1.item(a).RemoveAt(colpos - 2)
+                If colpos > 0 Then ob_1.item(a).RemoveAt(colpos - 1)
             Next
         End If
 

@@ -46,6 +46,11 @@ Namespace Microsoft.ReportingServices.RdlObjectModel
         Protected Function NewList(Of T)() As RdlCollection(Of T)
             Return New RdlCollection(Of T)(Me)
         End Function
+
+        ''' <summary>A copy of this object and all it holds, made through its RDL form; the copy has no parent.</summary>
+        Public Function DeepClone() As ReportObject
+            Return Serialization.RdlSerializer.Copy(Me)
+        End Function
     End Class
 
     ''' <summary>The list type of every list property; items added get this list's owner as Parent.</summary>

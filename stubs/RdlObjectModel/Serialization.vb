@@ -85,6 +85,11 @@ Namespace Microsoft.ReportingServices.RdlObjectModel.Serialization
             Return report
         End Function
 
+        Friend Shared Function Copy(o As ReportObject) As ReportObject
+            Dim s As New RdlSerializer
+            Return s.ReadObject(s.WriteObject(o, o.GetType().Name, RdlNs.Rdl2010), o.GetType())
+        End Function
+
         ' ------------------------------------------------------------------------------------ writing
 
         Private Shared Function Props(t As Type) As IEnumerable(Of PropertyInfo)
