@@ -111,15 +111,15 @@ Public Class ucTableix_filter
         object1.clear()
         list1 = New List(Of Object)
         For i = 0 To DataGridView1.Rows.Count - 1
-            list1.Clear()
+            list1 = New List(Of Object)
             list1.Add(DataGridView1.Item(0, i).Value.ToString)
+            list1.Add(DataGridView1.Item(1, i).Value.ToString)
             list1.Add(DataGridView1.Item(2, i).Value.ToString)
             list1.Add(DataGridView1.Item(3, i).Value.ToString)
-            ' Slots 3 and 5 are left as Nothing, so each entry has seven items.
+            ' Slots 4 and 6 are left as Nothing, so each entry has seven items.
             list1.Add(Nothing)
             list1.Add(DataGridView1.Item(4, i).Value.ToString)
             list1.Add(Nothing)
-            list1.Add(DataGridView1.Item(6, i).Value.ToString)
             object1.add(list1)
         Next i
     End Sub
