@@ -22,7 +22,9 @@ Public Class ReadOnlyPropertyGridProperties
         System.Reflection.BindingFlags.CreateInstance)
         ' Changes the attribute object held by the descriptor, not a copy, so the grid sees it on
         ' its next refresh.
-        fld.SetValue(attributes(attrType), [readOnly])
+        If Not attributes(attrType) Is System.ComponentModel.ReadOnlyAttribute.Default Then
+            fld.SetValue(attributes(attrType), [readOnly])
+        End If
     End Sub
     Public Sub SetPropertyVisibility(ByVal obj As Object,
                                         ByVal propertyName As String,
@@ -38,6 +40,8 @@ Public Class ReadOnlyPropertyGridProperties
         BindingFlags.NonPublic)
         ' Same approach as SetPropertyReadOnly, using BrowsableAttribute's private field to show
         ' or hide the property.
-        fld.SetValue(attributes(attrType), visible)
+        If Not attributes(attrType) Is BrowsableAttribute.Default Then
+            fld.SetValue(attributes(attrType), visible)
+        End If
     End Sub
 End Class
