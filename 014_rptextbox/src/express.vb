@@ -17,15 +17,17 @@ Public Class express
             Dim type_fileds As New TreeNode
             Dim type_dataset As New TreeNode
             Dim type_variables As New TreeNode
+            Dim type_color As New TreeNode
             type_param.Text = "参数"
             type_fileds.Text = "字段"
             type_dataset.Text = "数据集"
             type_variables.Text = "变量"
-            type_variables.Text = "颜色"
+            type_color.Text = "颜色"
             tvtype.Nodes.Add(type_param)
             tvtype.Nodes.Add(type_fileds)
             tvtype.Nodes.Add(type_dataset)
             tvtype.Nodes.Add(type_variables)
+            tvtype.Nodes.Add(type_color)
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Information, "温馨提示！")
         End Try
