@@ -82,6 +82,7 @@ Public Class FontStyleEditor
         If result = DialogResult.OK Then
             value = font_dialog.Font
         End If
+        font_dialog.Dispose()
 
         Return value 'EditValue
     End Function
@@ -131,6 +132,7 @@ Public Class RegionDefinitionEditor
             End If
         End If
         Form_report.Close()
+        Form_report.Dispose()
         Return value
     End Function '编辑属性值
 
