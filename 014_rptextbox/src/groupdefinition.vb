@@ -147,7 +147,7 @@ Public Class groupdefinition
             '展开修改前选中节点
             modify_object.bodysnode.Expand()
             For i As Integer = 0 To myreportdefine.Body.ReportItems.Count - 1
-                If myreportdefine.Body.ReportItems(i).GetType().Name = "Tablix" And myreportdefine.Body.ReportItems(i).Name = ob.item(0).item(1) Then
+                If myreportdefine.Body.ReportItems(i).GetType().Name = "Tablix" And myreportdefine.Body.ReportItems(i).Name = tablixname Then
                     d.ob = public_rpt.PowerbiRptModify.readtablix(myreportdefine.Body.ReportItems(i))
                     d.loadtablix()
                 End If
