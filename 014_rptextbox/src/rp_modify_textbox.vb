@@ -41,11 +41,27 @@ Public Class rp_modify_textbox
     Private scope As String = Nothing
     Private actionlist As New List(Of Object)
     Private rowslist As New List(Of Object)
+    Private origentries As New List(Of Object)
+    Private origvalues As New List(Of Object())
     Public textboxvalue As String
     Public grouplist As New List(Of Object)
     Private Sub ToolStripButton2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButton2.Click
         ' Setting DialogResult closes the modal dialog without calling savedata.
+        restoreob()
         Me.DialogResult = Windows.Forms.DialogResult.Cancel
+    End Sub
+    Private Sub restoreob()
+        If ob Is Nothing Then Exit Sub
+        For i As Integer = ob.count - 1 To 0 Step -1
+            ob.RemoveAt(i)
+        Next
+        For i As Integer = 0 To origentries.Count - 1
+            origentries(i).item(0) = origvalues(i)(0)
+            origentries(i).item(1) = origvalues(i)(1)
+            origvalues(i)(0).item(0) = origvalues(i)(2)
+            origvalues(i)(1).item(0) = origvalues(i)(3)
+            ob.add(origentries(i))
+        Next
     End Sub
     Public dataset As String
     Private my表详细区域设计 As New TableSetting
@@ -74,6 +90,10 @@ Public Class rp_modify_textbox
                     listvalue.Add(Nothing)
                     ob.item(i).add(listvalue)
                 End If
+            Next
+            For i As Integer = 0 To ob.count - 1
+                origentries.Add(ob.item(i))
+                origvalues.Add(New Object() {ob.item(i).item(0), ob.item(i).item(1), ob.item(i).item(0).item(0), ob.item(i).item(1).item(0)})
             Next
             ' Without AllowNew off, the grid shows a blank new row that has no matching entry in
             ' ob.
@@ -111,7 +131,7 @@ Public Class rp_modify_textbox
             DataGridView1.Rows(DataGridView1.CurrentCell.RowIndex).Selected = True
             If DataGridView1.Rows(i).Selected = True Then
                 Selected_i = i
-                PropertyValue(i)
+                PropertyValue(DT.Rows.IndexOf(CType(DataGridView1.Rows(i).DataBoundItem, DataRowView).Row))
             End If
         Next
     End Sub
