@@ -102,9 +102,8 @@ Public Class rp_textbox
             Me.ForeColor = Value
             _字体颜色 = Value
             ztcolor = Value
-            ' Only named colours round-trip. Red gives "Red", which FromName maps back to Red. A
-            ' custom colour such as ARGB 255,18,52,86 gives "ff123456", and FromName turns that
-            ' into a colour with all channels zero.
+            ' Named colours give their name, e.g. "Red". A custom colour such as ARGB 255,18,52,86
+            ' gives "ff123456", which ColorFromExpression reads back as the same ARGB value.
             _字体颜色表达式 = Value.Name
         End Set
 
@@ -120,7 +119,7 @@ Public Class rp_textbox
             _字体颜色表达式 = Value
             ztcolor = Value
             ' ForeColor is not updated here; it changes on the next read of 字体颜色.
-            _字体颜色 = Color.FromName(_字体颜色表达式)
+            _字体颜色 = ColorFromExpression(_字体颜色表达式)
         End Set
 
     End Property
@@ -150,7 +149,7 @@ Public Class rp_textbox
         Set(ByVal Value As String)
             _边框颜色表达式 = Value
             bkcolor = Value
-            _边框颜色 = Color.FromName(_边框颜色表达式)
+            _边框颜色 = ColorFromExpression(_边框颜色表达式)
         End Set
     End Property
 
@@ -161,7 +160,7 @@ Public Class rp_textbox
     Public Property 背景颜色() As Color
 
         Get
-            Me.BackColor = _背景颜色
+            If _背景颜色.A = 255 Then Me.BackColor = _背景颜色
 
             Return _背景颜色
         End Get
@@ -183,7 +182,7 @@ Public Class rp_textbox
         Set(ByVal Value As String)
             _背景颜色表达式 = Value
             bjcolor = Value
-            _背景颜色 = Color.FromName(_背景颜色表达式)
+            _背景颜色 = ColorFromExpression(_背景颜色表达式)
         End Set
     End Property
 
@@ -604,4 +603,12 @@ Public Class rp_textbox
     ''' Shown in the grid until the drill-through editor returns a value.
     ''' </summary>
     Private _钻取 As String = "(集合)"
+
+    Public Shared Function ColorFromExpression(ByVal name As String) As Color
+        Dim argb As Integer
+        If Integer.TryParse(name, System.Globalization.NumberStyles.HexNumber, Nothing, argb) Then
+            Return Color.FromArgb(argb)
+        End If
+        Return Color.FromName(name)
+    End Function
 End Class
