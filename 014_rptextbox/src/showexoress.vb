@@ -28,12 +28,13 @@ Public Class PowerbiPublicForm
         Else
             express1.Close()
         End If
+        express1.Dispose()
     End Sub
 
 
     ''' <summary>
     ''' Converts a report size to pixels at 567 twips per cm and 15 twips per pixel, which is 37.8
-    ''' px per cm. The value is rounded to whole units first, e.g. 2 cm → 2 * 567 / 15 = 75.6 → 76.
+    ''' px per cm. For example, 2 cm → 2 * 567 / 15 = 75.6 → 76.
     ''' Any unit other than mm, cm or inch returns 0.
     ''' </summary>
     Public Shared Function unitconvert(ByVal reportsize1 As ReportSize) As Integer
@@ -42,9 +43,9 @@ Public Class PowerbiPublicForm
             ' Millimetres are divided by 10 to get centimetres, e.g. 20 mm → 75.6 → 76.
             sizeint = CInt(reportsize1.Value) / 10 * 567 * 1 / 15
         ElseIf reportsize1.Type = Microsoft.ReportingServices.RdlObjectModel.SizeTypes.Cm Then
-            sizeint = CInt(reportsize1.Value) * 567 * 1 / 15
+            sizeint = reportsize1.Value * 567 * 1 / 15
         ElseIf reportsize1.Type = Microsoft.ReportingServices.RdlObjectModel.SizeTypes.Inch Then
-            sizeint = CInt(reportsize1.Value) * 2.54 * 567 * 1 / 15
+            sizeint = reportsize1.Value * 2.54 * 567 * 1 / 15
         End If
         Return sizeint
     End Function
@@ -251,7 +252,7 @@ Public Class PowerbiPublicForm
             ' Each parameter entry is late-bound; item(0).item(0) is taken as its name.
             returnstring = returnstring & (parameterlist(i).item(0).item(0) & ",")
         Next
-        returnstr = Split(returnstring, ",")
+        returnstr = returnstring.Split(New Char() {","c}, StringSplitOptions.RemoveEmptyEntries)
         Return returnstr
 
     End Function
@@ -275,6 +276,7 @@ Public Class ReportParametersEditor
         If showdialog1.DialogResult = DialogResult.OK Then
             reportpath = showdialog1.reportpath
         End If
+        showdialog1.Dispose()
         ' On cancel or an empty path, the old value is returned and the parameter list is left
         ' unchanged.
         If reportpath.Length > 0 Then
