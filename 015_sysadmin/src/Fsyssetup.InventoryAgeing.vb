@@ -188,9 +188,9 @@ Partial Public Class Fsyssetup
                     ' Unlike the Kingdee call, the second argument here is "1" and not the package
                     ' name.
                     M_admin.vresult = M_admin.dl3.ExecutePackage(M_admin.vpkgpath, "1", M_admin.pkgvar, M_admin.pkgconn)
-                    ' This assignment replaces errcode rather than appending to it.
+                    ' This assignment appends to errcode so earlier error text is kept.
                     If Not M_admin.vresult = "0" Then
-                        M_admin.errcode = M_admin.vresult
+                        M_admin.errcode = M_admin.errcode & M_admin.vresult
                     End If
                 End If
 
