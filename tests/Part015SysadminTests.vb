@@ -89,6 +89,7 @@ Public Class Part015SysadminTests
         Dim w = Account("p015sys")
         w.Run("insert into t_branch(fbr,fname,databasename,sourceservername,sourceusername,sourceuserpass) values('01','B1','src1','127.0.0.1','sa','x')")
         w.Run("insert into acct_period values(1,'01','" & w.Name & "','2020-01-01','2049-12-31')")
+        w.Run("insert into acct_period values(9,'02','other','2020-01-01','2049-12-31')")
         sqlversion = "sql2000"
         Dim f As New Fsyssetup()
         Using d As New Dialogs()
@@ -122,6 +123,7 @@ Public Class Part015SysadminTests
                 Assert.Contains("数据连接测试成功！", d.All)
                 Assert.Equal("2", w.Value("select count(*) from acct_period where acctname='01'"))
                 Assert.Equal("2020-12-31", CDate(w.Value("select fenddate from acct_period where fid=1")).ToString("yyyy-MM-dd"))
+                Assert.Equal("1", w.Value("select count(*) from acct_period where acctname='02'")) ' another branch's sets stay
 
                 ' Average balance, payable dates and accounting rule keys.
                 f.Option8(1).Checked = True

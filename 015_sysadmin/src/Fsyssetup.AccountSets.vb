@@ -71,10 +71,14 @@ Partial Public Class Fsyssetup
                 ' acctcount ends as the row count + 1, which is the next free slot. For example, 3
                 ' rows give 4.
                 acctcount = i
+            Else
+                acctcount = 1
             End If
         Catch er As Exception
             TipMsg(er.Message.ToString, Tips.提示)
         Finally
+            If Not rs Is Nothing AndAlso rs.State = ObjectStateEnum.adStateOpen Then rs.Close()
+            If conn.State = ObjectStateEnum.adStateOpen Then conn.Close()
             rs = Nothing
             conn = Nothing
         End Try
@@ -129,9 +133,9 @@ Partial Public Class Fsyssetup
             sourceservername = Me.destserver.Text
             connsource = "Provider=SQLOLEDB.1;Password=" & sourceuserpass & ";Persist Security Info=False;User ID=" & sourceusername & ";Initial Catalog=" & sourcedataname & ";Data Source=" & sourceservername
             Dim strsql As String
-            ' This clears the whole acct_period table, not just this branch's rows. Slots 1
+            ' This clears only this branch's rows in acct_period. Slots 1
             ' through acctcount are then written back in order, with j as the first column.
-            strsql = "delete from acct_period"
+            strsql = "delete from acct_period where acctname = '" & Replace(v_brno(Me.C_brname.SelectedIndex + 1), "'", "''") & "'"
             executeSQLbyTran(strsql, connsource)
             Dim j As Integer
             For j = 1 To CInt(acctcount)
@@ -152,8 +156,8 @@ Partial Public Class Fsyssetup
                 TipMsg("不能删除第一个账套信息！", Tips.提示)
                 Return
             End If
-            ' Combo index acctcount - 3 is the set just before the last one.
-            If Me.Cdataname.SelectedIndex = acctcount - 3 Then
+            ' Combo index acctcount - 2 is the last set; any other index is a middle set.
+            If Me.Cdataname.SelectedIndex <> acctcount - 2 Then
                 TipMsg("不能删除中间账套信息，请从最后的账套信息开始删除！", Tips.提示)
                 Return
             End If
@@ -170,7 +174,7 @@ Partial Public Class Fsyssetup
             sourceservername = Me.destserver.Text
             connsource = "Provider=SQLOLEDB.1;Password=" & sourceuserpass & ";Persist Security Info=False;User ID=" & sourceusername & ";Initial Catalog=" & sourcedataname & ";Data Source=" & sourceservername
             Dim strsql As String
-            strsql = "delete from acct_period"
+            strsql = "delete from acct_period where acctname = '" & Replace(v_brno(Me.C_brname.SelectedIndex + 1), "'", "''") & "'"
             executeSQLbyTran(strsql, connsource)
             ' The row count drops by one, and slots 1 through acctcount - 1 are written. The
             ' removed slot's array values stay behind but are not written.
