@@ -152,8 +152,10 @@ Module Mcustomerize
             mrecordset.Close()
             mconnection.Close()
         Catch Ex As Exception
-            ' An exception only shows a message. Steps already run are not undone, and the end
+            ' An exception closes what is still open and shows a message. Steps already run are not undone, and the end
             ' line for the failing step is not added to errcode1.
+            If Not mrecordset Is Nothing AndAlso (mrecordset.State And ADODB.ObjectStateEnum.adStateOpen) <> 0 Then mrecordset.Close()
+            If (mconnection.State And ADODB.ObjectStateEnum.adStateOpen) <> 0 Then mconnection.Close()
             TipMsg(Ex.Message.ToString, Tips.提示)
         Finally
             mrecordset = Nothing
@@ -283,6 +285,8 @@ Module Mcustomerize
             mrecordset.Close()
             mconnection.Close()
         Catch Ex As Exception
+            If Not mrecordset Is Nothing AndAlso (mrecordset.State And ADODB.ObjectStateEnum.adStateOpen) <> 0 Then mrecordset.Close()
+            If (mconnection.State And ADODB.ObjectStateEnum.adStateOpen) <> 0 Then mconnection.Close()
             TipMsg(Ex.Message.ToString, Tips.提示)
         Finally
             mrecordset = Nothing
