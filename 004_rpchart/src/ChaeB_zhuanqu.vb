@@ -13,6 +13,7 @@ Public Class ChaeB_zhuanqu
         If fm.DialogResult = Windows.Forms.DialogResult.OK Then
             ob(3).item(0).item(4) = fm.object1()
         End If
+        fm.Dispose()
         ' Cancel leaves ob(3) untouched; the grid text never changes.
         Return value
     End Function

@@ -19,6 +19,7 @@ Public Class CharCategory2
             ob(5) = fm.ob
         End If
         fm.Close()
+        fm.Dispose()
         Return value
     End Function
     Public Overrides Function GetEditStyle(ByVal context As System.ComponentModel.ITypeDescriptorContext) As System.Drawing.Design.UITypeEditorEditStyle

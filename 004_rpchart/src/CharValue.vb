@@ -17,6 +17,7 @@ Public Class CharValue
             ob(3) = fm.ob
         End If
         fm.Close()
+        fm.Dispose()
         Return value
     End Function
     Public Overrides Function GetEditStyle(ByVal context As System.ComponentModel.ITypeDescriptorContext) As System.Drawing.Design.UITypeEditorEditStyle

@@ -14,6 +14,7 @@ Public Class Char_LableNameEditor
         If fm.DialogResult = Windows.Forms.DialogResult.OK Then
             ob(2).item(0).item(2) = fm.object1
         End If
+        fm.Dispose()
         ' Grid text stays unchanged; only OK writes back.
         Return value
     End Function

@@ -29,6 +29,7 @@ Public Class GaugePanelTypeEditor
 
             pf.Close()
         End If
+        pf.Dispose()
         ' On cancel, the original value and stored index stay unchanged.
         Return value
     End Function

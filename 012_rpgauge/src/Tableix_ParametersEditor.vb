@@ -16,6 +16,7 @@ Public Class Tableix_ParametersEditor
             ob(2) = fm_reportvariable.object1
         End If
         fm_reportvariable.Close()
+        fm_reportvariable.Dispose()
         Return value
     End Function
 

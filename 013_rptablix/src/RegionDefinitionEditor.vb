@@ -23,6 +23,7 @@ Public Class RegionDefinitionEditor
         End If
 
         tablixform.Close()
+        tablixform.Dispose()
 
         Return value
 

@@ -22,9 +22,10 @@ Public Class RowRegionEditor
             ob.item(4) = row_args.ob.item(4)
         End If
 
-        ' A form shown with ShowDialog is not disposed when the user closes it, so its ob is still
-        ' readable here.
+        ' A form shown with ShowDialog is not disposed when the user closes it, so it is disposed
+        ' here, after its ob was read.
         row_args.Close()
+        row_args.Dispose()
 
 
         Return value

@@ -102,6 +102,7 @@ Public Class detail_textbox
         Else
             myform.Close()
         End If
+        myform.Dispose()
     End Sub
 
    
