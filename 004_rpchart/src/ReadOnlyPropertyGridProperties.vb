@@ -19,8 +19,10 @@ Public Class ReadOnlyPropertyGridProperties
             (System.Reflection.BindingFlags.Instance Or System.Reflection.BindingFlags.CreateInstance)))
         If fld Is Nothing Then fld = attributeType.GetField("<IsReadOnly>k__BackingField", BindingFlags.Instance Or BindingFlags.NonPublic) ' Mono's name
         ' The property should declare its own ReadOnlyAttribute. Without one, the indexer returns
-        ' the shared default instance, and writing it affects every property using that default.
-        fld.SetValue(attrs(attributeType), [readOnly])
+        ' the shared default instance, which is left unchanged.
+        If Not attrs(attributeType) Is ReadOnlyAttribute.Default Then
+            fld.SetValue(attrs(attributeType), [readOnly])
+        End If
     End Sub
     Public Sub SetPropertyVisibility(ByVal obj As Object, ByVal propertyName As String, ByVal visible As Boolean)
         Dim attributeType As Type = GetType(BrowsableAttribute)
@@ -30,9 +32,11 @@ Public Class ReadOnlyPropertyGridProperties
         Dim fld As FieldInfo = attributeType.GetField("browsable", _
         System.Reflection.BindingFlags.Instance Or System.Reflection.BindingFlags.NonPublic)
         If fld Is Nothing Then fld = attributeType.GetField("<Browsable>k__BackingField", BindingFlags.Instance Or BindingFlags.NonPublic) ' Mono's name
-        ' The same rule applies here: declare Browsable on the property so the shared default
-        ' instance is not changed.
-        fld.SetValue(attrs(attributeType), visible)
+        ' The same rule applies here: without a declared Browsable, the shared default instance is
+        ' left unchanged.
+        If Not attrs(attributeType) Is BrowsableAttribute.Default Then
+            fld.SetValue(attrs(attributeType), visible)
+        End If
     End Sub
 
 End Class
