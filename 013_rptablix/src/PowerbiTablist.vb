@@ -255,10 +255,10 @@ Public Class TableSetting
     End Property
     ''' <summary>
     ''' Each colour is kept as a Color and an expression string in step. Setting the Color stores
-    ''' its Name as the expression, and setting the expression parses it back with Color.FromName.
-    ''' Named colours round-trip, for example Color.Red and "Red". A colour without a name has a hex
-    ''' ARGB Name such as "ff336699", and FromName does not turn that back into those channel
-    ''' values.
+    ''' its Name as the expression, and setting the expression parses it back with
+    ''' ColorFromExpression. Named colours round-trip, for example Color.Red and "Red". A colour
+    ''' without a name has a hex ARGB Name such as "ff336699", which is read back as the same ARGB
+    ''' value.
     ''' </summary>
     <System.ComponentModel.BrowsableAttribute(True), System.ComponentModel.Category("A常规")> Public Property 字体颜色 As Color
         Get
@@ -282,7 +282,7 @@ Public Class TableSetting
             ' call each other in a loop.
             _字体颜色表达式 = value
             ztcolor = value
-            _字体颜色 = Color.FromName(_字体颜色表达式)
+            _字体颜色 = rp_textbox.rp_textbox.ColorFromExpression(_字体颜色表达式)
         End Set
     End Property
     <System.ComponentModel.BrowsableAttribute(True), System.ComponentModel.Category("A常规")> Public Property 边框颜色 As Color
@@ -302,7 +302,7 @@ Public Class TableSetting
         Set(ByVal value As String)
             _边框颜色表达式 = value
             bkcolor = value
-            _边框颜色 = Color.FromName(_边框颜色表达式)
+            _边框颜色 = rp_textbox.rp_textbox.ColorFromExpression(_边框颜色表达式)
         End Set
     End Property
     <System.ComponentModel.BrowsableAttribute(True), System.ComponentModel.Category("A常规")> Public Property 背景颜色 As Color
@@ -322,7 +322,7 @@ Public Class TableSetting
         Set(ByVal value As String)
             _背景颜色表达式 = value
             bjcolor = value
-            _背景颜色 = Color.FromName(_背景颜色表达式)
+            _背景颜色 = rp_textbox.rp_textbox.ColorFromExpression(_背景颜色表达式)
 
 
         End Set
