@@ -421,7 +421,7 @@ Public Class fmodiuser
             Dim code As String
             code = "select fright from menu where fmenuid='" & getArrValue(v_menuid, node.Name, total) & "'"
             Dim fd As String = getsqlvalue(code, connsource, "string")
-            fd = Replace(fd, username.Text & ";", "")
+            fd = Replace(fd, ";" & username.Text & ";", ";")
             If node.Checked = True Then
                 If fd = "" Then
                     fd = ";" & username.Text & ";"
