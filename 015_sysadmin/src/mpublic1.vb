@@ -134,6 +134,7 @@ Module mpublic1
                 getsqlvalue = "0"
             End If
         Finally
+            If conn.State <> ObjectStateEnum.adStateClosed Then conn.Close()
             conn = Nothing
         End Try
     End Function
@@ -165,6 +166,7 @@ Module mpublic1
                 getsqlvalue1 = "0"
             End If
         Finally
+            If conn.State <> ObjectStateEnum.adStateClosed Then conn.Close()
             conn = Nothing
         End Try
     End Function
@@ -364,6 +366,7 @@ Module mpublic1
             connok = False
         Finally
             rs = Nothing
+            If con IsNot Nothing AndAlso con.State <> ObjectStateEnum.adStateClosed Then con.Close()
             con = Nothing
         End Try
     End Function
@@ -404,7 +407,9 @@ Module mpublic1
             TipMsg("连接错误: " & ex.Message.ToString, Tips.提示)
             connokdata = False
         Finally
+            If rs IsNot Nothing AndAlso rs.State <> ObjectStateEnum.adStateClosed Then rs.Close()
             rs = Nothing
+            If conn1.State <> ObjectStateEnum.adStateClosed Then conn1.Close()
             conn1 = Nothing
         End Try
     End Function
@@ -435,7 +440,9 @@ Module mpublic1
             TipMsg("连接错误: " & ex.Message.ToString, Tips.提示)
             connokdest = False
         Finally
+            If rs IsNot Nothing AndAlso rs.State <> ObjectStateEnum.adStateClosed Then rs.Close()
             rs = Nothing
+            If conn1.State <> ObjectStateEnum.adStateClosed Then conn1.Close()
             conn1 = Nothing
 
 
@@ -466,7 +473,9 @@ Module mpublic1
             TipMsg("连接错误: " & ex.Message.ToString, Tips.提示)
             connokdest_groupsetup = False
         Finally
+            If rs IsNot Nothing AndAlso rs.State <> ObjectStateEnum.adStateClosed Then rs.Close()
             rs = Nothing
+            If conn1.State <> ObjectStateEnum.adStateClosed Then conn1.Close()
             conn1 = Nothing
 
 
