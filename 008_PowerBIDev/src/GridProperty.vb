@@ -133,7 +133,9 @@ Public Class ReadOnlyPropertyGridProperties
         ' The change is made on the attribute object the collection holds, so it affects every
         ' descriptor that shares that instance. It does not affect obj alone. The grid must be
         ' refreshed to show it.
-        fld.SetValue(a(t), [readOnly])
+        If Not a(t) Is ReadOnlyAttribute.Default Then
+            fld.SetValue(a(t), [readOnly])
+        End If
     End Sub
 
     Sub SetPropertyVisibility(ByVal obj As Object, ByVal propertyName As String, ByVal visible As Boolean)
@@ -145,7 +147,9 @@ Public Class ReadOnlyPropertyGridProperties
         ' The private field is "browsable" on .NET and "<Browsable>k__BackingField" on Mono.
         Dim fld As Reflection.FieldInfo = t.GetField("browsable", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
         If fld Is Nothing Then fld = t.GetField("<Browsable>k__BackingField", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
-        fld.SetValue(a(t), visible)
+        If Not a(t) Is BrowsableAttribute.Default Then
+            fld.SetValue(a(t), visible)
+        End If
     End Sub
 End Class
 
