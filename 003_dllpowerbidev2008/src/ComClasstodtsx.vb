@@ -142,10 +142,8 @@ Public Class ComClasstodtsx
                             sql &= "insert into t_par values('" & var.Name & "',?);" & vbCrLf
                             parbinding = par1.ParameterBindings.Add()
                             parbinding.DtsVariableName = "用户::" & var.Name
+                            ' Char, String and every type not named below bind as 129.
                             dbtype = 129
-                            If var.DataType = TypeCode.Char Or var.DataType = TypeCode.String Then
-                                dbtype = 129
-                            End If
                             If var.DataType = TypeCode.Int16 Or var.DataType = TypeCode.Int32 Or var.DataType = TypeCode.Int64 Then
                                 dbtype = 5
                             End If

@@ -1,5 +1,14 @@
 Module basPublicFunction
 
+    '' pwd     : a password typed at login
+    '' returns : the password as a connection string value. Only a password holding ; or a quote
+    ''           is quoted: conndw is stored in t_connstr, whose readers (getuser_pass) take the
+    ''           password as written.
+    Function sConnStrPassword(ByVal pwd As String) As String
+        If pwd.IndexOfAny(";""'".ToCharArray()) < 0 Then Return pwd
+        Return """" & pwd.Replace("""", """""") & """"
+    End Function
+
     '' sName  : the unbracketed name of a dimension, hierarchy, level, or member
     '' returns : a properly bracketed name of that thing which is suitable
     ''           for use in MDX.

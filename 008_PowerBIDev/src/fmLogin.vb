@@ -24,9 +24,7 @@ Public Class fmLogin
 
     Private Sub btn_Connection_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_Connection.Click
         Try
-            ' Only a password holding ; or a quote is quoted: conndw is stored in t_connstr, whose
-            ' readers (getuser_pass) take the password as written.
-            conndw = "Data Source=" & txt_ServerName.Text & ";Initial Catalog=" & txt_DataBaseName.Text & ";Provider=SQLOLEDB.1;User ID=" & txt_UserName.Text & ";Password=" & If(txt_PWD.Text.IndexOfAny(";""'".ToCharArray()) < 0, txt_PWD.Text, """" & txt_PWD.Text.Replace("""", """""") & """") & ";Persist Security Info=false;"
+            conndw = "Data Source=" & txt_ServerName.Text & ";Initial Catalog=" & txt_DataBaseName.Text & ";Provider=SQLOLEDB.1;User ID=" & txt_UserName.Text & ";Password=" & sConnStrPassword(txt_PWD.Text) & ";Persist Security Info=false;"
             ' Cuts the Provider part out of conndw. For example, "Data Source=S;Initial
             ' Catalog=D;Provider=SQLOLEDB.1;User ID=u;…" becomes "Data Source=S;Initial
             ' Catalog=D;User ID=u;…".

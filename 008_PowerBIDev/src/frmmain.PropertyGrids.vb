@@ -31,7 +31,7 @@ Partial Public Class frmmain
             Dim str1 As String
             curpath = Directory.GetCurrentDirectory
             Me.Cursor = Cursors.WaitCursor
-            conndw = "Data Source=" & servername & ";Initial Catalog=master;Provider=SQLOLEDB.1;User ID=sa;Password=" & If(LoginPWD.IndexOfAny(";""'".ToCharArray()) < 0, LoginPWD, """" & LoginPWD.Replace("""", """""") & """") & ";Persist Security Info=false;"
+            conndw = "Data Source=" & servername & ";Initial Catalog=master;Provider=SQLOLEDB.1;User ID=sa;Password=" & sConnStrPassword(LoginPWD) & ";Persist Security Info=false;"
             strsql = "select * from sysdatabases where name='" & Replace(DataBaseName, "'", "''") & "'"
             errcode = hasrecord(strsql, conndw, 1)
             If errcode <> "0" And errcode <> "1" Then
@@ -45,7 +45,7 @@ Partial Public Class frmmain
                         TipMsg(errcode, Tips.错误)
                         Exit Sub
                     Else
-                        conndw = "Data Source=" & servername & ";Initial Catalog=" & DataBaseName & ";Provider=SQLOLEDB.1;User ID=sa;Password=" & If(LoginPWD.IndexOfAny(";""'".ToCharArray()) < 0, LoginPWD, """" & LoginPWD.Replace("""", """""") & """") & ";Persist Security Info=false;"
+                        conndw = "Data Source=" & servername & ";Initial Catalog=" & DataBaseName & ";Provider=SQLOLEDB.1;User ID=sa;Password=" & sConnStrPassword(LoginPWD) & ";Persist Security Info=false;"
                         str1 = curpath + "\initdw.sql"
                         Dim sr As StreamReader = New StreamReader(str1, System.Text.Encoding.Default)
                         strsql = sr.ReadToEnd()
@@ -101,7 +101,7 @@ Partial Public Class frmmain
 
 
 
-                conndw = "Data Source=" & servername & ";Initial Catalog=" & DataBaseName & ";Provider=SQLOLEDB.1;User ID=sa;Password=" & If(LoginPWD.IndexOfAny(";""'".ToCharArray()) < 0, LoginPWD, """" & LoginPWD.Replace("""", """""") & """") & ";Persist Security Info=false;"
+                conndw = "Data Source=" & servername & ";Initial Catalog=" & DataBaseName & ";Provider=SQLOLEDB.1;User ID=sa;Password=" & sConnStrPassword(LoginPWD) & ";Persist Security Info=false;"
                 Dim sr2 As StreamReader = New StreamReader(str1, System.Text.Encoding.Default)
                 strsql = sr2.ReadToEnd()
                 sr2.Close()

@@ -76,13 +76,7 @@ Public Class frmrpt_itemimport
         itemlevel = 0
         Dim sr As System.IO.StreamReader
         '编码
-        If ComboBox1.Text = "不指定" Then
-            ' Without an encoding, StreamReader detects a byte order mark and otherwise reads
-            ' UTF-8; "默认" uses the system ANSI code page.
-            sr = New System.IO.StreamReader(folderaddress)
-        Else
-            sr = New System.IO.StreamReader(folderaddress, System.Text.Encoding.Default)
-        End If
+        sr = OpenImportFile(folderaddress)
 
 
         str = sr.ReadLine
@@ -226,11 +220,7 @@ Public Class frmrpt_itemimport
         '导入lg.txt
         If System.IO.File.Exists(filenamelg) = True Then
             str = ""
-            If ComboBox1.Text = "不指定" Then
-                sr = New System.IO.StreamReader(filenamelg)
-            Else
-                sr = New System.IO.StreamReader(filenamelg, System.Text.Encoding.Default)
-            End If
+            sr = OpenImportFile(filenamelg)
             str = sr.ReadLine
             '循环语句，循环读取 txt 文档的每一行
             While Not str Is Nothing
@@ -254,11 +244,7 @@ Public Class frmrpt_itemimport
         '导入rptsql.txt
         If System.IO.File.Exists(filenamesql) = True Then
             str = ""
-            If ComboBox1.Text = "不指定" Then
-                sr = New System.IO.StreamReader(filenamesql)
-            Else
-                sr = New System.IO.StreamReader(filenamesql, System.Text.Encoding.Default)
-            End If
+            sr = OpenImportFile(filenamesql)
             str = sr.ReadLine
             '循环语句，循环读取 txt 文档的每一行
             While Not str Is Nothing
@@ -283,11 +269,7 @@ Public Class frmrpt_itemimport
 
         If System.IO.File.Exists(filenamemdx) = True Then
             str = ""
-            If ComboBox1.Text = "不指定" Then
-                sr = New System.IO.StreamReader(filenamemdx)
-            Else
-                sr = New System.IO.StreamReader(filenamemdx, System.Text.Encoding.Default)
-            End If
+            sr = OpenImportFile(filenamemdx)
             str = sr.ReadLine
             '循环语句，循环读取 txt 文档的每一行
             While Not str Is Nothing
@@ -406,6 +388,16 @@ Public Class frmrpt_itemimport
         ' A cancelled dialog leaves FileName "", so the text box empties and Button1 does nothing.
         txtFolderAddress.Text = OpenFileDialog1.FileName
     End Sub
+
+    ''' <summary>Opens a file of the import in the encoding chosen in ComboBox1.</summary>
+    Private Function OpenImportFile(ByVal path As String) As System.IO.StreamReader
+        If ComboBox1.Text = "不指定" Then
+            ' Without an encoding, StreamReader detects a byte order mark and otherwise reads
+            ' UTF-8; "默认" uses the system ANSI code page.
+            Return New System.IO.StreamReader(path)
+        End If
+        Return New System.IO.StreamReader(path, System.Text.Encoding.Default)
+    End Function
 
     Private Function sqltext(ByVal value As String) As String
         ' Doubles single quotes for a SQL string literal: "O'Neil" becomes "O''Neil".
