@@ -274,13 +274,16 @@ Public Class Part015SysadminTests
                 Run(f, "btnAddKPI_Click")
                 f.txtKPIName.Text = "Bands"
                 f.txtConn.Text = w.Conn
-                f.txtSQL.Text = "select fname from t_inv_age where fid>=@@@@@@"
+                f.txtSQL.Text = "select fname from t_inv_age" & vbCrLf & "where fid>=@@@@@@ and fname<>''"
                 f.txtTestTimeStart.Text = "14"
                 Run(f, "btnTest_Click", Nothing, EventArgs.Empty)
                 Assert.Equal(2, CType(f.BindingSource1.DataSource, DataTable).Rows.Count)
                 Assert.True(f.btnSave.Enabled)
                 Run(f, "btnSave_Click")
-                Assert.Equal("SQL", w.Value("select isSQL from t_uniquekpi where KPIName='Bands'"))
+                Assert.Equal("SQL/select fname from t_inv_age where fid>=@@@@@@ and fname<>''", w.Value("select isSQL+'/'+SQLContent from t_uniquekpi where KPIName='Bands'"))
+                f.txtSQL.Text = ""
+                f.cboKPIName.Text = "Bands"
+                Assert.Equal("select fname from t_inv_age where fid>=@@@@@@ and fname<>''", f.txtSQL.Text)
 
                 f.rdoMDX.Checked = True
                 f.txtMDXRows.Text = "{[Time].Members}"

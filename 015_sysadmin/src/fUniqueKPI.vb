@@ -72,11 +72,14 @@ Partial Public Class fUniqueKPI
         cboKPIName.Text = ""
 
         ' An account with no warehouse name leaves the KPI list empty.
-        If Tdestdataname.Text = "" Then Exit Sub
+        If Tdestdataname.Text = "" Then
+            connsource = ""
+            Exit Sub
+        End If
 
         destdataname = Tdestdataname.Text
         ' connsource is built per selected account and is used by the lookup, save and delete
-        ' handlers. It is not rebuilt when dwname is empty.
+        ' handlers. It is cleared when dwname is empty.
         connsource = "Provider=SQLOLEDB.1;Password=" & destuserpass & ";Persist Security Info=False;User ID=" & destusername & ";Initial Catalog=" & destdataname & ";Data Source=" & destservername
 
         On Error GoTo Err_Renamed
@@ -86,6 +89,7 @@ Partial Public Class fUniqueKPI
         rst = conn.Execute(sql)
         If rst.EOF Then
             btnAddKPI.Enabled = True
+            conn.Close()
             Exit Sub
         Else
             rst.MoveFirst()
@@ -95,9 +99,11 @@ Partial Public Class fUniqueKPI
                 rst.MoveNext()
             End While
         End If
+        conn.Close()
         Exit Sub
 Err_Renamed:
         TipMsg(Err.Description, Tips.提示)
+        If Not conn Is Nothing AndAlso conn.State <> 0 Then conn.Close()
     End Sub
 
     Private Sub C_acctname_DropDown(ByVal sender As Object, ByVal e As System.EventArgs) Handles C_acctname.DropDown
@@ -170,6 +176,7 @@ Err_Renamed:
         End If
 Exit_Renamed:
         rst = Nothing
+        If Not destConn Is Nothing AndAlso destConn.State <> 0 Then destConn.Close()
         destConn = Nothing
 
         Exit Sub
@@ -212,6 +219,7 @@ err_Renamed:
                 vSQLContent = Trim(rst.Fields("SQLContent").Value.ToString)
 
             End If
+            conn.Close()
 
             ' Only the values "SQL" and "MDX" are recognised. Any other value leaves both radio
             ' buttons and editors unchanged.
@@ -220,15 +228,12 @@ err_Renamed:
                 rdoSQL.Checked = True
                 rdoMDX.Checked = False
                 txtConn.Text = vConn
-                vSQLContent = Replace(vSQLContent, "''", "'")
                 txtSQL.Text = vSQLContent
             End If
 
             If visSQL = "MDX" Then
                 rdoSQL.Checked = False
                 rdoMDX.Checked = True
-
-                vSQLContent = Replace(vSQLContent, "''", "'")
 
                 ' The saved MDX is split back into its parts by the exact separators btnSave_Click
                 ' writes, so both methods must change together. For "SELECT a ON ROWS, b ON
@@ -276,7 +281,7 @@ err_Renamed:
             vSQLContent = Trim(txtSQL.Text)
 
             vSQLContent = Replace(vSQLContent, Chr(13), "")
-            vSQLContent = Replace(vSQLContent, Chr(10), "")
+            vSQLContent = Replace(vSQLContent, Chr(10), " ")
             vSQLContent = Replace(vSQLContent, "'", "''")
         End If
 
@@ -299,7 +304,7 @@ err_Renamed:
 
 
             vSQLContent = Replace(vSQLContent, Chr(13), "")
-            vSQLContent = Replace(vSQLContent, Chr(10), "")
+            vSQLContent = Replace(vSQLContent, Chr(10), " ")
             ' Quotes are doubled after the whole MDX text is built, so quotes typed in any of the
             ' four boxes are covered.
             vSQLContent = Replace(vSQLContent, "'", "''")
@@ -321,7 +326,10 @@ err_Renamed:
 
                 Ans = TipMsg("有重名的指标，是否覆盖？", Tips.询问1)
                 ' Answering No leaves the existing row untouched and nothing is written.
-                If Ans = DialogResult.No Then Exit Sub
+                If Ans = DialogResult.No Then
+                    conn.Close()
+                    Exit Sub
+                End If
                 sql = "update t_uniquekpi  set isSQL='" & visSQL & "',Conn='" & vConn & "',SQLContent='" & vSQLContent & "' where KPIName='" & Replace(vKPIName, "'", "''") & "' "
             Else
 
@@ -349,6 +357,7 @@ err_Renamed:
                 rst.MoveNext()
             End While
         End If
+        conn.Close()
         ' Clearing the text raises TextChanged when it was not already empty, which re-enables
         ' txtKPIName and disables delete.
         cboKPIName.Text = ""
@@ -383,6 +392,7 @@ err_Renamed:
                 rst.MoveNext()
             End While
         End If
+        conn.Close()
         ' The list is rebuilt from the table and the selection is cleared, which returns the form
         ' to new-entry mode.
         cboKPIName.Text = ""
@@ -480,10 +490,12 @@ err_Renamed:
         End With
 
         'clear off metadata
-        tvwCube.Nodes.Clear()
-        ' The placeholder node has no Tag, so double-clicking it does nothing.
-        tvwCube.Nodes.Add("key", "<No Cube Selected>", 0)
-        tvwCube.Enabled = False
+        If cboCube.SelectedIndex < 0 Then
+            tvwCube.Nodes.Clear()
+            ' The placeholder node has no Tag, so double-clicking it does nothing.
+            tvwCube.Nodes.Add("key", "<No Cube Selected>", 0)
+            tvwCube.Enabled = False
+        End If
 
         Exit Sub
 
@@ -498,10 +510,10 @@ ConnectToOlap_err:
 
         adoconn = New ADODB.Connection
 
-        ' An empty string is always passed, so the dialog always starts blank and a cancel clears
+        ' An empty string is always passed, so the dialog always starts blank; a cancel keeps
         ' txtConn.
         DBConnectionString = BuildAdoConnection("")
-        txtConn.Text = DBConnectionString
+        If DBConnectionString <> "" Then txtConn.Text = DBConnectionString
 
     End Sub
 
