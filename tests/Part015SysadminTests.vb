@@ -191,6 +191,9 @@ Public Class Part015SysadminTests
                 f.C_acctname.SelectedIndex = 0
                 f.TreeView2.Nodes(0).Nodes("9000001 ID").Checked = True
                 f.TreeView1.Nodes(0).Nodes("6001 ID").Checked = True
+                ' clicking the centre again keeps the subject ticked (class 1 does not depend on it)
+                Dim centre = f.TreeView2.Nodes(0).Nodes("9000001 ID")
+                Run(f, "TreeView2_NodeMouseClick", f.TreeView2, New TreeNodeMouseClickEventArgs(centre, MouseButtons.Left, 1, 0, 0))
                 f.fdate.Text = "2024-01-31"
                 Run(f, "Command2_Click")
                 Assert.Equal(2, f.MSHFlexGrid1.Rows)

@@ -128,6 +128,7 @@ Public Class fbudget_data
             TipMsg(ex.Message.ToString, Tips.提示)
             Exit Sub
         Finally
+            If cnn1.State <> ADODB.ObjectStateEnum.adStateClosed Then cnn1.Close()
             cnn1 = Nothing
         End Try
     End Sub
@@ -215,14 +216,15 @@ Public Class fbudget_data
             TipMsg(ex.Message.ToString, Tips.提示)
             Exit Sub
         Finally
+            If cnn1.State <> ADODB.ObjectStateEnum.adStateClosed Then cnn1.Close()
             cnn1 = Nothing
         End Try
     End Sub
 
     ''' <summary>
     ''' Removes the "[预算科目].&amp;" prefix and replaces each bracketed token whose first character is
-    ''' a digit 0–9 with the fname of the subject that has that id. Replace acts on every occurrence
-    ''' of the id text in the formula. Tokens whose lookup returns empty stay as ids, and empty text
+    ''' a digit 0–9 with the fname of the subject that has that id. Replace acts on every bracketed
+    ''' occurrence of the id in the formula. Tokens whose lookup returns empty stay as ids, and empty text
     ''' is returned as is.
     ''' </summary>
     Function decode(ByVal text As String) As String
@@ -245,7 +247,7 @@ Public Class fbudget_data
                         mysql = "select fname from " & accttable & " where faccountid='" & Replace(singlechar, "'", "''") & "'"
                         nodevalue = getsqlvalue(mysql, connsource, "string")
                         If nodevalue <> "" Then
-                            text = Replace(text, singlechar, nodevalue)
+                            text = Replace(text, "[" & singlechar & "]", "[" & nodevalue & "]")
                         End If
                     End If
                 Loop
@@ -303,12 +305,13 @@ Public Class fbudget_data
                     i = i + 1
                 Loop
             End If
-            rst = Nothing
-            cnn = Nothing
+            rst.Close()
+            cnn.Close()
         Catch ex As Exception
             TipMsg(ex.Message.ToString, Tips.提示)
             Exit Sub
         Finally
+            If cnn.State <> ADODB.ObjectStateEnum.adStateClosed Then cnn.Close()
             cnn = Nothing
         End Try
     End Sub
@@ -493,6 +496,7 @@ Public Class fbudget_data
             TipMsg(ex.Message.ToString, Tips.提示)
             Exit Sub
         Finally
+            If cnn1.State <> ADODB.ObjectStateEnum.adStateClosed Then cnn1.Close()
             cnn1 = Nothing
         End Try
     End Sub
@@ -876,7 +880,7 @@ Public Class fbudget_data
     Public Sub nodeselect11(ByVal node As System.Windows.Forms.TreeNode)
         TreeView2.SelectedNode = node
         curtvw1 = node
-        menurefresh0()
+        If acctclsid = "3" Then menurefresh0()
 
     End Sub
     Private Sub TreeView2_NodeMouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.TreeNodeMouseClickEventArgs) Handles TreeView2.NodeMouseClick
