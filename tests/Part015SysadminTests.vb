@@ -168,6 +168,13 @@ Public Class Part015SysadminTests
                 Run(f, "Command5_Click")
                 Assert.Equal("9000002/2/0", w.Value("select fparentid+'/'+cast(flevel as varchar)+'/'+cast(fisclass as varchar) from t_budgetdimension where faccountid='101'"))
                 Assert.Equal(1, f.TreeView2.Nodes(0).Nodes.Count)
+                Dim centre = f.TreeView1.Nodes(0).Nodes("9000002 ID")
+                f.TreeView1.SelectedNode = centre
+                Run(f, "TreeView1_NodeMouseClick", f.TreeView1, New TreeNodeMouseClickEventArgs(centre, MouseButtons.Left, 1, 0, 0))
+                Run(f, "modi_Click")
+                f.kmjj.Text = "-"
+                Run(f, "c_ok_Click")
+                Assert.Equal("-", w.Value("select frollup from t_budgetdimension where faccountid='9000002'"))
 
                 f.TreeView1.SelectedNode = f.TreeView1.Nodes(0).Nodes("9000002 ID")
                 Run(f, "del_Click")

@@ -110,12 +110,15 @@ Public Class fbudget_dimension
                     i = i + 1
                 Loop
             End If
+            rs.Close()
             rs = Nothing
+            conn.Close()
             conn = Nothing
             Return ""
         Catch ex As Exception
             TipMsg(ex.Message.ToString, Tips.提示)
         Finally
+            If conn IsNot Nothing AndAlso conn.State = ADODB.ObjectStateEnum.adStateOpen Then conn.Close()
             conn = Nothing
         End Try
     End Function
@@ -185,6 +188,7 @@ Public Class fbudget_dimension
         Catch ex As Exception
             TipMsg(ex.Message.ToString, Tips.提示)
         Finally
+            If conn.State = ADODB.ObjectStateEnum.adStateOpen Then conn.Close()
             conn = Nothing
         End Try
     End Sub
@@ -252,6 +256,7 @@ Public Class fbudget_dimension
         Catch ex As Exception
             TipMsg(ex.Message.ToString, Tips.提示)
         Finally
+            If conn.State = ADODB.ObjectStateEnum.adStateOpen Then conn.Close()
             conn = Nothing
         End Try
     End Sub
@@ -467,7 +472,7 @@ Public Class fbudget_dimension
             End If
             ' For a sibling, the full-name prefix is the parent's ffullname, found through the
             ' selected node's parent id.
-            sql = "select ffullname from " & accttable & " where fnumber='" & getArrValue(v_parent, TreeView1.SelectedNode.Name, total1) & "'"
+            sql = "select ffullname from " & accttable & " where faccountid='" & getArrValue(v_parent, TreeView1.SelectedNode.Name, total1) & "'"
             parentname = getsqlvalue(sql, connsource, "string")
             If erpbrand.ToLower = "kingdee" Then
                 sql = "select isnull(max(fnumber),0) from " & accttable & " where faccountid<10000000"
@@ -568,7 +573,7 @@ Public Class fbudget_dimension
                 TipMsg("请选择一个维度后再进行操作！", Tips.提示)
                 Exit Sub
             End If
-            sql = "select ffullname from " & accttable & " where fnumber='" & getArrValue(v_parent, TreeView1.SelectedNode.Name, total1) & "'"
+            sql = "select ffullname from " & accttable & " where faccountid='" & getArrValue(v_parent, TreeView1.SelectedNode.Name, total1) & "'"
             parentname = getsqlvalue(sql, connsource, "string")
             If parentname <> "" Then
                 ' oldname must hold the full name as it was before the edit. It is built here from
@@ -628,6 +633,7 @@ Public Class fbudget_dimension
             End If
             ' fname must be unique across the whole table, not just among siblings.
             sql = "select * from " & accttable & " where fname='" & sqlquote(menuname.Text) & "'"
+            If addflag = "2" Then sql = sql & " and faccountid<>'" & getArrValue(v_menuid, curtvw.Name, total1) & "'"
             If hasrecord(sql, connsource) = "1" Then
                 TipMsg("已经存在同名维度！", Tips.提示)
                 menuname.Focus()
@@ -687,7 +693,7 @@ Public Class fbudget_dimension
                     fullnumber = newmenuname
                 End If
                 '增加菜单
-                sql = "update " & accttable & " set fname='" & sqlquote(newmenuname) & "',ffullname='" & sqlquote(fullnumber) & "', ftype='" & formula & "',fformula='" & detail & "',frollup='" & sqlquote(rollup) & " ' where faccountid='" & number & "'"
+                sql = "update " & accttable & " set fname='" & sqlquote(newmenuname) & "',ffullname='" & sqlquote(fullnumber) & "', ftype='" & formula & "',fformula='" & detail & "',frollup='" & sqlquote(rollup) & "' where faccountid='" & number & "'"
                 '修改下一级科目的缩写
                 sql = sql & " update " & accttable & " set ffullname=REPLACE(ffullname,'" & sqlquote(oldname) & "_','" & sqlquote(fullnumber) & "_')"
                 executeSQLbyTran(sql, connsource)
@@ -836,12 +842,14 @@ Public Class fbudget_dimension
         TreeView1.SelectedNode = TreeView1.GetNodeAt(pos)
     End Sub
     Private Sub TreeView2_AfterCheck(ByVal sender As Object, ByVal e As System.Windows.Forms.TreeViewEventArgs) Handles TreeView2.AfterCheck
+        Dim prevnode As TreeNode = curtvw
         If pageload = False Then
             setSelect(e.Node)
         Else
             pageload = False
         End If
         nodeselect(e.Node)
+        curtvw = prevnode
     End Sub
     '勾选设定
     Sub setNodeCheck(ByVal node As TreeNode)
@@ -924,7 +932,7 @@ Public Class fbudget_dimension
             parent_Renamed.Enabled = False
             parent_Renamed.Text = TreeView1.SelectedNode.Text
             level.Enabled = False
-            If TreeView1.SelectedNode.Index = 1 Then
+            If TreeView1.SelectedNode.Name = "0 ID" Then
                 level.Text = 1
             Else
                 If getArrValue(v_menuid, TreeView1.SelectedNode.Name, total1) = "2" Then
@@ -978,7 +986,9 @@ Public Class fbudget_dimension
                 TipMsg("<" & curtvw.Text & ">已经有手工录入的预算值或实际发生值，如需要删除本维度，则请先在[预算数据录入]中将这些记录删除！", Tips.提示)
             Else
                 sql = "delete from " & accttable & " where faccountid='" & getArrValue(v_menuid, curtvw.Name, total1) & "'"
-                sql = sql & " delete from t_itemdetailv where fdetailid='" & CDbl(getArrValue(v_menuid, curtvw.Name, total1)) - 1000000 & "'"
+                If erpbrand.ToLower = "kingdee" Then
+                    sql = sql & " delete from t_itemdetailv where fdetailid='" & CDbl(getArrValue(v_menuid, curtvw.Name, total1)) - 1000000 & "'"
+                End If
                 executeSQLbyTran(sql, connsource)
                 menurefresh0()
                 TreeView1.SelectedNode = TreeView1.Nodes(0)
