@@ -7,8 +7,8 @@ Public Class fkpi_select
 	Private v_dimid As String
 	Private v_idstd As String
     ''' <summary>
-    ''' VB array bounds are inclusive, so each array holds rows 0 to 1000 and total must stay at or
-    ''' below 1000.
+    ''' VB array bounds are inclusive, so each array starts with rows 0 to 1000 and is enlarged
+    ''' when the table holds more rows.
     ''' </summary>
     Private v_menuid1(1000, 2) As String
     Private v_name1(1000, 2) As String
@@ -31,10 +31,14 @@ Public Class fkpi_select
         TreeView2.Nodes.Clear()
         node = TreeView2.Nodes.Add("0 ID", "标准指标")
         ' An empty table leaves only the root node in the tree.
-        If rs2.EOF Then Exit Sub
+        If rs2.EOF Then rs2.Close() : conn.Close() : Exit Sub
         rs2.MoveFirst()
         total = 0
         Do Until rs2.EOF
+            If total > v_menuid1.GetUpperBound(0) Then
+                v_menuid1 = growRows(v_menuid1)
+                v_name1 = growRows(v_name1)
+            End If
             ' Node keys take the form "<fid> ID", so fid 12 gives "12 ID" and the root is "0 ID".
             ' CLng requires fid to be numeric.
             node2 = node.Nodes.Add(CLng(rs2("fid").Value) & " ID", rs2("fname").Value.ToString)
@@ -86,6 +90,8 @@ Public Class fkpi_select
             Me.tdescription.Text = rs2("fdescription").Value.ToString
             Me.tformular.Text = rs2("fformular").Value.ToString
         End If
+        rs2.Close()
+        conn.Close()
     End Sub
 
     Private Sub OKButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OKButton.Click
@@ -113,5 +119,15 @@ Public Class fkpi_select
     Private Sub CancelButton_Renamed_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CancelButton_Renamed.Click
         Me.Hide()
     End Sub
+
+    Friend Shared Function growRows(ByVal arr(,) As String) As String(,)
+        Dim bigger(arr.GetUpperBound(0) * 2 + 1, arr.GetUpperBound(1)) As String
+        For i As Integer = 0 To arr.GetUpperBound(0)
+            For j As Integer = 0 To arr.GetUpperBound(1)
+                bigger(i, j) = arr(i, j)
+            Next
+        Next
+        Return bigger
+    End Function
 
 End Class
