@@ -148,6 +148,8 @@ Partial Public Class fkpistd
             ' error.
             TipMsg(ex.Message.ToString, Tips.提示)
         Finally
+            If valuetmp1 IsNot Nothing AndAlso valuetmp1.State <> ADODB.ObjectStateEnum.adStateClosed Then valuetmp1.Close()
+            If connold.State <> ADODB.ObjectStateEnum.adStateClosed Then connold.Close()
             valuetmp1 = Nothing
             connold = Nothing
         End Try
@@ -236,6 +238,10 @@ Partial Public Class fkpistd
                 ' ID". A fid that is not numeric throws, and the rest of the list is not loaded.
                 nodex = TreeView2.Nodes(0).Nodes.Add(CStr(CLng(valuetmp1.Fields("fid").Value.ToString)) & " ID", valuetmp1.Fields("fname").Value.ToString)
                 total2 = total2 + 1
+                If total2 > v_menuid1.GetUpperBound(0) Then
+                    v_menuid1 = fkpi_select.growRows(v_menuid1)
+                    v_name1 = fkpi_select.growRows(v_name1)
+                End If
                 ' Column 0 holds the database value and column 1 holds the tree node key, which
                 ' ties each array row to its node.
                 v_menuid1(total2, 0) = valuetmp1.Fields("fid").Value.ToString
@@ -250,6 +256,8 @@ Partial Public Class fkpistd
         Catch ex As Exception
             TipMsg(ex.Message.ToString, Tips.提示)
         Finally
+            If valuetmp1 IsNot Nothing AndAlso valuetmp1.State <> ADODB.ObjectStateEnum.adStateClosed Then valuetmp1.Close()
+            If rst.State <> ADODB.ObjectStateEnum.adStateClosed Then rst.Close()
             valuetmp1 = Nothing
             rst = Nothing
         End Try
@@ -302,6 +310,8 @@ Partial Public Class fkpistd
         Catch ex As Exception
             TipMsg(ex.Message.ToString, Tips.提示)
         Finally
+            If valuetmp1 IsNot Nothing AndAlso valuetmp1.State <> ADODB.ObjectStateEnum.adStateClosed Then valuetmp1.Close()
+            If rst.State <> ADODB.ObjectStateEnum.adStateClosed Then rst.Close()
             valuetmp1 = Nothing
             rst = Nothing
         End Try
