@@ -176,6 +176,8 @@ Public Class fperiod
         Catch ex As Exception
             TipMsg(ex.Message.ToString, Tips.提示)
         Finally
+            If Not RST Is Nothing AndAlso RST.State <> ADODB.ObjectStateEnum.adStateClosed Then RST.Close()
+            If CNN.State <> ADODB.ObjectStateEnum.adStateClosed Then CNN.Close()
             RST = Nothing
             CNN = Nothing
         End Try
@@ -252,6 +254,8 @@ Public Class fperiod
             TipMsg(ex.Message.ToString, Tips.提示)
 
         Finally
+            If Not RST Is Nothing AndAlso RST.State <> ADODB.ObjectStateEnum.adStateClosed Then RST.Close()
+            If CNN.State <> ADODB.ObjectStateEnum.adStateClosed Then CNN.Close()
             RST = Nothing
             CNN = Nothing
         End Try
