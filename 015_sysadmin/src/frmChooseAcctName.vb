@@ -107,14 +107,14 @@ Public Class frmChooseAcctName
                 ReDim Preserve v_sourceusername(i)
                 ReDim Preserve v_sourceuserpass(i)
                 ReDim Preserve v_sourcedataname(i)
-                v_acctnamedw(i) = Trim(rs.Fields(1))
-                v_olap(i) = Trim(rs.Fields(2))
-                v_olapserver(i) = Trim(rs.Fields("asserver"))
+                v_acctnamedw(i) = Trim(rs.Fields(1).Value.ToString)
+                v_olap(i) = Trim(rs.Fields(2).Value.ToString)
+                v_olapserver(i) = Trim(rs.Fields("asserver").Value.ToString)
                 '2008年1月9日增加
-                v_sourceservername(i) = Trim(rs.Fields("sourceservername"))
-                v_sourceusername(i) = Trim(rs.Fields("sourceusername"))
-                v_sourceuserpass(i) = Trim(rs.Fields("sourceuserpass"))
-                v_sourcedataname(i) = Trim(rs.Fields("databasename"))
+                v_sourceservername(i) = Trim(rs.Fields("sourceservername").Value.ToString)
+                v_sourceusername(i) = Trim(rs.Fields("sourceusername").Value.ToString)
+                v_sourceuserpass(i) = Trim(rs.Fields("sourceuserpass").Value.ToString)
+                v_sourcedataname(i) = Trim(rs.Fields("databasename").Value.ToString)
                 rs.MoveNext()
                 i = i + 1
             End While
@@ -126,6 +126,10 @@ Public Class frmChooseAcctName
         btnFrmRpt_format.Enabled = True
         btnFrmReport.Enabled = True
 EndLine:
+        If Not rs Is Nothing Then
+            If rs.State <> ADODB.ObjectStateEnum.adStateClosed Then rs.Close()
+        End If
+        If conn.State <> ADODB.ObjectStateEnum.adStateClosed Then conn.Close()
         rs = Nothing
         conn = Nothing
         Exit Sub
@@ -133,6 +137,10 @@ EndLine:
 ' Shows the error, and Resume EndLine clears it and skips enabling the buttons.
 ErrProc:
         TipMsg(Err.Description, Tips.提示)
+        btnFrmProject.Enabled = False
+        btnFrmRpt_right.Enabled = False
+        btnFrmRpt_format.Enabled = False
+        btnFrmReport.Enabled = False
         Resume EndLine
     End Sub
 
