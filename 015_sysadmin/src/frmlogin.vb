@@ -84,6 +84,8 @@ Public Class frmlogin
       End While
     End If
 L0:
+    If Not rs Is Nothing AndAlso rs.State <> ADODB.ObjectStateEnum.adStateClosed Then rs.Close()
+    If cf.State <> ADODB.ObjectStateEnum.adStateClosed Then cf.Close()
     rs = Nothing
     cf = Nothing
     Exit Sub
