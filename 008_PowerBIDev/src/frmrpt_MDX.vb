@@ -51,21 +51,38 @@ Public Class frmrpt_MDX
 
             conn = New Connection()
             conn.Open(basPublicVariable.reportconnstr)
+            Try
             sql = "select pro_id,rpt_title from reportproject where pro_name='" & modisql(My.Forms.frmProject.cboProject.Text) & "'"
             rst = conn.Execute(sql)
+            If rst.EOF Then
+                Call mpublic1.TipMsg("项目不存在", mpublic1.Tips.提示)
+                Exit Sub
+            End If
             basPublicVariable.pro_id = CInt(rst.Fields("pro_id").Value)
             ' Deleting before inserting keeps at most one query row per project and item key, so
             ' saving again replaces it.
+            conn.BeginTrans()
+            Try
             sql = "delete from reportmdx where pro_id=" & basPublicVariable.pro_id & " and mdxkey='" & modisql(Mdxkey) & "'"
             rst = conn.Execute(sql)
             sql = "insert into reportmdx(mdxtitle,mdxserver,mdxprovider,mdxkey,pro_id,mdxtxt,mdxolap) "
             sql = sql & "values('" & modisql(MdxTitle) & "','" & modisql(MdxServer) & "','" & modisql(MdxProv) & "','" & modisql(Mdxkey) & "'," & basPublicVariable.pro_id & ",'" & modisql(Mdxtxt) & "','" & modisql(Mdxolap) & "')"
             conn.Execute(sql)
+                conn.CommitTrans()
+            Catch
+                conn.RollbackTrans()
+                Throw
+            End Try
 
 
             sql = "update reportitem set ismdx=1 where pro_id=" & basPublicVariable.pro_id & " and node_key='" & modisql(Mdxkey) & "'"
             conn.Execute(sql)
-            conn.Close()
+            Catch ex As Exception
+                Call mpublic1.TipMsg(ex.Message, mpublic1.Tips.错误)
+                Exit Sub
+            Finally
+                conn.Close()
+            End Try
             Call mpublic1.TipMsg("保存成功", mpublic1.Tips.提示)
             Me.Close()
         End If
