@@ -95,7 +95,7 @@ Public Class frmrpt_SQL
         adoconn = New ADODB.ConnectionClass
         Dim connstr As String
         connstr = BuildAdoConnection("")
-        txtConn.Text = connstr
+        If connstr <> "" Then txtConn.Text = connstr
 
     End Sub
 
@@ -204,6 +204,7 @@ ErrHandler: '错误抓获部分
                 If chkChart.Checked = True Then SQLType = SQLType & ",chart"
             End If
             '添加一个新连接
+            Try
             conn = New ADODB.ConnectionClass
             ' This opens the report store through reportconnstr, not the connection that was
             ' tested.
@@ -211,7 +212,13 @@ ErrHandler: '错误抓获部分
             '先查询项目ID项
             sql = "select pro_id,rpt_title from reportproject where pro_name='" & modisql(frmProject.cboProject.Text) & "'"
             rst = conn.Execute(sql)
+            If rst.EOF Then
+                TipMsg("项目不存在", Tips.提示)
+                Exit Sub
+            End If
             pro_id = rst.Fields("pro_id").Value
+            conn.BeginTrans()
+            Try
             '-----先删除用户已生成的该结点及其子结点下的所有叶子结点SQL;
             sql = "delete from reportsql where pro_id=" & CStr(pro_id) & " and sqlkey='" & modisql(Sqlkey) & "'"
             rst = conn.Execute(sql)
@@ -219,12 +226,23 @@ ErrHandler: '错误抓获部分
             sql = "insert into reportsql(sqltitle,sqlstr,connstr,addtype,sqlkey,pro_id) "
             sql = sql & "values('" & modisql(tmpTitle) & "','" & modisql(tmpSQL) & "','" & modisql(vconnstr) & "','" & SQLType & "','" & modisql(Sqlkey) & "'," & CStr(pro_id) & ")"
             conn.Execute(sql)
+                conn.CommitTrans()
+            Catch
+                conn.RollbackTrans()
+                Throw
+            End Try
             ' Flags the tree node as backed by saved SQL.
             sql = "update reportitem set issql=1 where pro_id=" & CStr(pro_id) & "and node_key='" & modisql(Sqlkey) & "'"
             conn.Execute(sql)
             conn.Close()
             TipMsg("保存成功", Tips.提示)
             Me.Close()
+            Catch ex As Exception
+                TipMsg(ex.Message, Tips.错误)
+            Finally
+                If Not rst Is Nothing AndAlso rst.State = ADODB.ObjectStateEnum.adStateOpen Then rst.Close()
+                If Not conn Is Nothing AndAlso conn.State = ADODB.ObjectStateEnum.adStateOpen Then conn.Close()
+            End Try
         End If
 
     End Sub
