@@ -277,7 +277,7 @@ Public Class Part008UsersReportsTests
     Public Sub SchemeIsExportedToTextFilesAndImportedUnderANewName()
         Dim w = Login("p008imp")
         w.Run("insert into t_olap(fname) values('SalesDB') insert into reportproject(pro_name,rpt_title) values('S2','Quarterly')")
-        w.Run("insert into reportitem(item_name,node_key,pro_id) values('Quarterly','KEY1',1) insert into reportitem(item_name,node_key,pro_id,issql,ismdx,folapid) values('Stock','KEY1_1',1,1,1,1)")
+        w.Run("insert into reportitem(item_name,node_key,pro_id) values('Quarterly','KEY1',1) insert into reportitem(item_name,node_key,pro_id,issql,ismdx,folapid) values('Stock','KEY1_1',1,1,1,1) insert into reportitem(item_name,node_key,pro_id,issql,ismdx,folapid) values('Bare','KEY1_2',1,1,0,1)")
         w.Run("insert into reportsql(sqltitle,sqlstr,connstr,addtype,sqlkey,pro_id) values('Stock','select 1','Data Source=x;User ID=sa','manymea,table','KEY1_1',1)")
         w.Run("insert into reportmdx(mdxtitle,mdxprovider,mdxkey,pro_id,mdxtxt,mdxolap) values('Stock','MSOLAP.3','KEY1_1',1,'select {} on 0 from [SalesCube]','SalesDB')")
         InFolder(
@@ -293,7 +293,8 @@ Public Class Part008UsersReportsTests
                         Assert.Equal("S2;Quarterly", lines(0))
                         ' the item line ends with its OLAP database's name, which the import resolves
                         Assert.Equal("Stock;KEY1_1;;;;;;1;;;;0;;;;1;1;SalesDB", lines(3))
-                        Assert.Equal("Stock;select 1;Data Source=x|User ID=sa;manymea,table;KEY1_1;1", IO.File.ReadAllLines(main.Replace(".txt", " rptsql.txt"))(0))
+                        ' KEY1_2 is flagged for SQL but has none: no line of its own, and KEY1_1's is not repeated
+                        Assert.Equal({"Stock;select 1;Data Source=x|User ID=sa;manymea,table;KEY1_1;1"}, IO.File.ReadAllLines(main.Replace(".txt", " rptsql.txt")))
 
                         ' the first line names the scheme: imported under a new name beside S2
                         lines(0) = "S3;Quarterly"
@@ -311,7 +312,7 @@ Public Class Part008UsersReportsTests
                         ' deleting S2 leaves S3's rows
                         f.cboProject.Text = "S2"
                         Run(f, "btnDelProject_Click")
-                        Assert.Equal("0/2/1/1", w.Value("select cast((select count(*) from reportitem where pro_id=1) as varchar)+'/'+cast((select count(*) from reportitem where pro_id=2) as varchar)+'/'+cast((select count(*) from reportsql) as varchar)+'/'+cast((select count(*) from reportmdx) as varchar)"))
+                        Assert.Equal("0/3/1/1", w.Value("select cast((select count(*) from reportitem where pro_id=1) as varchar)+'/'+cast((select count(*) from reportitem where pro_id=2) as varchar)+'/'+cast((select count(*) from reportsql) as varchar)+'/'+cast((select count(*) from reportmdx) as varchar)"))
                     Finally
                         f.Close()
                     End Try

@@ -24,9 +24,14 @@ Public Class frmrpt_itemexport
 
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
         Dim exportfolder As String = txtFolderAddress.Text
+        Dim fileitem As IO.StreamWriter = Nothing
+        Dim filelg As IO.StreamWriter = Nothing
+        Dim filesql As IO.StreamWriter = Nothing
+        Dim filemdx As IO.StreamWriter = Nothing
 
         conn = New ADODB.Connection
         conn.Open(reportconnstr)
+        Try
 
         Dim titlestr As String = ""
         Dim itemnum As Integer = 0
@@ -44,22 +49,21 @@ Public Class frmrpt_itemexport
 
         sql = "select * from reportproject where pro_name='" & Replace(Trim(frmProject.cboProject.Text), "'", "''") & "'"
         rst = conn.Execute(sql)
-        ' Takes pro_id from the first row only. A project name with no row leaves the recordset at
-        ' EOF, and reading the field fails.
+        ' Takes pro_id from the first row only.
+        If rst.EOF Then
+            TipMsg("项目不存在", Tips.提示)
+            Exit Sub
+        End If
         pro_id = rst.Fields("pro_id").Value
 
         ' The root row KEY1 is written here. exportitem writes only its descendants.
         sql = "select * from reportitem where pro_id=" & pro_id & "and node_key='KEY1'" '查找key1节点
         rst = conn.Execute(sql)
-        Dim fileitem As IO.StreamWriter
         fileitem = File.CreateText(exportfolder & "\" & Trim(frmProject.cboProject.Text) & " " & Trim(rst.Fields("item_name").Value.ToString) & ".txt")
-        Dim filelg As IO.StreamWriter
         filelg = File.CreateText(exportfolder & "\" & Trim(frmProject.cboProject.Text) & " " & Trim(rst.Fields("item_name").Value.ToString) & " lg" & ".txt")
 
-        Dim filesql As IO.StreamWriter
         filesql = File.CreateText(exportfolder & "\" & Trim(frmProject.cboProject.Text) & " " & Trim(rst.Fields("item_name").Value.ToString) & " rptsql" & ".txt")
 
-        Dim filemdx As IO.StreamWriter
         filemdx = File.CreateText(exportfolder & "\" & Trim(frmProject.cboProject.Text) & " " & Trim(rst.Fields("item_name").Value.ToString) & " rptmdx" & ".txt")
 
         itemcontent = ""
@@ -96,6 +100,13 @@ Public Class frmrpt_itemexport
         filesql.Close()
         filemdx.Close()
         TipMsg("导出成功", Tips.提示)
+        Finally
+            If fileitem IsNot Nothing Then fileitem.Close()
+            If filelg IsNot Nothing Then filelg.Close()
+            If filesql IsNot Nothing Then filesql.Close()
+            If filemdx IsNot Nothing Then filemdx.Close()
+            conn.Close()
+        End Try
 
     End Sub
 
@@ -131,6 +142,7 @@ Public Class frmrpt_itemexport
         Dim connout As New ADODB.Connection
         Dim rstout As New ADODB.Recordset
         connout.Open(reportconnstr)
+        Try
         ' Selects only direct children: rows whose key, up to its last "_", equals the parent key.
         ' nodeorder is the number after the parent key and "_", so "KEY1_10" gives 10. Sorting on
         ' that number puts KEY1_2 before KEY1_10.
@@ -160,6 +172,7 @@ Public Class frmrpt_itemexport
                 If InStr(Trim(rstout.Fields("addtype").Value.ToString), "logic") <> 0 Then
                     lgsql = "select * from reportlg where pro_id=" & proid & " and lgkey='" & Replace(Trim(rstout.Fields("node_key").Value.ToString), "'", "''") & "'"
                     vlg = conn.Execute(lgsql)
+                    lgstr = ""
                     If vlg.EOF = False Then
                         lgstr = Trim(vlg.Fields("lgtitle").Value.ToString) & ";" & Trim(vlg.Fields("rowcontent").Value.ToString) & ";" & _
                             Trim(vlg.Fields("objectcontent").Value.ToString) & ";" & Trim(vlg.Fields("ischart").Value.ToString) & ";" & _
@@ -173,6 +186,7 @@ Public Class frmrpt_itemexport
                 Else
                     rptsqlsql = "select * from reportsql where pro_id=" & proid & "and sqlkey='" & Replace(Trim(rstout.Fields("node_key").Value.ToString), "'", "''") & "'"
                     rstsql = conn.Execute(rptsqlsql)
+                    rptsqlstr = ""
                     If rstsql.EOF = False Then
                         ' The connection string holds ";" itself, so it is stored with "|" in its
                         ' place to keep ";" as the field separator.
@@ -189,6 +203,7 @@ Public Class frmrpt_itemexport
                 Else
                     rptmdxsql = "select * from reportmdx where pro_id=" & proid & "and mdxkey='" & Replace(Trim(rstout.Fields("node_key").Value.ToString), "'", "''") & "'"
                     rstmdx = conn.Execute(rptmdxsql)
+                    rptmdxstr = ""
                     If rstmdx.EOF = False Then
                         rptmdxstr = Trim(rstmdx.Fields("mdxtitle").Value.ToString) & ";" & Trim(rstmdx.Fields("mdxserver").Value.ToString) & _
                             ";" & Trim(rstmdx.Fields("mdxprovider").Value.ToString) & ";" & Trim(rstmdx.Fields("mdxkey").Value.ToString) & _
@@ -205,6 +220,9 @@ Public Class frmrpt_itemexport
         Else
             Exit Sub
         End If
+        Finally
+            connout.Close()
+        End Try
 
     End Sub
 
