@@ -333,6 +333,7 @@ Public Class Part015SysadminTests
         w.Run("insert into t_branch(fbr,fname,databasename) values('01','B1','src1')")
         w.Run("insert into t_kpistd(fnumber,fname,fformular,fcalperiod,fpower,fsindexformular,fstdvalue1,fstdvalue2,fmoreorless,findstdvalue1,findstdvalue2,findstdvalue3,findstdvalue4,findstdvalue5) values('K1','Days','[计算期天数]*2','M',0.5,'1',50,70,0,10,20,30,40,50)")
         w.Run("insert into t_kpistd(fnumber,fname,fformular,fcalperiod,findstdvalue1,findstdvalue2,findstdvalue3,findstdvalue4,findstdvalue5) values('K2','Cube','[Balance].[Closing].[Account].[1001]','M',0,0,0,0,0)")
+        w.Run("insert into t_kpistd(fnumber,fname,fformular,fcalperiod,findstdvalue1,findstdvalue2,findstdvalue3,findstdvalue4,findstdvalue5) values('K3','Ratio','8/4/2','M',0,0,0,0,0)")
         destdataname = w.Name
         asserver = "127.0.0.1"
         olapname = "olap1"
@@ -340,6 +341,8 @@ Public Class Part015SysadminTests
         Mindexcal.indexrefresh(2024, 1, 2024, 1, "M")
         Assert.Equal("60|0", w.Value("select (select cast(cast(v.fvalue as int) as varchar) from t_kpivalue v join t_kpistd s on v.fkpiid=s.fid where s.fnumber='K1')+'|'+(select cast(cast(v.fvalue as int) as varchar) from t_kpivalue v join t_kpistd s on v.fkpiid=s.fid where s.fnumber='K2')"))
         Assert.StartsWith("<Cube>计算过程中发生错误", errcode)
+        Assert.Equal("1", w.Value("select cast(cast(v.fvalue as int) as varchar) from t_kpivalue v join t_kpistd s on v.fkpiid=s.fid where s.fnumber='K3'"))
+        Assert.Equal(1502.0, CDbl(Mindexcal.cal("1.5E+3+2")))
         ' Grading finds the values by date: the SQL Server stand-in keeps datetime text as written
         ' (SQL Server would compare dates), so the stored date is written as grading reads it.
         w.Run("update t_kpivalue set fdate='01/01/2024 00:00:00'")

@@ -329,6 +329,7 @@ Module Mindexcal
             errcode = errcode & ss & "计算过程中发生错误：" & ex.Message.ToString
         Finally
             rc1 = Nothing
+            If Conn_dest IsNot Nothing AndAlso Conn_dest.State = ADODB.ObjectStateEnum.adStateOpen Then Conn_dest.Close()
             Conn_dest = Nothing
         End Try
     End Sub
@@ -383,23 +384,29 @@ Module Mindexcal
     ''' </summary>
     Public Function cal(ByRef formular)
         Dim formular1, formular2
-        Dim en1, en2, en3, en4, en5
+        Dim en1, en2, en3, en4, en5, en6
         Dim temp11, temp21
         Try
             formular1 = formular
+            en6 = 0
             Do While InStr(formular1, "E+") > 0
                 en5 = InStr(formular1, "E+")
+                en6 = en6 + en5 + 1
                 formular1 = Right(formular1, Len(formular1) - en5 - 1)
             Loop
             en1 = InStr(formular1, "+")
+            If en1 > 0 Then en1 = en1 + en6
             formular1 = formular
+            en6 = 0
             Do While InStr(formular1, "E-") > 0
                 en5 = InStr(formular1, "E-")
+                en6 = en6 + en5 + 1
                 formular1 = Right(formular1, Len(formular1) - en5 - 1)
             Loop
             ' The search for "-" starts at position 2 so that a leading minus stays part of the
             ' first number.
             en2 = InStr(2, formular1, "-", CompareMethod.Text)
+            If en2 > 0 Then en2 = en2 + en6
             en3 = InStr(formular, "/")
             en4 = InStr(formular, "*")
             ' A minus directly after "/" or "*", as in "6*-2", is not treated as subtraction; it
@@ -423,6 +430,7 @@ Module Mindexcal
                 formular2 = Mid(formular, en4 + 1, Len(formular) - en4 + 1)
                 cal = Math.Round(cal(formular1) * cal(formular2), 6)
             ElseIf en3 > 0 Then
+                en3 = InStrRev(formular, "/")
                 formular1 = Mid(formular, 1, en3 - 1)
                 formular2 = Mid(formular, en3 + 1, Len(formular) - en3 + 1)
                 temp11 = cal(formular1)
