@@ -38,6 +38,8 @@ Module mrefreshdrillright
         Catch err As Exception
             TipMsg(err.Message.ToString)
         Finally
+            If Not rs Is Nothing AndAlso rs.State = ObjectStateEnum.adStateOpen Then rs.Close()
+            If cnn.State = ObjectStateEnum.adStateOpen Then cnn.Close()
             rs = Nothing
             cnn = Nothing
         End Try
