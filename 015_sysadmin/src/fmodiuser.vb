@@ -167,6 +167,8 @@ Public Class fmodiuser
                     idx = idx + 1
                 Loop
             End If
+            rs.Close()
+            adocmd.Close()
         Catch ex As Exception
             TipMsg(ex.Message.ToString, Tips.提示)
         End Try
@@ -210,6 +212,7 @@ Public Class fmodiuser
         Catch ex As Exception
             TipMsg(ex.Message.ToString, Tips.提示)
         Finally
+            If conn.State = ADODB.ObjectStateEnum.adStateOpen Then conn.Close()
             ms = Nothing
             conn = Nothing
         End Try
@@ -487,7 +490,7 @@ Public Class fmodiuser
         Try
             Dim mNode As TreeNode
             Dim sql1 As String
-            conn.Open(conndest)
+            conn.Open(connsource)
             Dim orderbyidx As Integer
             Dim fs1, fs2 As String
             If InStr(sql, "where") > 0 Then
