@@ -18,7 +18,8 @@ Module mpublic1
         询问2 = 5
     End Enum
     ''' <summary>
-    ''' Expects the first element to be strkey1 with strkey2 as its first child holding only text.
+    ''' Expects the first element to be strkey1 with strkey2 as its first child, holding one element
+    ''' whose text is the value.
     ''' On any failure the exception message is returned in place of the value.
     ''' </summary>
     Public Function readxml(ByVal filename As String, ByVal strkey1 As String, ByVal strkey2 As String) As String
@@ -374,8 +375,9 @@ Module mpublic1
         Dim strSQL As String
         Dim adminuser As String = "admin"
         strSQL = "select userpassword from t_user where username='" & adminuser & "'"
-        ' Query errors go to errcode and yield "".
-        If password1 = getsqlvalue1(strSQL, conndest, "string") Then
+        ' Query errors go to errcode and yield "", so an empty value only counts when the admin row exists.
+        Dim storedpassword As String = getsqlvalue1(strSQL, conndest, "string")
+        If password1 = storedpassword AndAlso (storedpassword <> "" OrElse getsqlvalue1("select count(*) from t_user where username='" & adminuser & "'", conndest, "number") <> "0") Then
             rightconfirm = True
 
         Else
