@@ -120,14 +120,4 @@ Public Class fkpi_select
         Me.Hide()
     End Sub
 
-    Friend Shared Function growRows(ByVal arr(,) As String) As String(,)
-        Dim bigger(arr.GetUpperBound(0) * 2 + 1, arr.GetUpperBound(1)) As String
-        For i As Integer = 0 To arr.GetUpperBound(0)
-            For j As Integer = 0 To arr.GetUpperBound(1)
-                bigger(i, j) = arr(i, j)
-            Next
-        Next
-        Return bigger
-    End Function
-
 End Class

@@ -239,8 +239,8 @@ Partial Public Class fkpistd
                 nodex = TreeView2.Nodes(0).Nodes.Add(CStr(CLng(valuetmp1.Fields("fid").Value.ToString)) & " ID", valuetmp1.Fields("fname").Value.ToString)
                 total2 = total2 + 1
                 If total2 > v_menuid1.GetUpperBound(0) Then
-                    v_menuid1 = fkpi_select.growRows(v_menuid1)
-                    v_name1 = fkpi_select.growRows(v_name1)
+                    v_menuid1 = growRows(v_menuid1)
+                    v_name1 = growRows(v_name1)
                 End If
                 ' Column 0 holds the database value and column 1 holds the tree node key, which
                 ' ties each array row to its node.

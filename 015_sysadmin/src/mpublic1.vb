@@ -484,6 +484,17 @@ Module mpublic1
         End Try
     End Function
 
+    ''' <summary>A copy of a (rows, columns) array with about twice the rows, for a table longer than
+    ''' the array.</summary>
+    Public Function growRows(ByVal arr(,) As String) As String(,)
+        Dim bigger(arr.GetUpperBound(0) * 2 + 1, arr.GetUpperBound(1)) As String
+        For i As Integer = 0 To arr.GetUpperBound(0)
+            For j As Integer = 0 To arr.GetUpperBound(1)
+                bigger(i, j) = arr(i, j)
+            Next
+        Next
+        Return bigger
+    End Function
     ''' <summary>
     ''' Column 1 holds names and column 0 holds values. vTotal is the last index, inclusive. Stored
     ''' names are trimmed but vName is not. The first match wins, and no match gives "0".
