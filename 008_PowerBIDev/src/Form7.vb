@@ -1,6 +1,6 @@
-' SQL query builder (查询构建器 of a data source view): not in the first commit, written from its caller
-' (frmmain.menu查询构建器_click opens it for the view dsvid of data source connid) and from the property
-' sheet the first commit keeps for it (class SQLQuery, the GlobalClass._SQL查询构建器_* lists). The
+' SQL query builder (查询构建器) of a data source view, opened by frmmain.menu查询构建器_click for the
+' view dsvid of data source connid. Its property sheet is a SQLQuery object whose choice lists are the
+' GlobalClass._SQL查询构建器_* arrays. The
 ' fields of the view's tables are ticked in the tree (列字段), a double click on a field makes it the sort
 ' field (排序字段); 生成SQL joins the tables through the view's relations, 执行 runs the SQL on the data source.
 Public Class Form7

@@ -1,5 +1,5 @@
 ' Panorama view of a data source view (全景视图), opened from the data source view and drill-through
-' tabs: not in the first commit, written from its callers. It shows the view dsvid (Module1) whole:
+' tabs. It shows the view dsvid (Module1) whole:
 ' every table of t_dsvtable with its fields and named calculations (v_fieldcalc), and the relations
 ' of t_dsvtablerelation, as lines between the tables and as "table.field=table.field" lines below.
 Public Class Form8

@@ -1,5 +1,5 @@
-' 008's globals module (missing from the first commit; frmmain addresses it as Module1.conndw ...).
-' Modelled on 011_ReportDefinition's Module1 (the fullest copy): the names and types 008's files use.
+' PowerBIDev's globals (frmmain also addresses them as Module1.conndw ...): the login connection,
+' the ids of the objects being edited, the report settings and the check helpers of the rights tree.
 Imports Microsoft.AnalysisServices.AdomdClient
 
 Module Module1

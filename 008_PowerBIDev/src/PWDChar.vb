@@ -1,5 +1,5 @@
-' Password entry dialog of PWDCharEdit (ReadDTSXFile.DTS文件密码): not in the first commit. Written from
-' its caller: Result holds the password in and out; the box masks it.
+' Password entry dialog of PWDCharEdit (ReadDTSXFile.DTS文件密码): Result holds the password in and
+' out; the box masks it.
 Public Class PWDChar
     Inherits System.Windows.Forms.Form
     Friend WithEvents TextBox1 As New System.Windows.Forms.TextBox()

@@ -1,5 +1,5 @@
-' Menu management (菜单管理), which the first commit lacks: written from its callers (008's tree node
-' 登录菜单, 015's menu 菜单管理) and the `menu` table that fmodiuser shows as the rights tree
+' Menu management (菜单管理), opened by 008's tree node 登录菜单 and 015's menu 菜单管理. It edits the
+' `menu` table that fmodiuser shows as the rights tree
 ' (fmenuid, fmenuname, fparentid - 0 for a top item -, flevel, fposition, fright, fprojid). The tree
 ' lists the project's menu rows; a row is added under the chosen one (or at the top), renamed or
 ' moved, or deleted when it has no children. fright (the users' rights) is left to fmodiuser.

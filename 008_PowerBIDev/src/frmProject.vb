@@ -1,6 +1,6 @@
-' The report scheme designer (方案设置), which the first commit lacks: written from its callers (008's
-' tree node 报告方案设计, 015's menu and account pickers), the report tables (reportproject, reportitem,
-' reportsql, reportmdx, reportlg) and the item dialogs it opens. cboProject lists the schemes of the
+' The report scheme designer (方案设置), opened by 008's tree node 报告方案设计 and 015's menu and
+' account pickers. It edits the report tables (reportproject, reportitem, reportsql, reportmdx,
+' reportlg) and opens the item dialogs. cboProject lists the schemes of the
 ' project, tvwItem the chosen scheme's reportitem tree (node key = node_key: KEY1, KEY1_1, KEY1_1_2 ...,
 ' as frmrpt_itemimport builds it); a clicked node's key goes to tvwItemNodeMouseClickName, which
 ' frmrpt_SQL / frmrpt_MDX save under. Those dialogs and frmrpt_itemexport read the scheme from the

@@ -1,9 +1,8 @@
-' Report generation (生成报告), which the first commit lacks: written from its callers (008's tree node
-' 生成报告, 015's menu and account pickers), the report tables and the one piece of generation the first
-' commit holds (frmrpt_format.btnPreview): Word opens the report template under elfolder and the Word
-' report component "powerbi.wordreport" builds the report in it, starting with createcover(word,
-' title, "[year].[month]", branch, connection). That component is not in the first commit and Word is a
-' host program: generation goes as far as they allow and reports their error.
+' Report generation (生成报告), opened by 008's tree node 生成报告 and 015's menu and account pickers.
+' For a scheme of reportproject, Word opens the report template under elfolder and the Word report
+' component "powerbi.wordreport" builds the report in it, starting with createcover(word, title,
+' "[year].[month]", branch, connection), as frmrpt_format.btnPreview calls it. Word and the component
+' are host programs: generation goes as far as they allow and reports their error.
 Public Class frmReport
     Inherits System.Windows.Forms.Form
 

@@ -1,5 +1,5 @@
-' Controls that frmmain's InitializeComponent creates but that no designer file of the first commit
-' declares.
+' Fields of the controls that frmmain's InitializeComponent (frmmain.Designer.vb) creates and that no
+' designer file declares.
 Partial Public Class frmmain
     Friend WithEvents GroupBox10 As System.Windows.Forms.GroupBox
     Friend WithEvents Panel1 As System.Windows.Forms.Panel

@@ -1,7 +1,6 @@
-' frmmain members of the OLAP jobs that the first commit calls but does not hold, written from their
-' callers: the role tab's connection to the OLAP database (ConnectToOlap) and its cube tree
-' (refreshtvwcube, read by tvwcube_AfterSelect_1 by node level), and the hooks of the 查询构建器 button
-' and of the view table menu.
+' frmmain members of the OLAP jobs: the role tab's connection to the OLAP database (ConnectToOlap) and
+' its cube tree (refreshtvwcube, read by tvwcube_AfterSelect_1 by node level), and the hooks of the
+' 查询构建器 button and of the view table menu.
 Imports Microsoft.AnalysisServices.AdomdClient
 
 Partial Public Class frmmain

@@ -1,7 +1,6 @@
-' frmmain members that the first commit calls but does not hold: the start (Load with the login), the
-' metadata tree loaders, getid and initcombobox1. Written from their callers and the tree's node
-' contract (refreshtvwmenu, tvwmenu_MouseClick, tvwmenu_DragDrop): item text "<kind>：<name>",
-' Name = the row's fid, Tag = the link row's fid (or forder / fsource / findustryid).
+' frmmain's start (Load with the login), the metadata tree loaders, getid and initcombobox1. The tree's
+' nodes are those refreshtvwmenu, tvwmenu_MouseClick and tvwmenu_DragDrop read: item text
+' "<kind>：<name>", Name = the row's fid, Tag = the link row's fid (or forder / fsource / findustryid).
 Partial Public Class frmmain
 
     ''' <summary>The list view loader the code calls as method.initlistview (frmmain.Dimensions.vb).</summary>

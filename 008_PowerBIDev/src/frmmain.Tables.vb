@@ -1,7 +1,6 @@
-' frmmain members of the table, field and standard-library jobs that the first commit calls or
-' declares but does not hold, written from their callers and their DataGridView1 twins: the
+' frmmain members of the table and field jobs, with the parameterised SQL helpers they use: the
 ' 表字段设计 page (SetUpDataGridView1, its value-map combos and grid events) and the 表设计 page
-' (SetUpDataGridView3, DataGridView3 and the ToolStrip15 buttons).
+' (SetUpDataGridView3, DataGridView3 and the ToolStrip15 buttons), which works as DataGridView1 does.
 Partial Public Class frmmain
 
     Dim dtable3 As DataTable

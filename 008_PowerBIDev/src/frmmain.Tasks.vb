@@ -1,6 +1,7 @@
-' frmmain members of the ETL package (theme) and task jobs that the first commit calls or declares
-' but does not hold, written from their callers (inittasktype, initsqlsource, the task menus) and
-' from the t_task / t_taskvar columns that 003's createdtsx and dtsx2meta read and write.
+' frmmain members of the ETL package (theme) and task jobs: the SQL任务设计 page (its value maps,
+' setupsqltask and the save, working with inittasktype and initsqlsource) and the removal of a
+' package's variables. They use the t_task / t_taskvar columns that 003's createdtsx and dtsx2meta
+' read and write.
 Partial Public Class frmmain
 
     ' t_task.ftype of each task type (createdtsx: 1 SQL, 2 script, 3 OLAP, 4 data flow)

@@ -1,4 +1,4 @@
-' The two handlers frmrpt_format's constructor joins with AddHandler but the first commit does not hold:
+' The two handlers frmrpt_format's constructor joins with AddHandler:
 ' the load points the format connection (the global reportconnstr, as frmrpt_right's load does) at the
 ' warehouse and fills the account list (loaddatabase); picking an account points it at that account's
 ' warehouse (multidatabase.dwname, kept by loaddatabase in v_Tdestdataname from index 1). The four

@@ -1,6 +1,6 @@
 ' The save button that frmrpt_right.btnSave_Click (grant the user every scheme listed as granted)
-' handles: the first commit's designer has none, so it is placed here, between the two lists under
-' the add / remove buttons.
+' handles. The form's designer has no such button, so it is created here and placed on load between
+' the two lists, under the add / remove buttons.
 Partial Class frmrpt_right
     Friend WithEvents btnSave As New Button
 

@@ -1,5 +1,5 @@
-' Editor dialog of NotNullEditor (CalculatedMember.非空行为): not in the first commit. Written from its
-' caller: Result holds the non-empty behaviour text in and out.
+' Editor dialog of NotNullEditor (CalculatedMember.非空行为): Result holds the non-empty behaviour text
+' in and out.
 Public Class ucNotNullBehavior
     Inherits System.Windows.Forms.Form
     Friend WithEvents TextBox1 As New System.Windows.Forms.TextBox()
