@@ -1,6 +1,6 @@
-' The start of the web folder upgrade (missing from the first commit): sets the warehouse names
-' from appsetting.xml as 005_etldev does, then upgrades the web folders of every warehouse
-' (0: the manager folder is left out, as on an upgrade).
+' The start of the web folder upgrade: sets the warehouse names from appsetting.xml as 005_etldev
+' does, then upgrades the web folders of every warehouse (0: the manager folder is left out, as on
+' an upgrade).
 Public Module Startup
     <STAThread>
     Public Sub Main()

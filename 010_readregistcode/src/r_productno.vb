@@ -1,5 +1,5 @@
-' The first form of the registration program (missing from the first commit, written from its
-' callers): product serial number, customer code, name and e-mail. Next asks the licence server
+' The first form of the registration program: product serial number, customer code, name and
+' e-mail, which dwdataconn reads back when it mails the registration. Next asks the licence server
 ' for this product's registration code and reads it as 005_etldev does (dl2.getregcode1, then
 ' dl.decode(2, code) = modules//machine key//date), then opens dwdataconn.
 Friend Class r_productno

@@ -1,6 +1,6 @@
-' The ETL schedule form (missing from the first commit, written from Module1's fields): how often
-' and when the nightly ETL program runs. OK keeps the choice in freq_type, freq_interval,
-' active_start_time, interval1..interval7 and sets scheduled.
+' The ETL schedule form, opened from dwdataconn: how often and when the nightly ETL program runs.
+' OK keeps the choice in Module1's freq_type, freq_interval, active_start_time and
+' interval1..interval7, and sets scheduled.
 Friend Class schedule
     Inherits System.Windows.Forms.Form
 

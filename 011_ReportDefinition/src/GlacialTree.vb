@@ -1,4 +1,4 @@
-' Written from its caller rp_modify_datasets: the report tree's image indexes, as
+' The report tree's image indexes that rp_modify_datasets passes to treenode_add, as
 ' rp_modify.loadreport gives them (dataset 9, field/query 10).
 Public Class GlacialTree
     Public Enum ImageIndexes

@@ -1,6 +1,6 @@
-' Written from its caller rp_modify_chart and 009's getchartgroup/savechartgroup:
-' one category or series group of a chart. ob = [level, name, group expression, sort expression,
-' sort direction, filters].
+' One category or series group of a chart, as rp_modify_chart shows it and 009's
+' getchartgroup/savechartgroup read and write it. ob = [level, name, group expression,
+' sort expression, sort direction, filters].
 Public Class chart_group
     Inherits UserControl
     Public modify_object As Object

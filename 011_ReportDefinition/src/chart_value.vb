@@ -1,5 +1,5 @@
-' Written from its caller rp_modify_chart and 009's chart reader/writer: one value
-' series of a chart. ob = [name, Y expression, tooltip, legend text, action list].
+' One value series of a chart, as rp_modify_chart shows it and 009's chart reader/writer
+' read and write it. ob = [name, Y expression, tooltip, legend text, action list].
 Public Class chart_value
     Inherits UserControl
     Public modify_object As Object

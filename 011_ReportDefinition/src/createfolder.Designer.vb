@@ -1,4 +1,4 @@
-' Layout of createfolder (new in this build, see createfolder.vb).
+' Layout of createfolder (see createfolder.vb).
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Class createfolder
     Inherits System.Windows.Forms.UserControl

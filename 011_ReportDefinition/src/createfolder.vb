@@ -1,8 +1,8 @@
-' createfolder (new in this build; the first commit calls it but lacks it): the tab that creates a
-' folder, a report or a shared data source under a folder (isnew = True, menu 新建), or edits a folder
-' or a shared data source (isnew = False, double-click on the catalog tree; reportdesign sets
-' newdatasource.Checked for a data source). Written from its callers in reportdesign and from the
-' property sheets AddFile, AddReport and AddSharedDatasource.
+' createfolder: the tab of reportdesign that creates a folder, a report or a shared data source
+' under a folder (isnew = True, menu 新建), or edits a folder or a shared data source (isnew =
+' False, double-click on the catalog tree; reportdesign sets newdatasource.Checked for a data
+' source). The item's details are entered on the property sheet AddFile, AddReport or
+' AddSharedDatasource.
 Imports public_rpt
 Imports public_rpt.ReportService2005
 Imports Microsoft.ReportingServices.RdlObjectModel

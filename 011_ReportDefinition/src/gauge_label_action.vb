@@ -1,6 +1,6 @@
-' Written from its callers (rp_modify_chart, rp_modify_gaugepanel): a label cell
-' holding the label's value expression (TextBox1) and its drill-through list (listobject,
-' [x, y, reportPath, name1, value1, ...]) edited with addaction1.
+' A label cell of rp_modify_chart and rp_modify_gaugepanel, holding the label's value expression
+' (TextBox1) and its drill-through list (listobject, [x, y, reportPath, name1, value1, ...]) edited
+' with addaction1.
 Public Class gauge_label_action
     Inherits UserControl
     Public reportnode As TreeNode

@@ -1,4 +1,4 @@
-' Written from its caller rp_modify_datasets (ToolStripButton1): the query builder of
+' The query builder that rp_modify_datasets opens (ToolStripButton1) for
 ' a shared SQL data source of /元数据数据源. The source's connection string is the t_connstr row of
 ' that name in the dw the console is connected to; the user picks a table or view and its columns, and the select statement is
 ' built into RichTextBox9 (the caller reads it after OK).

@@ -1,5 +1,5 @@
-' Written from its callers (rp_variable, rp_modify_parameters) and its siblings
-' rp_addcbvalues / 014 rp_addcolumnsvalues: a value box with an expression button.
+' A value box with an expression button, used by rp_variable and rp_modify_parameters, like
+' its siblings rp_addcbvalues and 014's rp_addcolumnsvalues.
 Public Class rp_addvalues
     Inherits UserControl
     Public txt As String

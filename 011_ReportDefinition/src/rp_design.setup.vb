@@ -1,7 +1,6 @@
-' rp_design's construction and setup, written from the rest of rp_design: the control
-' fields InitializeComponent creates, the constructor rp_modify calls, the design surface with
-' its services, toolbox and document, the existing body items as components (setobject), the
-' toolbar/menu wiring and Dispose.
+' rp_design's construction and setup: the control fields InitializeComponent creates, the
+' constructor rp_modify calls, the design surface with its services, toolbox and document, the
+' existing body items as components (setobject), the toolbar/menu wiring and Dispose.
 Imports System.ComponentModel
 Imports System.ComponentModel.Design
 Imports System.ComponentModel.Design.Serialization

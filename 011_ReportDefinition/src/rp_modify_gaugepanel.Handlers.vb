@@ -1,5 +1,5 @@
-' The handlers of rp_modify_gaugepanel's events that the first commit left
-' unjoined. Each "编辑" button edits the expression of the box beside it (as rp_addcbvalues does);
+' Handlers of rp_modify_gaugepanel's expression buttons, tab, dataset box and mouse events.
+' Each "编辑" button edits the expression of the box beside it (as rp_addcbvalues does);
 ' the others follow rp_modify_chart's handlers of the same names.
 Partial Public Class rp_modify_gaugepanel
 

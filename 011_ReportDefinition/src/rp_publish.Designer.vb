@@ -1,4 +1,4 @@
-' Layout of rp_publish (new in this build, see rp_publish.vb).
+' Layout of rp_publish (see rp_publish.vb).
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Class rp_publish
     Inherits System.Windows.Forms.UserControl

@@ -1,8 +1,8 @@
-' rp_publish (new in this build; the first commit calls it but lacks it): the 上传 tab of the
-' console. Uploads report (.rdl) or model (.smdl) files to a folder of the report server: one file,
-' or (上传类型 批量) every such file of a local folder, optionally with its subfolders. Written from
-' its caller in reportdesign, the property sheet Upload (with SelectFileEditor) and
-' PowerbiRptPublish.PublishReport_model of 009.
+' rp_publish: the 上传 tab of the console (reportdesign). Uploads report (.rdl) or model (.smdl)
+' files to a folder of the report server: one file, or (上传类型 批量) every such file of a local
+' folder, optionally with its subfolders. The choice is made on the property sheet Upload (its
+' 选定文件夹 box uses SelectFileEditor) and each file goes through 009's
+' PowerbiRptPublish.PublishReport_model.
 Imports public_rpt
 Imports public_rpt.ReportService2005
 

@@ -1,4 +1,4 @@
-' Layout of rp_rename (new in this build, see rp_rename.vb).
+' Layout of rp_rename (see rp_rename.vb).
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Class rp_rename
     Inherits System.Windows.Forms.UserControl

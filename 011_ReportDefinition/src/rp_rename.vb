@@ -1,7 +1,6 @@
-' rp_rename (new in this build; the first commit calls it but lacks it): the 重命名 tab of the
-' console. Shows the Rename sheet for an item and, on 确定, renames it on the report server (MoveItem
-' in its folder) and stores its description. Written from its caller in reportdesign and the
-' property sheet Rename.
+' rp_rename: the 重命名 tab of the console (reportdesign). Shows the property sheet Rename for an
+' item and, on 确定, renames it on the report server (MoveItem in its folder) and stores its
+' description.
 Imports public_rpt
 Imports public_rpt.ReportService2005
 

@@ -1,5 +1,5 @@
-' The start of the registration program (missing from the first commit): the warehouse names are
-' set from appsetting.xml in the working folder as 005_etldev does, then its first form is r_productno.
+' The start of the registration program: the warehouse names are set from appsetting.xml in the
+' working folder as 005_etldev does, then its first form is r_productno.
 Namespace My
     Partial Friend Class MyApplication
         Public Sub New()
