@@ -1,5 +1,5 @@
-' Written from its caller (TableOperationEditor) and its sibling 004 fmTableix_LableName:
-' the drill-through (action) dialog of a gauge or text box. ob = [x, y, reportPath, name1, value1, ...];
+' The drill-through (action) dialog of a gauge or text box, opened by TableOperationEditor and laid
+' out like 004's fmTableix_LableName. ob = [x, y, reportPath, name1, value1, ...];
 ' object1 holds the result after OK.
 Public Class fmTableix_LableNameCS
     Inherits Form

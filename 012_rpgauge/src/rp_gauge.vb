@@ -1,8 +1,7 @@
-' The gauge component of 011's report designer (rp_design), written from its callers there
-' (rp_gaugepanel_Load, savegauge) and from GaugepanelGeneral1's categories and editors: 011 fills
-' its properties from the gauge list `ob` (readgaugepanel layout) and reads them back on save; the
-' property getters hand `ob`, `modify_object` and the dataset to the editors' shared fields, as
-' rp_chart does.
+' The gauge component of 011's report designer (rp_design), with GaugepanelGeneral1's categories
+' and editors: rp_gaugepanel_Load fills its properties from the gauge list `ob` (readgaugepanel
+' layout) and savegauge reads them back; the property getters hand `ob`, `modify_object` and the
+' dataset to the editors' shared fields, as rp_chart does.
 Imports System.ComponentModel
 Imports System.Drawing.Design
 

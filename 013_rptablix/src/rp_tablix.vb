@@ -1,7 +1,7 @@
-' The table component of 011's report designer (rp_design), written from its callers there
-' (rp_tablix_load, savetablixdesign) and from 013's region editors: `object1` is the table list
-' (readtablix layout), the property getters hand it and `modify_object` to the editors' shared
-' fields; the editors write their results back into object1 and the report.
+' The table component of 011's report designer (rp_design), loaded by rp_tablix_load and saved by
+' savetablixdesign, with 013's region editors: `object1` is the table list (readtablix layout), the
+' property getters hand it and `modify_object` to the editors' shared fields; the editors write
+' their results back into object1 and the report.
 Imports System.ComponentModel
 Imports System.Drawing.Design
 
