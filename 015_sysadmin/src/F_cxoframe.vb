@@ -1,7 +1,7 @@
-' 管理驾驶舱界面设置 (the form the menu 管理驾驶舱设置 > 管理驾驶舱界面设置 opens; the first commit lacks
-' it): the four cockpit lights, each a standard KPI (code Tlight1..4, name desclight1..4) picked with
-' fkpi_select, which reads the KPIs of connsource (the chosen set) and writes the light named by the
-' global dest. Where the first commit kept the chosen lights is not in it.
+' 管理驾驶舱界面设置 (opened by the menu 管理驾驶舱设置 > 管理驾驶舱界面设置): the four cockpit
+' lights, each a standard KPI (code Tlight1..4, name desclight1..4) picked with fkpi_select, which
+' reads the KPIs of connsource (the chosen set) and writes the light named by the global dest. The
+' form only shows the chosen lights; it does not store them.
 Partial Friend Class F_cxoframe
     Inherits System.Windows.Forms.Form
 

@@ -1,6 +1,5 @@
-' F_role (管理者角色设置): the first commit has no more of this form than its menu caption (sysadminmain
-' opens it with .Show) and no table or code of its subject. Its job is not in the first commit;
-' the form stays as its caller uses it.
+' F_role (管理者角色设置): an empty form opened by the menu 管理驾驶舱设置 > 管理者角色设置 (sysadminmain.mrole), with no
+' table or code behind its subject.
 Partial Friend Class F_role
     Inherits System.Windows.Forms.Form
 

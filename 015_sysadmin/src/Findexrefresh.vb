@@ -1,7 +1,6 @@
-' 绩效指标重算 (the form the menu 绩效指标设置 > 绩效指标重算 opens; the first commit lacks it): for the
-' chosen accounting set and a range of periods, runs the KPI engine Mindexcal: indexrefresh computes
-' t_kpivalue from the t_kpistd formulas (by month "M" or by year "Y"), then indexlight grades them;
-' the engine collects its errors in errcode.
+' 绩效指标重算 (opened by the menu 绩效指标设置 > 绩效指标重算): for the chosen accounting set and a range of periods,
+' runs the KPI engine Mindexcal: indexrefresh computes t_kpivalue from the t_kpistd formulas (by
+' month "M" or by year "Y"), then indexlight grades them; the engine collects its errors in errcode.
 Partial Friend Class Findexrefresh
     Inherits System.Windows.Forms.Form
 

@@ -1,9 +1,10 @@
-' Fsyssetup's Load and the events the first commit leaves unjoined, written from the code that
-' reads what they set: Load prefills the warehouse login (as the other forms of 015 do), fills the
-' account list and its arrays from multidatabase (as fkpistd.loaddatabase), and for the account
-' shown loads the settings the tabs edit: the t_system keys the buttons write, the inventory-age
-' bands of t_inv_age (Text1-13, as Command8 writes them) and the branch list of t_branch (C_brname
-' with v_brno and the source login arrays that loadacct_period and Command11 read).
+' Fsyssetup's Load and the handlers of its login boxes, account list, Text6, csubstock and exit
+' button. Load joins Text12.Leave and Check1.CheckedChanged to their handlers, prefills the
+' warehouse login (as the other forms of 015 do), fills the account list and its arrays from
+' multidatabase (as fkpistd.loaddatabase), and for the account shown loads the settings the tabs
+' edit: the t_system keys the buttons write, the inventory-age bands of t_inv_age (Text1-13, as
+' Command8 writes them) and the branch list of t_branch (C_brname with v_brno and the source login
+' arrays that loadacct_period and Command11 read).
 Partial Public Class Fsyssetup
 
     Private Sub Fsyssetup_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load

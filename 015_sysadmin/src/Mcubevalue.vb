@@ -1,8 +1,7 @@
-' getcubevalue, which Mindexcal.getvalue calls and the first commit lacks: written from that caller.
-' It reads one cell of the cube (the measure `position` at the member members1.members2, within the
-' slicer getvalue builds from the period and the branch) from the OLAP database olapname on
-' asserver. MDX is the OLAP engine's work: through the ADOMD.NET stand-in the query fails with its
-' error, which getvalue records in errcode.
+' getcubevalue, called by Mindexcal.getvalue: reads one cell of the cube (the measure `position` at
+' the member members1.members2, within the slicer getvalue builds from the period and the branch)
+' from the OLAP database olapname on asserver. MDX is the OLAP engine's work: through the ADOMD.NET
+' stand-in the query fails with its error, which getvalue records in errcode.
 Imports Microsoft.AnalysisServices.AdomdClient
 
 Module Mcubevalue

@@ -1,8 +1,8 @@
-' Helpers of the forms the menus open that the first commit lacks (folap_refresh, Findexrefresh,
-' fdrillright, fdrillsql, fbranch, fbudget_account/fbudget_account1, F_cxoframe): the accounting-set
-' picker every form of 015 repeats (multidatabase in defaultdw; on select, connsource = the set's
-' warehouse, as fbudget_dimension.loaddatabase/C_acctname_SelectedIndexChanged), statements with "?"
-' parameters through ADODB.Command (as fkpi_select), and the plain layout the forms are built with.
+' Helpers shared by the menu forms folap_refresh, Findexrefresh, fdrillright, fdrillsql, fbranch,
+' fbudget_account/fbudget_account1 and F_cxoframe: the accounting-set picker every form of 015
+' repeats (multidatabase in defaultdw; on select, connsource = the set's warehouse, as
+' fbudget_dimension.loaddatabase/C_acctname_SelectedIndexChanged), statements with "?" parameters
+' through ADODB.Command (as fkpi_select), and the plain layout the forms are built with.
 Module Mmenuforms
 
     ''' <summary>Fills combo with the sets of multidatabase; item k is sets(k) = acctname, dwname,

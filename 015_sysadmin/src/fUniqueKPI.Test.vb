@@ -1,5 +1,5 @@
-' fUniqueKPI.btnTest_Click, which the constructor joins to btnTest and the first commit lacks:
-' written after frmrpt_SQL.btnTest_Click (the SQL test of a report item) with this form's GetData.
+' fUniqueKPI.btnTest_Click (测试), which the constructor joins to btnTest: works like 008's
+' frmrpt_SQL.btnTest_Click (the SQL test of a report item), with this form's GetData.
 ' SQL: the connection string loses its OLE DB Provider part, the test times replace the date
 ' placeholders, the rows go to DataGridView1. MDX: the statement btnSave would store is run on the
 ' OLAP database of the account (the OLAP engine's work: through the ADOMD.NET stand-in it fails

@@ -1,8 +1,8 @@
-' 机构区域设置 (the form the menu 集团版设置 > 机构区域设置 opens; the first commit lacks it): the tree of
-' branches and regions of the chosen set's warehouse, table t_branch as 008 starts it (head office
-' fbr '01', fparent 0, fnumber, ffullname, ffullnumber) and as fperiod, Fsyssetup and Mindexcal read
-' it (fbr, fname, databasename with the source login). Add, edit and delete follow fbudget_dimension's
-' tree editor: full names join the parent's with "_", and a node with children is not deleted.
+' 机构区域设置 (opened by the menu 集团版设置 > 机构区域设置): the tree of branches and regions of the chosen set's
+' warehouse, table t_branch as 008 starts it (head office fbr '01', fparent 0, fnumber, ffullname,
+' ffullnumber) and as fperiod, Fsyssetup and Mindexcal read it (fbr, fname, databasename with the
+' source login). Add, edit and delete follow fbudget_dimension's tree editor: full names join the
+' parent's with "_", and a node with children is not deleted.
 Partial Friend Class fbranch
     Inherits System.Windows.Forms.Form
 

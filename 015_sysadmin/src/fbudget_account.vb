@@ -1,10 +1,9 @@
-' 利润中心预算科目设置 (the form the menu 预算分析设置 > 利润中心预算科目设置 opens; the first commit lacks
-' it): the tree of budget subjects that fbudget_data offers as 预算科目1 (table t_Accountbudget, saved in
-' budget with facctcls '1'), edited in the way of fbudget_dimension's tree editor: same columns, root
-' fparentid '0', level and full name ("parent_name") from the parent, rollup code + - ~, and a subject
-' that gets a sub-subject stops being a detail (ftype '0', no formula). The formula is kept as typed,
-' in the [预算科目].&[id] form fbudget_data.decode shows by name. fbudget_account1 is the same editor
-' on t_Accountbudget1.
+' 利润中心预算科目设置 (opened by the menu 预算分析设置 > 利润中心预算科目设置): the tree of budget subjects that fbudget_data
+' offers as 预算科目1 (table t_Accountbudget, saved in budget with facctcls '1'), edited in the way of
+' fbudget_dimension's tree editor: same columns, root fparentid '0', level and full name
+' ("parent_name") from the parent, rollup code + - ~, and a subject that gets a sub-subject stops
+' being a detail (ftype '0', no formula). The formula is kept as typed, in the [预算科目].&[id] form
+' fbudget_data.decode shows by name. fbudget_account1 is the same editor on t_Accountbudget1.
 Partial Friend Class fbudget_account
     Inherits System.Windows.Forms.Form
 

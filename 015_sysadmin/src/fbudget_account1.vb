@@ -1,6 +1,5 @@
-' 费用中心预算科目设置 (the form the menu 预算分析设置 > 费用中心预算科目设置 opens; the first commit lacks
-' it): fbudget_account's editor on the subjects fbudget_data offers as 预算科目2 (t_Accountbudget1,
-' budget rows with facctcls '2').
+' 费用中心预算科目设置 (opened by the menu 预算分析设置 > 费用中心预算科目设置): fbudget_account's editor on the subjects
+' fbudget_data offers as 预算科目2 (t_Accountbudget1, budget rows with facctcls '2').
 Partial Friend Class fbudget_account1
     Inherits fbudget_account
 

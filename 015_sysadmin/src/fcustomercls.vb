@@ -1,6 +1,5 @@
-' fcustomercls (客户分类设置): the first commit has no more of this form than its menu caption (sysadminmain
-' opens it with .Show) and no table or code of its subject. Its job is not in the first commit;
-' the form stays as its caller uses it.
+' fcustomercls (客户分类设置): an empty form opened by the menu 自定义分类设置 > 客户分类设置 (sysadminmain.mcustcls),
+' with no table or code behind its subject.
 Partial Friend Class fcustomercls
     Inherits System.Windows.Forms.Form
 

@@ -1,8 +1,8 @@
-' 钻取权限设置 (the form the menu 系统 > 钻取权限设置 opens; the first commit lacks it): the drill rights
-' of the chosen set's warehouse, t_drillright(fitemclassid, fitemid, fright), one row per item of each
-' drill dimension (t_dimtable rows under fid 2 with an fitemclassid; items from its ftablename).
-' 刷新 runs mrefreshdrillright.refresh1, which adds the items not yet listed; the tree shows them
-' per dimension, checked where the user chosen holds the right. fright lists users the way menu.fright
+' 钻取权限设置 (opened by the menu 系统 > 钻取权限设置): the drill rights of the chosen set's warehouse,
+' t_drillright(fitemclassid, fitemid, fright), one row per item of each drill dimension (t_dimtable
+' rows under fid 2 with an fitemclassid; items from its ftablename). 刷新 runs
+' mrefreshdrillright.refresh1, which adds the items not yet listed; the tree shows them per
+' dimension, checked where the user chosen holds the right. fright lists users the way menu.fright
 ' does for menu rights (fmodiuser: ";u1;u2;").
 Partial Friend Class fdrillright
     Inherits System.Windows.Forms.Form

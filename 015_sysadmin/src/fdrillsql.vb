@@ -1,6 +1,6 @@
-' 钻取SQL设置 (the form the menu 自定义分析设置 > 钻取SQL设置 opens; the first commit lacks it): the drill
-' SQL statements of the chosen accounting set's warehouse, table t_drill as 008's designer keeps them
-' (fname 钻取名称, fdesc 说明, fsql, ffield 列字段, forderby 排序字段); names are unique in t_drill.
+' 钻取SQL设置 (opened by the menu 自定义分析设置 > 钻取SQL设置): the drill SQL statements of the chosen accounting
+' set's warehouse, table t_drill as 008's designer keeps them (fname 钻取名称, fdesc 说明, fsql, ffield
+' 列字段, forderby 排序字段); names are unique in t_drill.
 Partial Friend Class fdrillsql
     Inherits System.Windows.Forms.Form
 

@@ -1,7 +1,6 @@
-' fgroupacct (集团基准科目设置): the first commit has no more of this form than its menu caption (sysadminmain
-' opens it with .Show). Only t_Accountbudget2.fgroupid, which fbudget_data reads as the subject's group
-' id, touches its subject, and nothing shows where group accounts are kept or how they are set. Its
-' job is not in the first commit; the form stays as its caller uses it.
+' fgroupacct (集团基准科目设置): an empty form opened by the menu 集团版设置 > 集团基准科目设置
+' (sysadminmain.mgroupacct), with no table or code behind its subject. Only t_Accountbudget2.fgroupid,
+' which fbudget_data reads as the subject's group id, touches it; no code keeps or sets group accounts.
 Partial Friend Class fgroupacct
     Inherits System.Windows.Forms.Form
 

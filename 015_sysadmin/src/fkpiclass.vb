@@ -1,6 +1,5 @@
-' fkpiclass (指标分类设置): the first commit has no more of this form than its menu caption (sysadminmain
-' opens it with .Show) and no table or code of its subject. Its job is not in the first commit;
-' the form stays as its caller uses it.
+' fkpiclass (指标分类设置): an empty form opened by the menu 绩效指标设置 > 指标分类设置 (sysadminmain.mindexclass),
+' with no table or code behind its subject.
 Partial Friend Class fkpiclass
     Inherits System.Windows.Forms.Form
 

@@ -1,6 +1,5 @@
-' fkpiclssetup (指标分类分配): the first commit has no more of this form than its menu caption (sysadminmain
-' opens it with .Show) and no table or code of its subject. Its job is not in the first commit;
-' the form stays as its caller uses it.
+' fkpiclssetup (指标分类分配): an empty form opened by the menu 绩效指标设置 > 指标分类分配
+' (sysadminmain.mindexsetup), with no table or code behind its subject.
 Partial Friend Class fkpiclssetup
     Inherits System.Windows.Forms.Form
 

@@ -1,19 +1,19 @@
-' fkpistd (基本指标设置): what the first commit lacks. Its designer file only declares the controls,
+' fkpistd (基本指标设置): the form's layout and handlers. Its designer file only declares the controls,
 ' so InitializeComponent below creates each declared control (types and names as declared) and lays
 ' them out plainly; the captions follow the sibling forms (fkpi_select, fbudget_dimension,
 ' Fsyssetup) and the columns each box edits. The handlers are joined to the events the controls
 ' raise, after the models in the other forms:
 ' - TreeView2 (标准指标): select a KPI and load its t_kpistd row (fkpi_select.nodeselect2);
 ' - add_Renamed / modi / del / c_ok / c_cancel: add, edit, delete, save, cancel a t_kpistd row
-'   (fbudget_dimension's button pattern; new SQL takes its values as parameters);
+'   (fbudget_dimension's button pattern; the statements take their values as parameters);
 ' - tformular.Click records the caret, plus/reduce/time/div/kh1/kh2 insert + - * / ( ) there, and a
 '   click in TreeView3 (t_dimtable) inserts the clicked path as [a].[b]; fcheck evaluates the
 '   formula with Mindexcal.decode / cal;
 ' - Command2 / Command3 open the SQL and MDX frames (Button1 / Button2 close them): a KPI whose
 '   formula is 'sql' or 'mdx' (Mindexcal leaves those out) keeps its statement in t_uniquekpi under
 '   the KPI name, as fUniqueKPI stores it (isSQL, Conn, SQLContent); cmdsqlconn asks the data link
-'   dialog (fUniqueKPI.btnGetConn), rptsqltestcmd / Command5 test (frmrpt_SQL.btnTest: SqlClient;
-'   MDX needs the OLAP engine), rptsqlsavecmd / Command6 save;
+'   dialog (fUniqueKPI.btnGetConn), rptsqltestcmd / Command5 test (as 008's frmrpt_SQL.btnTest:
+'   SqlClient; MDX needs the OLAP engine), rptsqlsavecmd / Command6 save;
 ' - Command4 (退出) closes the form.
 Imports System.Data.SqlClient
 Imports System.Windows.Forms

@@ -1,6 +1,6 @@
-' 多维数据库刷新 (the form the menu 数据仓库管理 > 多维数据库刷新 opens; the first commit lacks it): for
-' the chosen accounting set, processes its OLAP database (multidatabase.olapname on asserver) through
-' the OLAP component of 003, as 008's "处理OLAP数据库" menu does (updatedb returns "" or the error).
+' 多维数据库刷新 (opened by the menu 数据仓库管理 > 多维数据库刷新): for the chosen accounting set, processes its OLAP
+' database (multidatabase.olapname on asserver) through the OLAP component of 003, as 008's
+' "处理OLAP数据库" menu does (updatedb returns "" or the error).
 Partial Friend Class folap_refresh
     Inherits System.Windows.Forms.Form
 

@@ -1,6 +1,5 @@
-' fpaitemsetup (薪酬项目设置): the first commit has no more of this form than its menu caption (sysadminmain
-' opens it with .Show) and no table or code of its subject. Its job is not in the first commit;
-' the form stays as its caller uses it.
+' fpaitemsetup (薪酬项目设置): an empty form opened by the menu 人力资源设置 > 薪酬项目设置 (sysadminmain.mhrpa), with
+' no table or code behind its subject.
 Partial Friend Class fpaitemsetup
     Inherits System.Windows.Forms.Form
 

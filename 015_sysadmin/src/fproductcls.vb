@@ -1,6 +1,5 @@
-' fproductcls (物料分类设置): the first commit has no more of this form than its menu caption (sysadminmain
-' opens it with .Show) and no table or code of its subject. Its job is not in the first commit;
-' the form stays as its caller uses it.
+' fproductcls (物料分类设置): an empty form opened by the menu 自定义分类设置 > 物料分类设置 (sysadminmain.mprodcls),
+' with no table or code behind its subject.
 Partial Friend Class fproductcls
     Inherits System.Windows.Forms.Form
 

@@ -1,5 +1,5 @@
-' frmrpt_facttoplan: the first commit has only its name (frmlogin closes it; no menu opens it).
-' Its job is not in the first commit; the form stays as its callers use it.
+' frmrpt_facttoplan: an empty form that no menu opens; frmlogin closes its default instance when
+' frmlogin closes. No table or code lies behind its subject.
 Partial Friend Class frmrpt_facttoplan
     Inherits System.Windows.Forms.Form
 

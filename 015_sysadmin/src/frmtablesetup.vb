@@ -1,6 +1,5 @@
-' frmtablesetup (系统设置表导入导出): the first commit has no more of this form than its menu caption (sysadminmain
-' opens it with .Show) and no table or code of its subject. Its job is not in the first commit;
-' the form stays as its caller uses it.
+' frmtablesetup (系统设置表导入导出): an empty form opened by the menu 系统 > 系统设置表导入导出
+' (sysadminmain.mtablesetup), with no table or code behind its subject.
 Partial Friend Class frmtablesetup
     Inherits System.Windows.Forms.Form
 
