@@ -1,5 +1,5 @@
-' Stand-in for the "ExtensiveCombo" combo-box library (not the real thing), written from 011's
-' callers. EXTCombo is a ComboBox whose drop-down shows a child control instead of a list: a tree
+' Stand-in for the "ExtensiveCombo" combo-box library (not the real thing), as 011 uses it.
+' EXTCombo is a ComboBox whose drop-down shows a child control instead of a list: a tree
 ' (TreeView4Combo), an aggregate list (MultiSelect4Combo) or a picture list (imagelistCombo).
 ' Closing the drop-down puts the pick into txtTextBox (tree path, "Agg(field)") or, for pictures,
 ' into listview.Items(0).ImageIndex.

@@ -1,5 +1,5 @@
 ' Stand-in for the GlacialComponents "GlacialList" list control (not the real library).
-' Written from the callers in 009, 011 and 013: a list control that shows columns and rows,
+' As 009, 011 and 013 use it: a list control that shows columns and rows,
 ' lets the user select rows, hosts controls embedded in cells and raises ColumnClickedEvent.
 Imports System.ComponentModel
 Imports System.Drawing

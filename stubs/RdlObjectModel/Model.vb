@@ -1,6 +1,6 @@
-' Stand-in for the classes of the RDL object model (Microsoft.ReportingServices.RdlObjectModel); written from
-' the callers in this project, not the real library. Only the members the project uses. Each property maps to
-' the RDL element of the same name (see Serialization.vb); elements not modelled here are kept and written back.
+' Stand-in for the classes of the RDL object model (Microsoft.ReportingServices.RdlObjectModel), not the real
+' library. Only the members the project uses. Each property maps to the RDL element of the same name (see
+' Serialization.vb); elements not modelled here are kept and written back.
 Imports System.Collections.ObjectModel
 Imports System.Xml.Linq
 

@@ -1,5 +1,5 @@
-' Stand-in for RdlSerializer of the RDL object model (Microsoft.ReportingServices.RdlObjectModel.Serialization);
-' written from the callers in this project, not the real library. It maps the model to RDL XML by reflection:
+' Stand-in for RdlSerializer of the RDL object model (Microsoft.ReportingServices.RdlObjectModel.Serialization),
+' as this project calls it, not the real library. It maps the model to RDL XML by reflection:
 ' a property is the element of the same name, a String "Name" is the first attribute, a list is an element holding
 ' one element per item (named by the item's class, or the list name without its final "s" for plain values).
 ' Elements the model does not know are kept and written back. Reads and writes the 2008 and 2010 namespaces.

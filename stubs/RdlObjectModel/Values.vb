@@ -1,5 +1,5 @@
-' Stand-in for the value types and enumerations of the RDL object model (Microsoft.ReportingServices.RdlObjectModel);
-' written from the callers in this project, not the real library. Text forms follow the RDL 2008/2010 schemas.
+' Stand-in for the value types and enumerations of the RDL object model (Microsoft.ReportingServices.RdlObjectModel),
+' as this project uses them, not the real library. Text forms follow the RDL 2008/2010 schemas.
 Imports System.Drawing
 Imports System.Globalization
 Imports System.Xml.Serialization

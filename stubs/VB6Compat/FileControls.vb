@@ -1,11 +1,11 @@
 ' Stand-in for DriveListBox, DirListBox and FileListBox of Microsoft.VisualBasic.Compatibility.VB6
 ' (not the real library), as 008 and 015 use them, working on this Linux file system.
 ' Paths: a path starting with "/" is a real Linux folder. A Windows path such as "C:\powerbi\report"
-' follows the rule this Mono applies to the code's own file access (see GUIDE "Windows paths"): a
-' backslash path is one literal file name in the working folder. So "C:\powerbi\report" lists the
-' working-folder entries named "C:\powerbi\report\<name>" (letter case ignored): a name with a
-' further "\" gives a sub-folder, a literal folder entry too, anything else a file. Path & "\" &
-' FileName then opens exactly the file that was listed.
+' follows the rule this Mono applies to the code's own file access: a backslash path is one literal
+' file name in the working folder. So "C:\powerbi\report" lists the working-folder entries named
+' "C:\powerbi\report\<name>" (letter case ignored): a name with a further "\" gives a sub-folder, a
+' literal folder entry too, anything else a file. Path & "\" & FileName then opens exactly the file
+' that was listed.
 Imports System.IO
 Imports System.Windows.Forms
 

@@ -1,4 +1,4 @@
-' Stand-in for the "WizardControl" wizard library (not the real thing), written from 011's callers.
+' Stand-in for the "WizardControl" wizard library (not the real thing), as 011 uses it.
 ' A Wizard shows a welcome page (number 0), its WizardPages (1..n, in Controls.Add order) and a
 ' summary page (n+1), with Back / Next / Cancel buttons; Next becomes Finish on the summary page.
 ' Finish sets the hosting form's DialogResult to OK, Cancel sets it to Cancel.
