@@ -42,7 +42,8 @@ Public Class Part006IisUpdateTests
             Assert.Equal("提示: IIS目录升级完成！", d.All)
         End Using
         ' The site root and its folders; powerbi_default is made by System.IO under its literal
-        ' name "site\powerbi_default" (see PARTS.md on paths), its subfolders inside it.
+        ' name "site\powerbi_default" (on Linux a "\" is part of a file name, not a separator),
+        ' its subfolders inside it.
         Dim pages = site & "\powerbi_default"
         Assert.Equal("home", File.ReadAllText(Path.Combine(site, "index.htm")))
         Assert.True(File.Exists(Path.Combine(site, "images", "a.gif")))

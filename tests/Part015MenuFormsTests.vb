@@ -1,4 +1,5 @@
-' 015_sysadmin: the forms its menus open that the first commit lacks, each opened through
+' 015_sysadmin: every menu item opens one form, and the menu forms folap_refresh, Findexrefresh,
+' F_cxoframe, fdrillsql, fdrillright, fbranch and fbudget_account1 do their jobs, each opened through
 ' sysadminmain's menu item as the user's click does and driven through its handlers, against the SQL
 ' Server stand-in (the account list and the account's warehouse are one fresh database) and the
 ' OLAP stand-in.

@@ -111,7 +111,8 @@ Public Class Part015SysadminTests
                 Assert.Equal("30-90天", w.Value("select fname from t_inv_age where fid=12"))
                 Assert.Equal("210天以上", w.Value("select fname from t_inv_age where fid=15"))
                 Assert.Equal("1", w.Value("select fvalue from t_system where fkey='substock'"))
-                ' 刷新 (K3, SQL 2000) calls the ERP refresh component, which is not in the first commit.
+                ' 刷新 (K3, SQL 2000) creates the ERP refresh component dllk3invagerefresh by name; it is
+                ' not registered here, so CreateObject fails with an ActiveX error.
                 Run(f, "Command9_Click")
                 Assert.Contains("ActiveX", d.All)
 
