@@ -21,7 +21,7 @@ Module Mreport
                 End If
             Next
             Dim rs As ADODB.Recordset = cmd.Execute()
-            If rs IsNot Nothing AndAlso rs.State <> 0 Then
+            If rs IsNot Nothing AndAlso rs.State <> ADODB.ObjectStateEnum.adStateClosed Then
                 Do While Not rs.EOF
                     Dim row(rs.Fields.Count - 1) As Object
                     For k As Integer = 0 To row.Length - 1

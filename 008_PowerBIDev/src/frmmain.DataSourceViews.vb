@@ -101,7 +101,7 @@ Partial Public Class frmmain
             Call refreshtvwmenu(tvwmenu.SelectedNode.Parent)
         End If
         Finally
-            If rs1.State <> 0 Then rs1.Close()
+            If rs1.State <> ADODB.ObjectStateEnum.adStateClosed Then rs1.Close()
             conn.Close()
         End Try
     End Sub

@@ -103,7 +103,7 @@ Partial Public Class fUniqueKPI
         Exit Sub
 Err_Renamed:
         TipMsg(Err.Description, Tips.提示)
-        If Not conn Is Nothing AndAlso conn.State <> 0 Then conn.Close()
+        If Not conn Is Nothing AndAlso conn.State <> ADODB.ObjectStateEnum.adStateClosed Then conn.Close()
     End Sub
 
     Private Sub C_acctname_DropDown(ByVal sender As Object, ByVal e As System.EventArgs) Handles C_acctname.DropDown
@@ -176,7 +176,7 @@ Err_Renamed:
         End If
 Exit_Renamed:
         rst = Nothing
-        If Not destConn Is Nothing AndAlso destConn.State <> 0 Then destConn.Close()
+        If Not destConn Is Nothing AndAlso destConn.State <> ADODB.ObjectStateEnum.adStateClosed Then destConn.Close()
         destConn = Nothing
 
         Exit Sub
