@@ -12,8 +12,7 @@ Module Mcubevalue
         Dim conn As New AdomdConnection("Data Source=" & asserver & ";Initial Catalog=" & olapname)
         conn.Open()
         Try
-            Dim cs As CellSet = New AdomdCommand(mdx, conn).ExecuteCellSet()
-            Return cs(0).Value
+            Return New AdomdCommand(mdx, conn).ExecuteCellSet()(0).Value
         Finally
             conn.Close()
         End Try

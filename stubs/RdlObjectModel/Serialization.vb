@@ -64,8 +64,7 @@ Namespace Microsoft.ReportingServices.RdlObjectModel.Serialization
 
         ''' <summary>Reads RDL XML (2008 or 2010) into a Report.</summary>
         Public Function Deserialize(stream As Stream) As Object
-            Dim doc = XDocument.Load(stream)
-            Dim root = doc.Root
+            Dim root = XDocument.Load(stream).Root
             Dim ns = root.Name.NamespaceName
             If root.Name.LocalName <> "Report" OrElse Not RdlNs.IsRdl(ns) Then Throw New XmlException("Not an RDL report definition: " & root.Name.ToString())
             If root.Element(XName.Get("ReportSections", ns)) Is Nothing Then
