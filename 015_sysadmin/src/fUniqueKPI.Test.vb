@@ -11,9 +11,9 @@ Partial Public Class fUniqueKPI
     Private Sub btnTest_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
         If rdoSQL.Checked Then
             If txtSQL.Text.Trim = "" Then Exit Sub
-            Dim tmpstr As String = Trim(txtConn.Text)
-            If InStr(LCase(tmpstr), "provider") > 0 Then
-                tmpstr = Microsoft.VisualBasic.Left(tmpstr, InStr(LCase(tmpstr), "provider") - 1) & Microsoft.VisualBasic.Right(tmpstr, Len(tmpstr) - InStr(InStr(LCase(tmpstr), "provider"), tmpstr, ";"))
+            Dim sqlconnstr As String = Trim(txtConn.Text)
+            If InStr(LCase(sqlconnstr), "provider") > 0 Then
+                sqlconnstr = Microsoft.VisualBasic.Left(sqlconnstr, InStr(LCase(sqlconnstr), "provider") - 1) & Microsoft.VisualBasic.Right(sqlconnstr, Len(sqlconnstr) - InStr(InStr(LCase(sqlconnstr), "provider"), sqlconnstr, ";"))
             End If
             Dim strsql As String = txtSQL.Text
             If (InStr(strsql, "@@@@@@") > 0 And txtTestTimeStart.Text.Trim = "") Or (InStr(strsql, "######") > 0 And txtTestTimeEnd.Text.Trim = "") Then
@@ -23,7 +23,7 @@ Partial Public Class fUniqueKPI
             strsql = Replace(strsql, "@@@@@@", "'" & Replace(txtTestTimeStart.Text.Trim, "'", "''") & "'")
             strsql = Replace(strsql, "######", "'" & Replace(txtTestTimeEnd.Text.Trim, "'", "''") & "'")
             Try
-                BindingSource1.DataSource = GetData(strsql, tmpstr)
+                BindingSource1.DataSource = GetData(strsql, sqlconnstr)
                 DataGridView1.AutoGenerateColumns = True
                 DataGridView1.DataSource = BindingSource1
             Catch ex As SqlException

@@ -423,14 +423,14 @@ Partial Public Class fkpistd
 
     Private Sub rptsqltestcmd_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles rptsqltestcmd.Click
         If rptsqlsqlstrtxt.Text.Trim = "" Then Exit Sub
-        Dim tmpstr As String = Trim(Txtsqlconn.Text)
-        If InStr(LCase(tmpstr), "provider") > 0 Then
-            tmpstr = Microsoft.VisualBasic.Left(tmpstr, InStr(LCase(tmpstr), "provider") - 1) & Microsoft.VisualBasic.Right(tmpstr, Len(tmpstr) - InStr(InStr(LCase(tmpstr), "provider"), tmpstr, ";"))
+        Dim sqlconnstr As String = Trim(Txtsqlconn.Text)
+        If InStr(LCase(sqlconnstr), "provider") > 0 Then
+            sqlconnstr = Microsoft.VisualBasic.Left(sqlconnstr, InStr(LCase(sqlconnstr), "provider") - 1) & Microsoft.VisualBasic.Right(sqlconnstr, Len(sqlconnstr) - InStr(InStr(LCase(sqlconnstr), "provider"), sqlconnstr, ";"))
         End If
         Try
             Dim table As New DataTable()
             table.Locale = System.Globalization.CultureInfo.InvariantCulture
-            Using adapter As New SqlDataAdapter(rptsqlsqlstrtxt.Text, tmpstr)
+            Using adapter As New SqlDataAdapter(rptsqlsqlstrtxt.Text, sqlconnstr)
                 adapter.Fill(table)
             End Using
             BindingSource1.DataSource = table
