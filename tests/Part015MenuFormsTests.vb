@@ -154,7 +154,7 @@ Public Class Part015MenuFormsTests
     Public Sub DrillRightsListTheDimensionItemsAndKeepTheUsersChecks()
         Dim w = Account("p015right")
         w.Run("insert into t_dimtable(fid,fparentid,fitemclassid,ftablename,FDescription,fitemid_desc,fname_desc) values(5,2,2,'t_department','Department','fitemid','fname')")
-        w.Run("insert into t_department(fitemid,fnumber,fname) values(101,'01','Sales') insert into t_department(fitemid,fnumber,fname) values(102,'02','Finance')")
+        w.Run("insert into t_department(fitemid,fnumber,fname) values(101,'01','Sales') insert into t_department(fitemid,fnumber,fname) values(102,'02','Finance') insert into t_department(fitemid,fnumber,fname) values(103,'03','HR')")
         w.Run("insert into t_user(username) values('u1') insert into t_user(username) values('u2')")
         w.Run("insert into t_drillright(fitemclassid,fitemid,fright) values(2,102,';u2;')")
         Using d As New Dialogs()
@@ -162,9 +162,11 @@ Public Class Part015MenuFormsTests
             Try
                 Run(f, "Command1_Click")
                 Dim dept = f.TreeView1.Nodes(0).Nodes("2 ID")
-                Assert.Equal({"Sales", "Finance"}, dept.Nodes.Cast(Of TreeNode)().Select(Function(n) n.Text).ToArray())
+                Assert.Equal({"Sales", "Finance", "HR"}, dept.Nodes.Cast(Of TreeNode)().Select(Function(n) n.Text).ToArray())
                 dept.Nodes("101 ID").Checked = True
                 Run(f, "Command2_Click")
+                ' HR, not ticked, keeps its empty fright
+                Assert.Contains("成功保存！", d.All)
                 f.s_username.SelectedIndex = 1
                 dept = f.TreeView1.Nodes(0).Nodes("2 ID")
                 Assert.True(dept.Nodes("102 ID").Checked)

@@ -104,7 +104,7 @@ Partial Friend Class fdrillright
                 For Each inode As TreeNode In cnode.Nodes
                     Dim itemid As String = Split(inode.Name, " ")(0)
                     Dim fd As String = Replace(runsql("select fright from t_drillright where fitemclassid=? and fitemid=?", classid, itemid)(0)(0), ";" & s_username.Text & ";", ";")
-                    If fd = ";" Then fd = ""
+                    If fd = ";" OrElse fd Is Nothing Then fd = ""
                     If inode.Checked Then fd = IIf(fd = "", ";", fd) & s_username.Text & ";"
                     runsql("update t_drillright set fright=? where fitemclassid=? and fitemid=?", fd, classid, itemid)
                 Next
