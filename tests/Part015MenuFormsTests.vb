@@ -166,13 +166,13 @@ Public Class Part015MenuFormsTests
                 dept.Nodes("101 ID").Checked = True
                 Run(f, "Command2_Click")
                 ' HR, not ticked, keeps its empty fright
-                Assert.Contains("成功保存！", d.All)
+                Assert.Equal("提示: 成功保存！", d.All)
                 f.s_username.SelectedIndex = 1
                 dept = f.TreeView1.Nodes(0).Nodes("2 ID")
                 Assert.True(dept.Nodes("102 ID").Checked)
                 dept.Checked = True
                 Run(f, "Command2_Click")
-                Assert.Contains("成功保存！", d.All)
+                Assert.Equal("提示: 成功保存！" & vbLf & "提示: 成功保存！", d.All)
             Finally
                 f.Close()
             End Try
