@@ -82,6 +82,7 @@ Public Class Part001MetaTests
         Assert.Equal("4", w.Value("select count(*) from t_tables"))
         Assert.Equal("fcode,frate,fnote", Rows(w.Conn, "select f.fname from t_fields f join t_tables t on f.ftableid=t.fid where t.fname='rates' order by f.fid"))
         Assert.Equal("在源数据库中找不到相关表[nosuch]!", Meta().createmeta(connid, w.Conn, 1, "nosuch"))
+        Assert.Equal("在源数据库中找不到相关表[o'brien]!", Meta().createmeta(connid, w.Conn, 1, "o'brien")) ' a quote in the name stays in the string
     End Sub
 
     <Fact>
@@ -106,6 +107,13 @@ Public Class Part001MetaTests
             Assert.Equal("", Meta().createtable(w.Conn, dest.Conn, connid, "rates"))
         End Using
         Assert.Equal("fcode|20,fnote|80", Rows(dest.Conn, "select name, length from syscolumns where id=object_id('rates') order by colid"))
+
+        ' by name: the table of that name in the metadata, built in the warehouse itself
+        Using d As New Dialogs()
+            Meta().createtablebyname(w.Conn, "rates")
+            Assert.Equal("", d.All)
+        End Using
+        Assert.Equal("fcode|20,fnote|80", Rows(w.Conn, "select name, length from syscolumns where id=object_id('rates') order by colid"))
     End Sub
 
     <Fact>
@@ -156,6 +164,12 @@ Public Class Part001MetaTests
         Assert.Equal("customer|1,orders|1,v_orders|2", Rows(w.Conn, "select fname, fclass from t_tables order by fname"))
         Assert.Equal("cid|Int|True,cname|Varchar|False", Rows(w.Conn, "select f.fname, fdatatype, fisidentity from t_fields f join t_tables t on f.ftableid=t.fid where t.fname='customer' order by f.fid"))
         Assert.StartsWith("create VIEW v_orders AS", AppHelper.sqldecode(w.Value("select fscript from t_tables where fname='v_orders'")))
+        ' read again: the fields already held are updated in place, not lost
+        Dim fields = Rows(w.Conn, "select fid, fname from t_fields order by fid")
+        Using New Dialogs()
+            Assert.Equal("", Meta().createmeta(connid, w.Conn, 1))
+        End Using
+        Assert.Equal(fields, Rows(w.Conn, "select fid, fname from t_fields order by fid"))
 
         Dim dest = MySqlDatabase()
         Using New Dialogs()

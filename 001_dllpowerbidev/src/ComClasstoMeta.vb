@@ -38,7 +38,7 @@ Public Class ComClasstoMeta
             conn.Open(conndw)
             conn1.Open(connstr)
             If tablename = "" Then tablename = "%"
-            sql = "select top 1 * from  sysobjects where type in (N'U',N'V') and [name] like '" & tablename & "' and uid=1"
+            sql = "select top 1 * from  sysobjects where type in (N'U',N'V') and [name] like '" & tablename.Replace("'", "''") & "' and uid=1"
             Me.errcode = sqlexec.hasrecord(sql, connstr, 1)
             If Me.errcode.IndexOf("发生错误") >= 0 Then
                 Return Me.errcode
@@ -51,7 +51,7 @@ Public Class ComClasstoMeta
             sql = sql & " SELECT name as ftablename,name as fdesc,'' as ftype,0 as fisolap,1 as fperiod,'' as fperiodtype,1 as fdatetype,"
             sql = sql & projid & ","
             sql = sql & connsourceid & ",case when type='U' then 1 else 2 end as fclass FROM sysobjects WHERE "
-            sql = sql & " type in (N'U',N'V') and [name] like '" & tablename & "'  and uid=1"
+            sql = sql & " type in (N'U',N'V') and [name] like '" & tablename.Replace("'", "''") & "'  and uid=1"
             Dim dt As DataTable = pub.GetTable(connstr, sql, 1)
             For i As Integer = 0 To dt.Rows.Count - 1
                 sql = " if not exists(select fname from t_tables where fconnid=" & connsourceid & " and fname='" & dt.Rows(i).Item(0).ToString & "')"
@@ -67,7 +67,7 @@ Public Class ComClasstoMeta
                 Return Me.errcode
             End If
 
-            sql = "select fid,fname,ftype,fclass from t_tables  where fconnid=" & connsourceid & " and fname like '" & tablename & "'"
+            sql = "select fid,fname,ftype,fclass from t_tables  where fconnid=" & connsourceid & " and fname like '" & tablename.Replace("'", "''") & "'"
             Dim rs As ADODB.Recordset = conn.Execute(sql)
             While Not rs.EOF
                 sql = "select * from  sysobjects where type in (N'U',N'V') and [name] = '" & rs("fname").Value & "'  and uid=1"
@@ -146,9 +146,9 @@ Public Class ComClasstoMeta
             Dim ftype As Integer = sqlexec.getsqlvalue(sql, conndw, "integer")
             conn.Open(conndw)
             If tablename = "" Then tablename = "%"
-            sql = "select table_name from user_tables where table_name like '" & tablename.ToUpper & "' "
+            sql = "select table_name from user_tables where table_name like '" & tablename.Replace("'", "''").ToUpper & "' "
             sql = sql & " union "
-            sql = sql & " select view_name from user_views where view_name like '" & tablename.ToUpper & "' "
+            sql = sql & " select view_name from user_views where view_name like '" & tablename.Replace("'", "''").ToUpper & "' "
             Me.errcode = sqlexec.hasrecord(sql, connstr, ftype)
             If Me.errcode.IndexOf("发生错误") >= 0 Then
                 Return Me.errcode
@@ -160,11 +160,11 @@ Public Class ComClasstoMeta
             sql = ""
             sql = sql & " SELECT table_name as ftablename,table_name as fdesc,N'其他表' as ftype,0 as fisolap,1 as fperiod,N'月' as fperiodtype,1 as fdatetype,"
             sql = sql & projid & ","
-            sql = sql & connsourceid & ", 1 as fclass FROM user_tables where table_name like '" & tablename.ToUpper & "'"
+            sql = sql & connsourceid & ", 1 as fclass FROM user_tables where table_name like '" & tablename.Replace("'", "''").ToUpper & "'"
             sql = sql & " union " & vbCrLf
             sql = sql & " SELECT view_name as ftablename,view_name as fdesc,N'其他表' as ftype,0 as fisolap,1 as fperiod,N'月' as fperiodtype,1 as fdatetype,"
             sql = sql & projid & ","
-            sql = sql & connsourceid & ", 2 as fclass FROM user_views where view_name like '" & tablename.ToUpper & "'"
+            sql = sql & connsourceid & ", 2 as fclass FROM user_views where view_name like '" & tablename.Replace("'", "''").ToUpper & "'"
             Dim dt As DataTable = pub.GetTable(connstr, sql, ftype)
             For i As Integer = 0 To dt.Rows.Count - 1
                 sql = " if not exists(select fname from t_tables where fconnid=" & connsourceid & " and fname='" & dt.Rows(i).Item(0).ToString & "')"
@@ -188,7 +188,7 @@ Public Class ComClasstoMeta
                 rs1.MoveNext()
             End While
             allignores = allignores.Trim(",")
-            sql = "select fid,fname,ftype,fclass from t_tables  where fconnid=" & connsourceid & " and fname like '" & tablename & "'"
+            sql = "select fid,fname,ftype,fclass from t_tables  where fconnid=" & connsourceid & " and fname like '" & tablename.Replace("'", "''") & "'"
             Dim rs As ADODB.Recordset = conn.Execute(sql)
             While Not rs.EOF
                 sql = "select table_name from user_tables where table_name like '" & rs("fname").Value.ToString.ToUpper & "' "
@@ -249,7 +249,7 @@ Public Class ComClasstoMeta
             If tablename = "" Then tablename = "%"
             Dim i1 As Integer = connstr.IndexOf("Database=")
             Dim databasename As String = connstr.Substring(i1 + 9, connstr.IndexOf(";", i1) - i1 - 9)
-            sql = "select * from information_schema.tables where table_type in ('BASE TABLE','VIEW') and table_schema='" & databasename & "' and table_name like '" & tablename & "'"
+            sql = "select * from information_schema.tables where table_type in ('BASE TABLE','VIEW') and table_schema='" & databasename & "' and table_name like '" & tablename.Replace("'", "''") & "'"
             Me.errcode = sqlexec.hasrecord(sql, connstr, ftype)
             If Me.errcode.IndexOf("发生错误") >= 0 Then
                 Return Me.errcode
@@ -262,7 +262,7 @@ Public Class ComClasstoMeta
             sql = sql & " SELECT table_name as ftablename,table_name as fdesc,N'其他表' as ftype,0 as fisolap,1 as fperiod,N'月' as fperiodtype,1 as fdatetype,"
             sql = sql & projid & ","
             sql = sql & connsourceid & ", case when table_type='BASE TABLE' then 1 else 2 end as fclass FROM information_schema.tables where table_type in ('BASE TABLE','VIEW') "
-            sql = sql & " and table_schema='" & databasename & "' and table_name like '" & tablename & "'"
+            sql = sql & " and table_schema='" & databasename & "' and table_name like '" & tablename.Replace("'", "''") & "'"
             Dim dt As DataTable = pub.GetTable(connstr, sql, ftype)
             For i As Integer = 0 To dt.Rows.Count - 1
                 sql = " if not exists(select fname from t_tables where fconnid=" & connsourceid & " and fname='" & dt.Rows(i).Item(0).ToString & "')"
@@ -285,7 +285,7 @@ Public Class ComClasstoMeta
                 rs1.MoveNext()
             End While
             allignores = allignores.Trim(",")
-            sql = "select fid,fname,ftype,fclass from t_tables  where fconnid=" & connsourceid & " and fname like '" & tablename & "'"
+            sql = "select fid,fname,ftype,fclass from t_tables  where fconnid=" & connsourceid & " and fname like '" & tablename.Replace("'", "''") & "'"
             Dim rs As ADODB.Recordset = conn.Execute(sql)
             While Not rs.EOF
                 sql = "select * from information_schema.tables where table_type in ('BASE TABLE','VIEW')  and table_schema='" & databasename & "' and table_name = '" & rs("fname").Value & "'"
@@ -297,7 +297,7 @@ Public Class ComClasstoMeta
                     sql = sql & " case when INSTR(extra,'auto_increment')>0 then 1 else 0 end as fincrevalue"
                     sql = sql & " from information_schema.columns where table_name='" & rs("fname").Value & "' and table_schema='" & databasename & "'"
                     dt = pub.GetTable(connstr, sql, ftype)
-                    sql = "delete from t_fields where ftableid =" & rs("fid").Value
+                    sql = ""
                     sql = sql + ""
                     For i As Integer = 0 To dt.Rows.Count - 1
                         Dim sql1 As String = "select * from t_fields where ftableid= " & dt.Rows(i).Item(0).ToString & " and fname='" & dt.Rows(i).Item(1).ToString & "'"
@@ -1061,6 +1061,8 @@ Public Class ComClasstoMeta
         Dim tableid As Integer
         Try
             conn.Open(conndw)
+            sql = "select fid from t_tables where fname='" & tablename.Replace("'", "''") & "'"
+            tableid = sqlexec.getsqlvalue(sql, conndw, "integer")
             sql = "SELECT * FROM sys.objects WHERE object_id = OBJECT_ID(N'[dbo].[" & tablename & "]') AND type in (N'U')"
             If sqlexec.hasrecord(sql, conndw, 1) = 1 Then
                 IsCreateTable = False
@@ -1172,7 +1174,7 @@ Public Class ComClasstoMeta
         Dim conn As New ADODB.Connection
         Try
             Dim tableid As Integer
-            sql = "select fid from t_tables where fname='" & tablename & "' and fconnid=" & connid
+            sql = "select fid from t_tables where fname='" & tablename.Replace("'", "''") & "' and fconnid=" & connid
             tableid = sqlexec.getsqlvalue(sql, conndw, "integer")
             sql = "select fconnstr from t_connstr where fid=" & connid
             Dim connstr As String = sqlexec.getsqlvalue(sql, conndw, "string")
