@@ -212,7 +212,7 @@ Partial Public Class ComClasstoOlap
             ds = Nothing
         End Try
 
-        Return ds.Name
+        Return If(ds Is Nothing, "", ds.Name)
 
     End Function
     '创建dsv
