@@ -59,6 +59,17 @@ Public Class Part008TasksTests
         Return Ctl(Of RichTextBox)(f, "RichTextBox1")
     End Function
 
+    ''' <summary>The file pickers behind the task and import grids' path rows, cancelled.</summary>
+    <Fact>
+    Public Sub FilePickers_CancelKeepsThePathAlreadyThere()
+        Using d As New Dialogs(DialogResult.Cancel)
+            Assert.Equal("D:\w\a.sql", New SQLTaskEditor().EditValue(Nothing, Nothing, "D:\w\a.sql"))
+            Assert.Equal("D:\w\p.dtsx", New ReafDTSXFileEditor().EditValue(Nothing, Nothing, "D:\w\p.dtsx"))
+            Assert.Equal("D:\w\f.xls", New ImportFieldDescriptionEditor().EditValue(Nothing, Nothing, "D:\w\f.xls"))
+            Assert.Equal(3, d.Seen.Count)
+        End Using
+    End Sub
+
     ' ------------------------------------------------------------------ 1. packages
 
     <Fact>

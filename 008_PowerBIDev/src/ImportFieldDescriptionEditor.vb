@@ -19,8 +19,10 @@ Public Class ImportFieldDescriptionEditor
         MyOpenFileDialog.RestoreDirectory = False
         '文件不重名
         MyOpenFileDialog.FileName = ""
-        ' FileName was cleared above, so Cancel returns an empty string.
-        MyOpenFileDialog.ShowDialog()
+        ' The dialog instance is reused; Cancel keeps the existing value.
+        If MyOpenFileDialog.ShowDialog() <> System.Windows.Forms.DialogResult.OK Then
+            Return value
+        End If
         a.EXCEL文件名称 = MyOpenFileDialog.FileName
         Return a.EXCEL文件名称
     End Function

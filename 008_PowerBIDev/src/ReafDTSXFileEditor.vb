@@ -23,8 +23,10 @@ Public Class ReafDTSXFileEditor
         MyOpenFileDialog.RestoreDirectory = False
         '文件不重名
         MyOpenFileDialog.FileName = ""
-        ' Cancel returns the empty FileName set just above.
-        MyOpenFileDialog.ShowDialog()
+        ' Cancel keeps the existing value.
+        If MyOpenFileDialog.ShowDialog() <> System.Windows.Forms.DialogResult.OK Then
+            Return value
+        End If
         a.文件名称 = MyOpenFileDialog.FileName
         Return a.文件名称
     End Function

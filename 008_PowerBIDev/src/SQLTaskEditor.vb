@@ -19,8 +19,10 @@ Public Class SQLTaskEditor
         MyOpenFileDialog.RestoreDirectory = False
         '文件不重名
         MyOpenFileDialog.FileName = ""
-        ' FileName was reset just above, so Cancel returns an empty string.
-        MyOpenFileDialog.ShowDialog()
+        ' Cancel keeps the existing value.
+        If MyOpenFileDialog.ShowDialog() <> System.Windows.Forms.DialogResult.OK Then
+            Return value
+        End If
         a.来源地址 = MyOpenFileDialog.FileName
         Return a.来源地址
     End Function
