@@ -564,6 +564,16 @@ Public Class Part011EditingTests
             Assert.Contains("添加总计成功", d.All)
         End Using
         Assert.True(members() > before) ' the total row's member
+        ' 删除总计 on the same group takes that member and its row away again
+        group = PickIn(tree, "行组区域", "行1").Nodes(1)
+        tree.SelectedNode = group.Nodes.Cast(Of TreeNode)().First(Function(x) x.Text = "分组信息")
+        Using d As New Modals()
+            Run(t, "btdeltoall_Click")
+            Assert.Equal("温馨提示！: 删除总计成功！", d.All)
+        End Using
+        Assert.Equal(before, members())
+        Dim body = Function(x As String) x.Substring(x.IndexOf("<TablixBody>"), x.IndexOf("</TablixBody>") - x.IndexOf("<TablixBody>"))
+        Assert.Equal(body(text), body(Xml())) ' the total's row, not another
     End Sub
 
     <Fact>

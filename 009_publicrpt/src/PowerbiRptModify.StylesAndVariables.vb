@@ -203,7 +203,9 @@ Partial Public Class PowerbiRptModify
                     tablix.TablixBody.TablixRows.Insert(tablix.TablixBody.TablixRows.Count - a2, newrow)
                 Else
                     '删除行
-                    tablix.TablixBody.TablixRows.RemoveAt(tablix.TablixBody.TablixRows.Count - a2)
+                    ' Under the hierarchy a2 counted the total's own member, which follows a31; under a
+                    ' member it did not, so the total's row is one further up.
+                    tablix.TablixBody.TablixRows.RemoveAt(tablix.TablixBody.TablixRows.Count - a2 - If(fm.GetType().Name = "TablixMember", 1, 0))
                 End If
             Else
                 '递归查找相对应的单元格
