@@ -63,9 +63,10 @@ Module mpublic1
         Dim username1 As String
         username1 = "admin"
         sql1 = "select userpassword from t_user where username='" & username1 & "'"
-        ' getsqlvalue1 returns "" when no row is found or the query fails, so password1 is
-        ' compared with "" in those cases.
-        If password1 = getsqlvalue1(sql1, conndest, "string") Then
+        ' getsqlvalue1 returns "" when no row is found or the query fails, so an empty value only
+        ' counts when the admin row exists.
+        Dim storedpassword As String = getsqlvalue1(sql1, conndest, "string")
+        If password1 = storedpassword AndAlso (storedpassword <> "" OrElse getsqlvalue1("select count(*) from t_user where username='" & username1 & "'", conndest, "number") <> "0") Then
             rightconfirm = True
         Else
             TipMsg("密码不正确！", Tips.提示)
