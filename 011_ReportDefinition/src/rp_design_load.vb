@@ -14,8 +14,9 @@ Partial Public Class rp_design
         rp_chart.Module1.myMe = Me.ob
         rp_chart1.treenode = modify_object.reportNode
         rp_chart.Module1.mymodify_object = modify_object
-        ' This index selects the lvimage item whose text becomes the chart's display type.
-        Dim j As Integer = ob(0).item(3)
+        ' This index selects the lvimage item whose text becomes the chart's display type; a new
+        ' chart, with an empty list, takes the first.
+        Dim j As Integer = If(ob.Count > 0, ob(0).item(3), 0)
         rp_chart1.A显示类型 = lvimage.Items(j).Text
         Dim datasetname As String
         datasetname = ""
