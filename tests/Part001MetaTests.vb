@@ -107,6 +107,11 @@ Public Class Part001MetaTests
             Assert.Equal("", Meta().createtable(w.Conn, dest.Conn, connid, "rates"))
         End Using
         Assert.Equal("fcode|20,fnote|80", Rows(dest.Conn, "select name, length from syscolumns where id=object_id('rates') order by colid"))
+        ' a table with an identity column: the column is altered without IDENTITY and keeps its rows
+        Using New Dialogs()
+            Assert.Equal("", Meta().createtable(w.Conn, dest.Conn, connid, "customer"))
+        End Using
+        Assert.Equal("10|c", Rows(dest.Conn, "select cid, cname from customer"))
 
         ' by name: the table of that name in the metadata, built in the warehouse itself
         Using d As New Dialogs()

@@ -910,7 +910,8 @@ Public Class ComClasstoMeta
                         While Not rs1.EOF
                             sql = sql1 & " [" & rs1("fname").Value & "] [" & rs1("fdatatype").Value & "] "
                             If rs1("fisidentity").Value Then
-                                sql = sql & " IDENTITY(" & rs1("fseedvalue").Value.ToString & "," & rs1("fincrevalue").Value.ToString & ") NOT NULL "
+                                ' ALTER COLUMN takes no IDENTITY: the column keeps the one it has.
+                                sql = sql & " NOT NULL "
                             Else
                                 If rs1("fdatatype").Value.ToString.ToLower.IndexOf("char") >= 0 Then
                                     If rs1("flength").Value.ToString = "-1" Then
@@ -1073,7 +1074,8 @@ Public Class ComClasstoMeta
                 While Not rs.EOF
                     sql = sql1 & " [" & rs("fname").Value & "] [" & rs("fdatatype").Value & "] "
                     If rs("fisidentity").Value = 1 Then
-                        sql = sql & " IDENTITY(" & rs("fseedvalue").Value.ToString & "," & rs("fincrevalue").Value.ToString & ") NOT NULL "
+                        ' ALTER COLUMN takes no IDENTITY: the column keeps the one it has.
+                        sql = sql & " NOT NULL "
                     Else
                         If rs("fdatatype").Value.ToString.ToLower.IndexOf("char") >= 0 Then
                             sql = sql & "(" & rs("flength").Value.ToString & ") "

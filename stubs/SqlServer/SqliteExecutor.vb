@@ -1254,6 +1254,7 @@ Public Class SqlSession
     End Sub
 
     ' ALTER COLUMN: SQLite cannot change a column, so the table is rebuilt with the new definition.
+    ' An IDENTITY column keeps its own definition and counter, as SQL Server keeps the property.
     Private Sub AlterColumn(table As String, tableSql As String, d As ColumnDefInfo)
         If d.Identity Then Throw New SqlErr(40000, "ALTER COLUMN ... IDENTITY is not supported by the SQL Server stand-in.")
         Dim createSql = Scalar("select sql from sqlite_master where type = 'table' and name = " & QuoteStr(table) & " collate nocase", Nothing)
@@ -1266,18 +1267,21 @@ Public Class SqlSession
         Dim parts As New List(Of String)
         For Each it In items
             If it.Count > 0 AndAlso it(0).IsName AndAlso String.Equals(it(0).Text, d.Name, StringComparison.OrdinalIgnoreCase) Then
-                If it.Any(Function(x) x.IsW("AUTOINCREMENT")) Then Throw New SqlErr(40000, "ALTER COLUMN of an IDENTITY column is not supported by the SQL Server stand-in.")
-                parts.Add(d.Sql) : found = True
+                parts.Add(If(it.Any(Function(x) x.IsW("AUTOINCREMENT")), RenderRaw(it), d.Sql)) : found = True
             Else
                 parts.Add(RenderRaw(it))
             End If
         Next
         If Not found Then Throw New SqlErr(4924, "ALTER TABLE ALTER COLUMN failed because column '" & d.Name & "' does not exist in table '" & table & "'.")
         Dim tmp = QuoteName("__rebuild_" & table)
+        Dim counted = CStr(createSql).ToUpperInvariant().Contains("AUTOINCREMENT")
+        Dim seq = If(counted, Scalar("select seq from sqlite_sequence where name = " & QuoteStr(table), Nothing), Nothing)
         NonQuery("CREATE TABLE " & tmp & " (" & String.Join(", ", parts) & ")", Nothing)
         NonQuery("INSERT INTO " & tmp & " SELECT * FROM " & tableSql, Nothing)
         NonQuery("DROP TABLE " & tableSql, Nothing)
         NonQuery("ALTER TABLE " & tmp & " RENAME TO " & QuoteName(table), Nothing)
+        If counted Then RawExec(conn, "delete from sqlite_sequence where name = " & QuoteStr(table))
+        If Not IsNull(seq) Then RawExec(conn, "insert into sqlite_sequence(name, seq) values(" & QuoteStr(table) & ", " & CLng(seq).ToString(CultureInfo.InvariantCulture) & ")")
         DateTriggers("main", table)
     End Sub
 
