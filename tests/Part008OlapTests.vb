@@ -458,7 +458,9 @@ Public Class Part008OlapTests
         Dim w As New Warehouse("t008drill")
         Dim f = T.Start(w)
         Try
-            Metadata(w, f)
+            Dim o = Metadata(w, f)
+            ' a second cube whose name is the start of the first one's
+            w.Run("insert into t_cube (folapid,fname,fname_e,fdesc,fdsvid) values (" & o & ",'Sales','Sales','',0)")
             T.Click(f, T.Find(f, "钻取SQL"), MouseButtons.Right)
             Run(f, "menu新增钻取_click")
             Dim drill = w.Value("select fid from t_drill where fname='新钻取'")
@@ -527,11 +529,29 @@ Public Class Part008OlapTests
                 Assert.Equal("", m.All)
             End Using
             Assert.Equal(2, CType(Ctl(Of DataGridView)(f, "DataGridView6").DataSource, DataTable).Rows.Count)
+            ' the source cube chosen by its whole name
+            SetProp(f, "my钻取SQL信息", "来源CUBE", "Sales")
+            Run(f, "PropertyGrid25_PropertyValueChanged", Nothing, Nothing)
+            Assert.Equal(w.Value("select fid from t_cube where fname='Sales'"), w.Value("select fcubeid from t_drill where fid=" & drill))
             T.Click(f, T.Find(f, "钻取SQL：新钻取"), MouseButtons.Right)
             Using New T.Modals()
                 Run(f, "menu删除钻取_click")
             End Using
             Assert.Equal("0", w.Value("select count(*) from t_drill"))
+        Finally
+            f.Dispose()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub Drill_AddInAProjectWithoutOlap()
+        Dim w As New Warehouse("t008drill")
+        Dim f = T.Start(w)
+        Try
+            T.Click(f, T.Find(f, "钻取SQL"), MouseButtons.Right)
+            Run(f, "menu新增钻取_click")
+            Assert.Equal("", T.Prop(f, "my钻取SQL信息", "来源OLAP"))
+            Assert.Same(Field(f, "TabPage钻取SQL设计"), Ctl(Of TabControl)(f, "TabControl1").SelectedTab)
         Finally
             f.Dispose()
         End Try

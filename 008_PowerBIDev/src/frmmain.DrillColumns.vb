@@ -331,8 +331,7 @@ Partial Public Class frmmain
                 Exit Sub
             End If
 
-            ' FindString matches by prefix. The id of the first matching cube is stored.
-            ComboBox33.SelectedIndex = ComboBox33.FindString(my钻取SQL信息.来源CUBE)
+            ComboBox33.SelectedIndex = ComboBox33.FindStringExact(my钻取SQL信息.来源CUBE)
             strsql = String.Format("update t_drill set fcubeid='{0}' where fid={1}", ComboBox33.SelectedValue, drillid)
             errcode = executeSQLbyTran1(strsql, conndw)
             If errcode = "" Then
@@ -341,7 +340,7 @@ Partial Public Class frmmain
                 Exit Sub
             End If
 
-            ComboBox34.SelectedIndex = ComboBox34.FindString(my钻取SQL信息.来源OLAP)
+            ComboBox34.SelectedIndex = ComboBox34.FindStringExact(my钻取SQL信息.来源OLAP)
             strsql = String.Format("update t_drill set folapid='{0}' where fid={1}", ComboBox34.SelectedValue, drillid)
             errcode = executeSQLbyTran1(strsql, conndw)
             If errcode = "" Then
@@ -358,8 +357,8 @@ Partial Public Class frmmain
     ''' sort field.
     ''' </summary>
     Private Sub PropertyGrid25_SelectedGridItemChanged(ByVal sender As System.Object, ByVal e As System.Windows.Forms.SelectedGridItemChangedEventArgs) Handles PropertyGrid25.SelectedGridItemChanged
-        ComboBox34.SelectedIndex = ComboBox34.FindString(my钻取SQL信息.来源OLAP)
-        ComboBox33.SelectedIndex = ComboBox33.FindString(my钻取SQL信息.来源CUBE)
+        ComboBox34.SelectedIndex = ComboBox34.FindStringExact(my钻取SQL信息.来源OLAP)
+        ComboBox33.SelectedIndex = ComboBox33.FindStringExact(my钻取SQL信息.来源CUBE)
         If PropertyGrid25.SelectedGridItem.Label = "列字段" Then
             Panel_SQLColumn.Visible = True
             RichTextBox6.Text = my钻取SQL信息.列字段
@@ -487,7 +486,7 @@ Partial Public Class frmmain
                     ' From here on, onetable is this table, so later comparisons use it instead of
                     ' the ListView18 item.
                     onetable = samesourcetable(i).Replace("'", "")
-                    strsql = "select a.fsourcetableid as ftableid from t_dsvtablerelation a join t_tables b on a.fsourcetableid=b.fid where a.fdsvid=" & ComboBox33.SelectedValue & " and b.fname ='" & Replace(Me.ListView18.SelectedItems(0).Text, "'", "''") & "'"
+                    strsql = "select a.fsourcetableid as ftableid from t_dsvtablerelation a join t_tables b on a.fsourcetableid=b.fid where a.fdsvid=" & dsvid & " and b.fname ='" & Replace(Me.ListView18.SelectedItems(0).Text, "'", "''") & "'"
                     targettableid = getsqlvalue(strsql, conndw, "integer")
                     ' Tries the reverse direction. The ListView18 table's id is looked up, then
                     ' its relation to the current table.

@@ -13,9 +13,8 @@ Partial Public Class frmmain
         strsql = "select fid,fname from t_olap where fprojid=" & projid
         GlobalClass._钻取SQL设计_来源OLAP = sqlexec.ProPertGridComboBoxValue2(strsql, connectionString)
         Call initcombobox1(strsql, "fname", "fid", ComboBox34)
-        ' If the project has no OLAP rows, this assignment throws. Otherwise it fires
-        ' ComboBox34_SelectedIndexChanged, which loads the cubes.
-        Me.ComboBox34.SelectedIndex = 0
+        ' With an OLAP row, this fires ComboBox34_SelectedIndexChanged, which loads the cubes.
+        If ComboBox34.Items.Count > 0 Then Me.ComboBox34.SelectedIndex = 0
         my钻取SQL信息.来源OLAP = ComboBox34.Text
         isTabPage = False
     End Sub
