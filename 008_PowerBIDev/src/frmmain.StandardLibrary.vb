@@ -103,10 +103,10 @@ Partial Public Class frmmain
         Else
             ComboBox6.Enabled = True
         End If
-        ' This replaces whatever list ComboBox6_SelectedIndexChanged loaded, so the type list here
-        ' is always from fclassid 5.
-        initcombobox(5, ComboBox7)
-        _标准库设计_对象属性 = ProPertGridComboBoxValue(5, connectionString)
+        ' The type list follows the class, as in ComboBox6_SelectedIndexChanged: fclassid 9 for
+        ' class 2, else 5.
+        initcombobox(IIf(fclass = 2, 9, 5), ComboBox7)
+        _标准库设计_对象属性 = ProPertGridComboBoxValue(IIf(fclass = 2, 9, 5), connectionString)
         If ftype <> 0 Then
             ComboBox7.SelectedIndex = ftype - 1
             ComboBox7.Enabled = False
