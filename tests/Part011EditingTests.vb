@@ -583,7 +583,9 @@ Public Class Part011EditingTests
         Dim t = CType(Open("主体", "表" & Server().Body.ReportItems(0).Name), rp_modify_tablix)
         Dim tree = Ctl(Of TreeView)(t, "TreeView1")
         Dim rows = Function() Xml().Split({"<TablixRow>"}, StringSplitOptions.None).Length
+        Dim totals = Function() Xml().Split({">总计<"}, StringSplitOptions.None).Length
         Dim before = rows()
+        Dim captions = totals()
         Dim group = PickIn(tree, "行组区域", "行1").Nodes(0) ' the outer group (region)
         tree.SelectedNode = group.Nodes.Cast(Of TreeNode)().First(Function(x) x.Text = "分组信息")
         Using d As New Modals()
@@ -591,6 +593,7 @@ Public Class Part011EditingTests
             Assert.Contains("添加总计成功", d.All)
         End Using
         Assert.Equal(before + 1, rows()) ' the total row
+        Assert.Equal(captions + 1, totals()) ' its caption in the outer header only
     End Sub
 
     <Fact>

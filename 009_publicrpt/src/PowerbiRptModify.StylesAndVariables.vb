@@ -93,8 +93,6 @@ Partial Public Class PowerbiRptModify
                 While c > 0
                     '组列的名称
                     Dim textboxname As String = birptweb.generateobname(public_textboxname, 1)
-                    '在分组值列表grouplist的第一个值中累加
-                    grouplist(0).item(0) = currentgroup
 
                     '看看要不要插入分组表达式
                     grouplist.Item(2).Item(0).item(1) = textboxname
@@ -103,6 +101,8 @@ Partial Public Class PowerbiRptModify
                     Else
                         grouplist.Item(2).Item(2).Item(0).Item(0).Item(0) = ""
                     End If
+                    '在分组值列表grouplist的第一个值中累加
+                    grouplist(0).item(0) = currentgroup
 
                     '创建新的分组项目
                     Dim newtbmember As New TablixMember
