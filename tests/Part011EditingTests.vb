@@ -272,6 +272,33 @@ Public Class Part011EditingTests
         Assert.Equal({"city"}, Server().DataSets(0).Fields.Select(Function(f) f.Name).ToArray())
     End Sub
 
+    <Fact>
+    Public Sub QueriesADatasetOnASharedSourceOfAnotherType()
+        ' A shared data source on the server of a type other than SQL and OLEDB-MD.
+        Call New PowerbiRptPublish().CreateSampleDataSource("sa", "x", "other", folder, "OLEDB", True, Conn(), "")
+        Dim ds = Add("数据源")
+        Dim sheet = Field(ds, "my数据源")
+        sheet.数据源名称 = "dw"
+        sheet.数据源类型 = "共享数据源"
+        Run(ds, "PropertyGrid1_PropertyValueChanged", Nothing, Nothing)
+        Ctl(Of ExtensiveCombo.EXTCombo)(ds, "Extreportitem").txtTextBox.Text = folder & "/other"
+        Using d As New Modals()
+            Run(ds, "ToolStripButton3_Click")
+            Assert.Contains("操作成功", d.All)
+        End Using
+        ' A dataset on it is previewed as a relational query.
+        Dim dset = Add("数据集")
+        Field(dset, "my数据集").名称 = "cities"
+        Field(dset, "my数据集").数据源 = "dw"
+        Run(dset, "PropertyGrid1_PropertyValueChanged", Nothing, Nothing)
+        Ctl(Of System.Windows.Forms.TextBox)(dset, "qureytxt").Text = "select city from sales"
+        Using d As New Modals()
+            Run(dset, "ToolStripButton2_Click")
+            Assert.Equal("", d.All)
+        End Using
+        Assert.Equal(2, Ctl(Of DataGridView)(dset, "dataGridView2").Rows.Cast(Of DataGridViewRow)().Count(Function(x) Not x.IsNewRow))
+    End Sub
+
     ' ------------------------------------------------------------------ the body wizard
 
     ''' <summary>增加 on 主体: the wizard is driven page by page with its Next button; `fill` sets up
@@ -600,11 +627,17 @@ Public Class Part011EditingTests
     Public Sub RewritesADatasetQueryToFewerFields()
         AddSourceAndDataset()
         Dim dset = Open("数据集", "sales")
+        ' city, picked in the field grid, is renamed town in the property sheet; it still reads city
+        Dim fields = Ctl(Of DataGridView)(dset, "DataGridView1")
+        Dim r = fields.GetCellDisplayRectangle(0, 1, False)
+        Tests.Part008TablesTests.Mouse(fields, r.X + 5, r.Y + 5)
+        Field(dset, "my数据集").字段名称 = "town"
+        Run(dset, "PropertyGrid1_PropertyValueChanged", Nothing, Nothing)
         Ctl(Of System.Windows.Forms.TextBox)(dset, "qureytxt").Text = "select city from sales"
         Using d As New Modals()
             Run(dset, "ToolStripButton2_Click")
             Run(dset, "ToolStripButton3_Click")
         End Using
-        Assert.Equal({"city"}, Server().DataSets(0).Fields.Select(Function(f) f.Name).ToArray())
+        Assert.Equal({"town|city"}, Server().DataSets(0).Fields.Select(Function(f) f.Name & "|" & f.DataField).ToArray())
     End Sub
 End Class

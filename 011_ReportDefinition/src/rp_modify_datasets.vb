@@ -88,6 +88,8 @@ Public Class rp_modify_datasets
                         issql.Add(True)
                     ElseIf lists(1) = "OLEDB-MD" Then
                         issql.Add(False)
+                    Else
+                        issql.Add(True)
                     End If
                     connstr.Add(lists(2))
                     sharesourcepath.Add(rptnode.Tag.item(2))
@@ -316,7 +318,7 @@ Public Class rp_modify_datasets
     End Sub
     Private Sub test(ByVal sql As String)
         Try
-            ' Non-SQL sources are queried as MDX through ADOMD. SQL sources with "provider" in the
+            ' OLEDB-MD sources are queried as MDX through ADOMD. Other sources with "provider" in the
             ' string go through the provider-factory path; all others go through SqlClient.
             If issqlone = False Then
                 OpenConnection(False, connstrone)
@@ -381,8 +383,8 @@ Public Class rp_modify_datasets
             For i As Integer = 0 To m_fields.Count - 1
                 Dim isnotexists As Boolean = False
                 For k As Integer = 0 To DataGridView1.Rows.Count - 1
-                    ' Matches on the first column, 字段名称.
-                    If (DataGridView1.Item(0, k).Value.ToString) = (m_fields.Item(i)) = True Then isnotexists = True
+                    ' Matches on the second column, 字段源, the query column a field reads.
+                    If (DataGridView1.Item(1, k).Value.ToString) = (m_fields.Item(i)) = True Then isnotexists = True
                 Next
                 If isnotexists = False Then  '不存在，加入
                     If DT Is Nothing Then
@@ -405,7 +407,7 @@ Public Class rp_modify_datasets
             For i As Integer = DataGridView1.Rows.Count - 1 To 0 Step -1
                 Dim [isnot] As Boolean = False
                 For k As Integer = 0 To m_fields.Count - 1
-                    If (DataGridView1.Item(0, i).Value.ToString) = m_fields.Item(k) = True Then [isnot] = True
+                    If (DataGridView1.Item(1, i).Value.ToString) = m_fields.Item(k) = True Then [isnot] = True
                 Next
                 If [isnot] = False Then DT.Rows.RemoveAt(i) ' through the table: on Mono a bound grid's RemoveAt leaves the table row
             Next
