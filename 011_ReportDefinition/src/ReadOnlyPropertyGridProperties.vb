@@ -18,9 +18,11 @@ Public Class ReadOnlyPropertyGridProperties
         BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.CreateInstance)
 
         ' Property descriptors are cached per type, so this changes the attribute for every
-        ' instance of obj's class. When the property has no ReadOnlyAttribute, the shared default
-        ' instance is modified instead.
-        finfo.SetValue(attrs(attrType), [readOnly])
+        ' instance of obj's class. When the property has no ReadOnlyAttribute, the indexer returns
+        ' the shared default instance, which is left unchanged.
+        If Not attrs(attrType) Is ReadOnlyAttribute.Default Then
+            finfo.SetValue(attrs(attrType), [readOnly])
+        End If
         ' If you want to notify PropertyGrid of the changes automatically, no additional works are required.   
         ' Otherwise, MemberDescriptorChanged or PropertyValueChanged event must be raised.   
 
@@ -28,7 +30,7 @@ Public Class ReadOnlyPropertyGridProperties
 
     ''' <summary>
     ''' Same reflection approach, using BrowsableAttribute's private browsable field, with the same
-    ''' per-type effect.
+    ''' per-type effect; the shared default instance is left unchanged here too.
     ''' </summary>
     Public Sub SetPropertyVisibility(ByVal obj As Object, ByVal propertyName As String, ByVal visible As Boolean)
         ' Gets the attributes for the property.   
@@ -39,7 +41,9 @@ Public Class ReadOnlyPropertyGridProperties
         ' Gets the Browsable attribute and sets it to the specified parameter value.   
         Dim finfo As FieldInfo = attrType.GetField("browsable", BindingFlags.Instance Or BindingFlags.NonPublic)
 
-        finfo.SetValue(attrs(attrType), visible)
+        If Not attrs(attrType) Is BrowsableAttribute.Default Then
+            finfo.SetValue(attrs(attrType), visible)
+        End If
         ' If you want to notify PropertyGrid of the changes automatically, no additional works are required.   
         ' Otherwise, MemberDescriptorChanged or PropertyValueChanged event must be raised.   
 
