@@ -230,7 +230,8 @@ Public Class tablix_detail
         For columnsnum As Integer = 1 To GlacialList1.Columns.count - 1
             Dim listobject = getlist()
 
-            Dim detailtext As New detail_textbox(modify_object, tablixname, listobject, Nothing, dataset)
+            ' The editor holds one cell, the new cell of the first data row, as in adddetailscolumns.
+            Dim detailtext As New detail_textbox(modify_object, tablixname, If(listobject.count > 0, listobject.item(0), Nothing), Nothing, dataset)
             detailtext.modifytype = detail_type1
             GlacialList1.Items.item(GlacialList1.Items.count - 1).subitems(columnsnum).Control = detailtext
 
