@@ -128,6 +128,20 @@ Public Class Part011EditingTests
         End Using
     End Sub
 
+    ''' <summary>A data source "dw" that refers to the shared data source at `reference`, through its editor.</summary>
+    Private Sub AddSharedSource(reference As String)
+        Dim ds = Add("数据源")
+        Dim sheet = Field(ds, "my数据源")
+        sheet.数据源名称 = "dw"
+        sheet.数据源类型 = "共享数据源"
+        Run(ds, "PropertyGrid1_PropertyValueChanged", Nothing, Nothing)
+        Ctl(Of ExtensiveCombo.EXTCombo)(ds, "Extreportitem").txtTextBox.Text = reference
+        Using d As New Modals()
+            Run(ds, "ToolStripButton3_Click")
+            Assert.Contains("操作成功", d.All)
+        End Using
+    End Sub
+
     ' ------------------------------------------------------------------ data
 
     <Fact>
@@ -235,16 +249,7 @@ Public Class Part011EditingTests
             Run(console, "ToolStripButton1_Click")
         End Using
         ' A data source that refers to the shared one.
-        Dim ds = Add("数据源")
-        Dim sheet = Field(ds, "my数据源")
-        sheet.数据源名称 = "dw"
-        sheet.数据源类型 = "共享数据源"
-        Run(ds, "PropertyGrid1_PropertyValueChanged", Nothing, Nothing)
-        Ctl(Of ExtensiveCombo.EXTCombo)(ds, "Extreportitem").txtTextBox.Text = "/元数据数据源/dwsql"
-        Using d As New Modals()
-            Run(ds, "ToolStripButton3_Click")
-            Assert.Contains("操作成功", d.All)
-        End Using
+        AddSharedSource("/元数据数据源/dwsql")
         Assert.Contains("<DataSourceReference>/元数据数据源/dwsql</DataSourceReference>", Xml())
         ' A dataset on it whose query is built in the query builder of the shared SQL source.
         Dim dset = Add("数据集")
@@ -276,16 +281,7 @@ Public Class Part011EditingTests
     Public Sub QueriesADatasetOnASharedSourceOfAnotherType()
         ' A shared data source on the server of a type other than SQL and OLEDB-MD.
         Call New PowerbiRptPublish().CreateSampleDataSource("sa", "x", "other", folder, "OLEDB", True, Conn(), "")
-        Dim ds = Add("数据源")
-        Dim sheet = Field(ds, "my数据源")
-        sheet.数据源名称 = "dw"
-        sheet.数据源类型 = "共享数据源"
-        Run(ds, "PropertyGrid1_PropertyValueChanged", Nothing, Nothing)
-        Ctl(Of ExtensiveCombo.EXTCombo)(ds, "Extreportitem").txtTextBox.Text = folder & "/other"
-        Using d As New Modals()
-            Run(ds, "ToolStripButton3_Click")
-            Assert.Contains("操作成功", d.All)
-        End Using
+        AddSharedSource(folder & "/other")
         ' A dataset on it is previewed as a relational query.
         Dim dset = Add("数据集")
         Field(dset, "my数据集").名称 = "cities"
