@@ -176,6 +176,20 @@ Public Class Part011EditingTests
         r = Server()
         Assert.Equal(1, r.DataSources.Count)
         Assert.Equal(0, r.DataSets.Count)
+
+        ' A new dataset's node lists the fields it is saved with, not those of a query tested before.
+        Dim dset = Add("数据集")
+        Field(dset, "my数据集").名称 = "cities"
+        Field(dset, "my数据集").数据源 = "dw"
+        Run(dset, "PropertyGrid1_PropertyValueChanged", Nothing, Nothing)
+        Dim query = Ctl(Of System.Windows.Forms.TextBox)(dset, "qureytxt")
+        query.Text = "select region, city from sales"
+        Using d As New Modals()
+            Run(dset, "ToolStripButton2_Click")
+            query.Text = "select city from sales"
+            Run(dset, "ToolStripButton3_Click")
+        End Using
+        Assert.Equal({"city"}, Pick("数据集", "cities").Nodes.Cast(Of TreeNode)().Select(Function(n) n.Text).ToArray())
     End Sub
     <Fact>
     Public Sub EditsParametersCodeAndVariables()
@@ -629,11 +643,13 @@ Public Class Part011EditingTests
         Tests.Part008TablesTests.Mouse(fields, r.X + 5, r.Y + 5)
         Field(dset, "my数据集").字段名称 = "town"
         Run(dset, "PropertyGrid1_PropertyValueChanged", Nothing, Nothing)
-        Ctl(Of System.Windows.Forms.TextBox)(dset, "qureytxt").Text = "select city from sales"
+        Ctl(Of System.Windows.Forms.TextBox)(dset, "qureytxt").Text = "select city, amount from sales"
         Using d As New Modals()
             Run(dset, "ToolStripButton2_Click")
             Run(dset, "ToolStripButton3_Click")
         End Using
-        Assert.Equal({"town|city"}, Server().DataSets(0).Fields.Select(Function(f) f.Name & "|" & f.DataField).ToArray())
+        Assert.Equal({"town|city", "amount|amount"}, Server().DataSets(0).Fields.Select(Function(f) f.Name & "|" & f.DataField).ToArray())
+        ' the dataset's node lists the saved fields, once each
+        Assert.Equal({"town", "amount"}, Pick("数据集", "sales").Nodes.Cast(Of TreeNode)().Select(Function(n) n.Text).ToArray())
     End Sub
 End Class

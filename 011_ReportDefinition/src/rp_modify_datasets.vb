@@ -257,13 +257,13 @@ Public Class rp_modify_datasets
                     For Each name1 As List(Of String) In datasetsnode.Item(1)
                         Dim node1 As New TreeNode
                         If Not m_fields1 Is Nothing Then
-                            '删除结点
-                            For Each node2 As TreeNode In node.Nodes
-                                birptweb.treenode_del(object1.TreeView1, node2.Name)
-                            Next
-                            For i As Integer = 0 To m_fields.Count - 1
-                                birptweb.treenode_add(object1.TreeView1, node.Name, m_fields1(i), name1, GlacialTree.ImageIndexes.文本, False)
-                            Next
+                            '删除结点: the old field nodes go before the first saved field is added
+                            If name1 Is datasetsnode.Item(1).Item(0) Then
+                                For Each node2 As TreeNode In node.Nodes
+                                    birptweb.treenode_del(object1.TreeView1, node2.Name)
+                                Next
+                            End If
+                            birptweb.treenode_add(object1.TreeView1, node.Name, name1.Item(0), name1, GlacialTree.ImageIndexes.文本, False)
                         End If
                     Next
                 Else
@@ -274,8 +274,8 @@ Public Class rp_modify_datasets
                     If Not m_fields1 Is Nothing Then
                         For Each node1 As TreeNode In NODED.Nodes
                             If (node1.Tag Is datasetsnode) = True Then
-                                For i As Integer = 0 To m_fields1.Count - 1
-                                    birptweb.treenode_add(object1.TreeView1, node1.Name, m_fields1(i), datasetsnode.item(1), GlacialTree.ImageIndexes.文本, False)
+                                For i As Integer = 0 To datasetsnode.item(1).Count - 1
+                                    birptweb.treenode_add(object1.TreeView1, node1.Name, datasetsnode.item(1).item(i).item(0), datasetsnode.item(1), GlacialTree.ImageIndexes.文本, False)
                                 Next
                             End If
                         Next
