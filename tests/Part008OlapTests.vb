@@ -533,6 +533,9 @@ Public Class Part008OlapTests
             SetProp(f, "my钻取SQL信息", "来源CUBE", "Sales")
             Run(f, "PropertyGrid25_PropertyValueChanged", Nothing, Nothing)
             Assert.Equal(w.Value("select fid from t_cube where fname='Sales'"), w.Value("select fcubeid from t_drill where fid=" & drill))
+            ' its table list has nothing selected: a field dragged out of the field list still shown
+            Assert.Equal(0, Ctl(Of ListView)(f, "ListView18").SelectedItems.Count)
+            GetType(Control).GetMethod("OnDragLeave", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(fields, {EventArgs.Empty})
             T.Click(f, T.Find(f, "钻取SQL：新钻取"), MouseButtons.Right)
             Using New T.Modals()
                 Run(f, "menu删除钻取_click")

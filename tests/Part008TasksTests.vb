@@ -213,6 +213,12 @@ Public Class Part008TasksTests
             D.Click(f, D.Find(f, "数据流任务：Flow"))
             Assert.Equal("d_orders", D.Prop(f, "my任务属性", "目的表"))
             Assert.Equal(2, Ctl(Of ListView)(f, "ListView15").Items.Count)
+            ' with 变量 as the source and no variable checked there is no script to copy
+            D.Edit(f, "my任务属性", "PropertyGrid26", "SQL来源", "变量")
+            Assert.Equal(0, Ctl(Of CheckedListBox)(f, "CheckedListBox1").CheckedItems.Count)
+            Clipboard.SetText("kept")
+            Run(f, "ToolBar_CreateScript_Click")
+            Assert.Equal("kept", Clipboard.GetText())
         Finally
             If f IsNot Nothing Then f.Dispose()
         End Try

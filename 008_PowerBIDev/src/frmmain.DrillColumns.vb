@@ -249,7 +249,8 @@ Partial Public Class frmmain
         ' empty check below exits without touching the clipboard.
         If ComboBox13.Text = "SQL任务" Then
         ElseIf ComboBox14.Text = "变量" Then
-            ' Only the first checked variable is used, and at least one must be checked.
+            ' Only the first checked variable is used. With none checked there is no script.
+            If Me.CheckedListBox1.CheckedItems.Count = 0 Then Exit Sub
             textname = Me.CheckedListBox1.CheckedItems(0).ToString
             strsql = "select fvalue from t_variables where fname='" & Replace(textname, "'", "''") & "' and fprojid=" & projid
             sqlcode = getsqlvalue(strsql, conndw, "string")
@@ -463,7 +464,8 @@ Partial Public Class frmmain
         dsvid = getsqlvalue(strsql, conndw, "integer")
         ' The trailing comma leaves an empty last element, which the check below skips.
         samesourcetable = tableused.Split(",")
-        ' Requires an item to be selected in ListView18, otherwise indexing SelectedItems fails.
+        ' With no table selected in ListView18 there is none to relate to, and hasrelate stays.
+        If Me.ListView18.SelectedItems.Count = 0 Then Exit Sub
         onetable = Me.ListView18.SelectedItems(0).Text
         Dim j As Integer = 0
         For i = 0 To samesourcetable.Length - 1
