@@ -196,7 +196,7 @@ Public Class ComClasstoMeta
                 sql = sql & " select view_name from user_views where view_name like '" & rs("fname").Value.ToString.ToUpper & "' "
                 If sqlexec.hasrecord(sql, connstr, ftype) = 1 Then
                     sql = "select  " & rs("fid").Value & ",column_name as ffieldname,column_name as fdesc,data_type,"
-                    sql = sql & " case when data_length is not null then data_length else data_precision end as flength,data_scale as fscale from USER_TAB_COLUMNS where table_name=upper('" & rs("fname").Value & "')"
+                    sql = sql & " case when data_precision is not null then data_precision else data_length end as flength,data_scale as fscale from USER_TAB_COLUMNS where table_name=upper('" & rs("fname").Value & "')"
                     dt = pub.GetTable(connstr, sql, ftype)
                     sql = ""
                     For i As Integer = 0 To dt.Rows.Count - 1
@@ -394,7 +394,7 @@ Public Class ComClasstoMeta
                             script = script & rs2(0).Value
                             rs2.MoveNext()
                         End While
-                        sql = "update t_tables set fscript='" & pub.sqlcode(script) & "' where fid=" & rs("fid").Value & ""
+                        sql = "update " & destdb & "..t_tables set fscript='" & pub.sqlcode(script) & "' where fid=" & rs("fid").Value & ""
                         Me.errcode = sqlexec.executeSQLbyTran1(sql, conndw)
                         If Me.errcode <> "" Then
                             Return Me.errcode
@@ -463,7 +463,7 @@ Public Class ComClasstoMeta
                             script = script & rs2(0).Value
                             rs2.MoveNext()
                         End While
-                        sql = "update t_tables set fscript='" & pub.sqlcode(script) & "' where fid=" & rs("fid").Value & ""
+                        sql = "update " & destdb & "..t_tables set fscript='" & pub.sqlcode(script) & "' where fid=" & rs("fid").Value & ""
                         Me.errcode = sqlexec.executeSQLbyTran1(sql, conndw)
                         If Me.errcode <> "" Then
                             Return Me.errcode
