@@ -636,6 +636,10 @@ Public Class Part011EditingTests
     <Fact>
     Public Sub RewritesADatasetQueryToFewerFields()
         AddSourceAndDataset()
+        ' the report opened again, so the dataset's field nodes are read from it
+        Run(console, "关闭ToolStripMenuItem_Click")
+        Run(console, "修改ToolStripMenuItem_Click")
+        modify = CType(Ctl(Of TabControl)(console, "TabControl2").SelectedTab.Controls(0), rp_modify)
         Dim dset = Open("数据集", "sales")
         ' city, picked in the field grid, is renamed town in the property sheet; it still reads city
         Dim fields = Ctl(Of DataGridView)(dset, "DataGridView1")

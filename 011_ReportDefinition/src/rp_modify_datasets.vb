@@ -257,9 +257,10 @@ Public Class rp_modify_datasets
                     For Each name1 As List(Of String) In datasetsnode.Item(1)
                         Dim node1 As New TreeNode
                         If Not m_fields1 Is Nothing Then
-                            '删除结点: the old field nodes go before the first saved field is added
+                            '删除结点: all the old field nodes (from a copy of the list, which each delete
+                            ' shortens) go before the first saved field is added
                             If name1 Is datasetsnode.Item(1).Item(0) Then
-                                For Each node2 As TreeNode In node.Nodes
+                                For Each node2 As TreeNode In node.Nodes.Cast(Of TreeNode).ToArray
                                     birptweb.treenode_del(object1.TreeView1, node2.Name)
                                 Next
                             End If
