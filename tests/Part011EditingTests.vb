@@ -113,11 +113,7 @@ Public Class Part011EditingTests
             Run(ds, "ToolStripButton3_Click")
             Assert.Contains("操作成功", d.All)
         End Using
-        Dim dset = Add("数据集")
-        Dim sheet2 = Field(dset, "my数据集")
-        sheet2.名称 = "sales"
-        sheet2.数据源 = "dw"
-        Run(dset, "PropertyGrid1_PropertyValueChanged", Nothing, Nothing)
+        Dim dset = AddDataset("sales")
         Ctl(Of System.Windows.Forms.TextBox)(dset, "qureytxt").Text = "select region, city, amount from sales"
         Using d As New Modals()
             Run(dset, "ToolStripButton2_Click")
@@ -127,6 +123,15 @@ Public Class Part011EditingTests
             Run(dset, "ToolStripButton3_Click")
         End Using
     End Sub
+
+    ''' <summary>增加 on 数据集: a dataset `name` on the data source "dw", set in its property sheet.</summary>
+    Private Function AddDataset(name As String) As Object
+        Dim dset = Add("数据集")
+        Field(dset, "my数据集").名称 = name
+        Field(dset, "my数据集").数据源 = "dw"
+        Run(dset, "PropertyGrid1_PropertyValueChanged", Nothing, Nothing)
+        Return dset
+    End Function
 
     ''' <summary>A data source "dw" that refers to the shared data source at `reference`, through its editor.</summary>
     Private Sub AddSharedSource(reference As String)
@@ -178,10 +183,7 @@ Public Class Part011EditingTests
         Assert.Equal(0, r.DataSets.Count)
 
         ' A new dataset's node lists the fields it is saved with, not those of a query tested before.
-        Dim dset = Add("数据集")
-        Field(dset, "my数据集").名称 = "cities"
-        Field(dset, "my数据集").数据源 = "dw"
-        Run(dset, "PropertyGrid1_PropertyValueChanged", Nothing, Nothing)
+        Dim dset = AddDataset("cities")
         Dim query = Ctl(Of System.Windows.Forms.TextBox)(dset, "qureytxt")
         query.Text = "select region, city from sales"
         Using d As New Modals()
@@ -266,10 +268,7 @@ Public Class Part011EditingTests
         AddSharedSource("/元数据数据源/dwsql")
         Assert.Contains("<DataSourceReference>/元数据数据源/dwsql</DataSourceReference>", Xml())
         ' A dataset on it whose query is built in the query builder of the shared SQL source.
-        Dim dset = Add("数据集")
-        Field(dset, "my数据集").名称 = "cities"
-        Field(dset, "my数据集").数据源 = "dw"
-        Run(dset, "PropertyGrid1_PropertyValueChanged", Nothing, Nothing)
+        Dim dset = AddDataset("cities")
         Using d As New Modals(Function(f)
                                   If TypeOf f IsNot querydesign Then Return False
                                   Dim tables = f.Controls.OfType(Of ListBox)().First(Function(l) TypeOf l IsNot CheckedListBox)
@@ -297,10 +296,7 @@ Public Class Part011EditingTests
         Call New PowerbiRptPublish().CreateSampleDataSource("sa", "x", "other", folder, "OLEDB", True, Conn(), "")
         AddSharedSource(folder & "/other")
         ' A dataset on it is previewed as a relational query.
-        Dim dset = Add("数据集")
-        Field(dset, "my数据集").名称 = "cities"
-        Field(dset, "my数据集").数据源 = "dw"
-        Run(dset, "PropertyGrid1_PropertyValueChanged", Nothing, Nothing)
+        Dim dset = AddDataset("cities")
         Ctl(Of System.Windows.Forms.TextBox)(dset, "qureytxt").Text = "select city from sales"
         Using d As New Modals()
             Run(dset, "ToolStripButton2_Click")
